@@ -1,0 +1,4 @@
+Partial Public Class FWaterTestDetails
+    Inherits System.Windows.Forms.Form
+
+End Class
