@@ -119,7 +119,7 @@ Partial Public Class FRemindersNotification
         SystemEdition = GlobalsGateway.GetSystemEdition
         GlobalsGateway = Nothing
 
-        If SystemEdition = ProTestBusinessDataLayer.SystemEdition.HomeEdition Then
+        If SystemEdition = ProTestBusinessDataLayer.SystemEdition.Home Then
             ' The Home Edition of the software
             Me.Text = "ProTEST Reminder - Home Edition"
             ' The resource name must match the embedded resource name exactly, including its
@@ -179,7 +179,7 @@ Partial Public Class FRemindersNotification
         objReminder = objReminderGateway.GetReminderFromId(lvwReminderList.SelectedItems(0).Tag)
         objReminderGateway = Nothing
 
-        If objReminder.ActionType = ReminderActionType.Launch_ProTEST Then
+        If objReminder.ActionType = ReminderActionType.OtherReminder Then
             Me.btnAction.Text = ActionBtnLaunchProTest
             Me.btnAction.Enabled = True
         Else    'Test Action
@@ -226,10 +226,10 @@ Partial Public Class FRemindersNotification
         objReminderGateway = Nothing
 
         Select Case objReminder.ActionType
-            Case ReminderActionType.Launch_ProTEST
+            Case ReminderActionType.OtherReminder
                 SharedFunctions.LaunchProTest()
 
-            Case ReminderActionType.Blank_Form, ReminderActionType.Previous_Water_Test_Form
+            Case ReminderActionType.BasicWaterTestReminder, ReminderActionType.AdvancedWaterTestReminder
                 iPoolId = objReminder.PoolId
 
                 ' Get the needed pool/spa/general info gateways
@@ -250,14 +250,14 @@ Partial Public Class FRemindersNotification
 
                 ' Create a new water test
                 objWaterTestMgr = New WaterTestMgr(iUnitMeasureType)
-                If objReminder.ActionType = ReminderActionType.Blank_Form Then
+                If objReminder.ActionType = ReminderActionType.BasicWaterTestReminder Then
                     ' A new blank water test
                     iWaterTestId = objWaterTestMgr.NewWaterTest(iPoolId, _
                                             CType(bIsSaltChlorinator, PoolSurface), _
-                                            True, WaterTestType.ProTEST_Water_Test)
+                                            True, WaterTestType.YellowTest)
                 Else
                     ' A blank water test in the form of an existing water test
-                    iWaterTestId = objWaterTestMgr.NewWaterTest(iPoolId, CType(bIsSaltChlorinator, PoolSurface), True, WaterTestType.ProTEST_Water_Test)
+                    iWaterTestId = objWaterTestMgr.NewWaterTest(iPoolId, CType(bIsSaltChlorinator, PoolSurface), True, WaterTestType.YellowTest)
                 End If
 
 

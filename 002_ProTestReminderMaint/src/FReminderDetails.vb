@@ -105,7 +105,7 @@ Partial Public Class FReminderDetails
         Next
 
         'default to followup
-        cmbActionType.Text = ProTestBusinessDataLayer.ReminderActionTypeConversion.TypeToString(ProTestBusinessDataLayer.ReminderActionType.FollowUp)
+        cmbActionType.Text = ProTestBusinessDataLayer.ReminderActionTypeConversion.TypeToString(ProTestBusinessDataLayer.ReminderActionType.OtherReminder)
 
         'default date to today
         dtDueDate.Text = CStr(Now)

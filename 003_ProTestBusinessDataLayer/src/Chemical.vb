@@ -254,7 +254,7 @@ Public Class ChemicalList
     ''' <remarks></remarks>
     Default Public Overloads ReadOnly Property Item(ByVal iIndex As Integer) As Chemical
         Get
-            Return CType(MyBase.Item(iIndex), Chemical)
+            Return CType(MyBase.ItemAsObject(iIndex), Chemical)
         End Get
     End Property
 

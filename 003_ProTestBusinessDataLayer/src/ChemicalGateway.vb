@@ -57,7 +57,7 @@ Public Class ChemicalGateway
             Case ChemicalRateCoverage.StartOfSummer
                 ' The month test uses today, but the year comes from dtDate. If today's month
                 ' is equal to the start month, the date stays in dtDate's year.
-                If Month(Now()) > iSummerStart Then
+                If DateAndTime.Month(Now()) > iSummerStart Then
                     ' The new date is parsed from the text "01/month/year", so the result
                     ' depends on the current culture's date order.
                     dtDate = CType("01/" & CType(iSummerStart, String) & "/" & CType(dtDate.Year + 1, String), Date)
@@ -65,7 +65,7 @@ Public Class ChemicalGateway
                     dtDate = CType("01/" & CType(iSummerStart, String) & "/" & CType(dtDate.Year, String), Date)
                 End If
             Case ChemicalRateCoverage.StartOfWinter
-                If Month(Now()) > iWinterStart Then
+                If DateAndTime.Month(Now()) > iWinterStart Then
                     dtDate = CType("01/" & CType(iWinterStart, String) & "/" & CType(dtDate.Year + 1, String), Date)
                 Else
                     dtDate = CType("01/" & CType(iWinterStart, String) & "/" & CType(dtDate.Year, String), Date)

@@ -693,7 +693,7 @@ Public Class ClientList
     ''' <remarks></remarks>
     Default Public Overloads ReadOnly Property Item(ByVal iIndex As Integer) As Client
         Get
-            Return CType(MyBase.Item(iIndex), Client)
+            Return CType(MyBase.ItemAsObject(iIndex), Client)
         End Get
     End Property
 

@@ -61,7 +61,7 @@ Public Class ClientGateway
             sValues = "'" & DBTools.QuotesToDB(.RegoId.ToString()) & "', " & _
                                                   "'" & DBTools.QuotesToDB(.Surname) & "', " & _
                                                   "'" & DBTools.QuotesToDB(.FirstNameOrInitial) & "', " & _
-                                                  "#" & DBTools.ConvertDateToUS(Month(Now()).ToString(), Day(Now()).ToString(), Year(Now()).ToString()) & "#, " & _
+                                                  "#" & DBTools.ConvertDateToUS(DateAndTime.Month(Now()).ToString(), DateAndTime.Day(Now()).ToString(), Year(Now()).ToString()) & "#, " & _
                                                   "'" & DBTools.QuotesToDB(.AddressNo) & "', " & _
                                                   "'" & DBTools.QuotesToDB(.Address) & "', " & _
                                                   "'" & DBTools.QuotesToDB(.Suburb) & "', " & _

@@ -174,6 +174,7 @@ Public Enum PoolType
     AboveGroundPool = 1
     IngroundPool = 2
     Spa = 3
+    Commercial = 4
 End Enum
 
 Public Enum PoolWaterSource

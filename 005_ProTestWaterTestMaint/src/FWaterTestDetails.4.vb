@@ -31,13 +31,13 @@ Partial Public Class FWaterTestDetails
         Get
             Select Case Me.cmbTestType.Text
                 Case "AquaChek SILVER Test Strips"
-                    Return WaterTestType.AquaChek2
+                    Return WaterTestType.SilverTest
                 Case "AquaChek YELLOW Test Strips"
-                    Return WaterTestType.AquaChek1
+                    Return WaterTestType.YellowTest
                 Case "AquaChek RED Test Strips"
-                    Return WaterTestType.AquaChek3
+                    Return WaterTestType.RedTest
                 Case "Liquid Test Kit"
-                    Return WaterTestType.LiquidTestKit
+                    Return WaterTestType.BlackTest
             End Select
         End Get
     End Property
@@ -187,7 +187,7 @@ Partial Public Class FWaterTestDetails
         objTestIdeals = New TestIdeals(objPoolDetails, m_iUnitMeasureType)
         TraceLog.Write(("After Initialising Test Ideals"))
 
-        If objPoolDetails.Type = PoolType.SPA Then
+        If objPoolDetails.Type = PoolType.Spa Then
             bSpa = True
         Else
             bSpa = False
@@ -329,16 +329,16 @@ Partial Public Class FWaterTestDetails
 
                 'This triggers an update of the US imperial alkalinity value on the screen
                 Select Case .TestType
-                    Case WaterTestType.LiquidTestKit
+                    Case WaterTestType.BlackTest
                         Me.cmbTestType.SelectedIndex = 4
                         Me.cmbTestType.Text = "Liquid Test Kit"
-                    Case WaterTestType.AquaChek3
+                    Case WaterTestType.RedTest
                         Me.cmbTestType.SelectedIndex = 3
                         Me.cmbTestType.Text = "AquaChek RED Test Strips"
-                    Case WaterTestType.AquaChek2
+                    Case WaterTestType.SilverTest
                         Me.cmbTestType.SelectedIndex = 1
                         Me.cmbTestType.Text = "AquaChek SILVER Test Strips"
-                    Case WaterTestType.AquaChek1
+                    Case WaterTestType.YellowTest
                         Me.cmbTestType.SelectedIndex = 2
                         Me.cmbTestType.Text = "AquaChek YELLOW Test Strips"
                 End Select

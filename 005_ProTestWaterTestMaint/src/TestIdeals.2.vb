@@ -362,7 +362,7 @@ Partial Public Class TestIdeals
     End If
 
     'Set up default ideal for pH acid
-    If (m_objPool.AcidType = ProTestBusinessDataLayer.PoolAcidType.Dry) Then
+    If (m_objPool.AcidType = ProTestBusinessDataLayer.PoolAcidType.DryAcid) Then
       'Calculate dose for acid
       sngpHDoseWeeklyReturning = CSng((m_iVolume / 1000) * 20)
       ' CLng rounds to the nearest whole number, then integer division by 10 and multiplying by 10
@@ -440,7 +440,7 @@ Partial Public Class TestIdeals
     End If
 
     'Set up default ideal for pH acid
-    If (m_objPool.AcidType = ProTestBusinessDataLayer.PoolAcidType.Dry) Then
+    If (m_objPool.AcidType = ProTestBusinessDataLayer.PoolAcidType.DryAcid) Then
       'Calculate dose for acid
       sngpHDoseWeeklyReturning = CSng((m_iVolume / 1000) * 20)
       sngpHDoseWeeklyReturning = CSng(CLng(sngpHDoseWeeklyReturning) \ 10 * 10)
@@ -538,7 +538,7 @@ Partial Public Class TestIdeals
     End If
 
     'Set up default ideal for pH acid
-    If (m_objPool.AcidType = ProTestBusinessDataLayer.PoolAcidType.Dry) Then
+    If (m_objPool.AcidType = ProTestBusinessDataLayer.PoolAcidType.DryAcid) Then
       'Calculate dose for acid
       sngpHDoseWeeklyReturning = CSng((m_iVolume / 1000) * 20)
       sngpHDoseWeeklyReturning = CSng(CLng(sngpHDoseWeeklyReturning) \ 10 * 10)
@@ -599,7 +599,7 @@ Partial Public Class TestIdeals
     End If
 
     'Set up default ideal for pH acid
-    If (m_objPool.AcidType = ProTestBusinessDataLayer.PoolAcidType.Dry) Then
+    If (m_objPool.AcidType = ProTestBusinessDataLayer.PoolAcidType.DryAcid) Then
       'Calculate dose for acid
       sngpHDoseWeeklyReturning = CSng((m_iVolume / 1000) * 20)
       sngpHDoseWeeklyReturning = CSng(CLng(sngpHDoseWeeklyReturning) \ 10 * 10)

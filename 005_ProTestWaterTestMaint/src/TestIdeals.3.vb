@@ -46,7 +46,7 @@ Partial Public Class TestIdeals
         End If
 
 		'pH
-		If m_objPool.AcidType = PoolAcidType.AcidTypeLiquid Then
+		If m_objPool.AcidType = PoolAcidType.LiquidAcid Then
             ' Liquid acid is 20 per 1000 of volume, so a volume of 42,300 gives 846.
             sngpHDoseWeeklyReturning = CSng(m_iVolume / 1000 * 20)
             ' CLng rounds to the nearest whole number, with halves going to even. The integer
@@ -74,7 +74,7 @@ Partial Public Class TestIdeals
             selChemicalUnits = 0
             ' Same steps as the liquid branch, but tagged as powder/granular so the conversion
             ' treats the dose as dry.
-            UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, selChemicalUnits, CType(ChemicalLiquidOrDry.PowderGranular, ProTestBusinessDataLayer.ChemicalLiquidOrDry), m_iUnitMeasureType, True)
+            UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, selChemicalUnits, CType(ChemicalLiquidOrDry.Dry, ProTestBusinessDataLayer.ChemicalLiquidOrDry), m_iUnitMeasureType, True)
 
             spHUnitsWeeklyReturning = ChemicalUnitConversion.TypeToAbbrevString(selChemicalUnits)
         End If
@@ -116,7 +116,7 @@ Partial Public Class TestIdeals
         End If
 
         'pH
-        If m_objPool.AcidType = PoolAcidType.AcidTypeLiquid Then
+        If m_objPool.AcidType = PoolAcidType.LiquidAcid Then
             sngpHDoseWeeklyReturning = CSng(m_iVolume / 1000 * 20)
             sngpHDoseWeeklyReturning = (CLng(sngpHDoseWeeklyReturning) \ 10) * 10
 
@@ -131,7 +131,7 @@ Partial Public Class TestIdeals
             sngpHDoseWeeklyReturning = (CLng(sngpHDoseWeeklyReturning) \ 10) * 10
 
             selChemicalUnits = 0
-            UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, selChemicalUnits, CType(ChemicalLiquidOrDry.PowderGranular, ProTestBusinessDataLayer.ChemicalLiquidOrDry), m_iUnitMeasureType, True)
+            UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, selChemicalUnits, CType(ChemicalLiquidOrDry.Dry, ProTestBusinessDataLayer.ChemicalLiquidOrDry), m_iUnitMeasureType, True)
 
             spHUnitsWeeklyReturning = ChemicalUnitConversion.TypeToAbbrevString(selChemicalUnits)
         End If
@@ -197,7 +197,7 @@ Partial Public Class TestIdeals
         End If
 
         'pH
-        If m_objPool.AcidType = PoolAcidType.AcidTypeLiquid Then
+        If m_objPool.AcidType = PoolAcidType.LiquidAcid Then
             ' For a volume of 10,000 this gives 200, already a multiple of 10.
             sngpHDoseWeeklyReturning = CSng(m_iVolume / 1000 * 20)
             sngpHDoseWeeklyReturning = (CLng(sngpHDoseWeeklyReturning) \ 10) * 10
@@ -211,7 +211,7 @@ Partial Public Class TestIdeals
             sngpHDoseWeeklyReturning = (CLng(sngpHDoseWeeklyReturning) \ 10) * 10
 
             selChemicalUnits = 0
-            UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, selChemicalUnits, CType(ChemicalLiquidOrDry.PowderGranular, ProTestBusinessDataLayer.ChemicalLiquidOrDry), m_iUnitMeasureType, True)
+            UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, selChemicalUnits, CType(ChemicalLiquidOrDry.Dry, ProTestBusinessDataLayer.ChemicalLiquidOrDry), m_iUnitMeasureType, True)
 
             spHUnitsWeeklyReturning = ChemicalUnitConversion.TypeToAbbrevString(selChemicalUnits)
         End If
@@ -249,7 +249,7 @@ Partial Public Class TestIdeals
 
         'pH
 
-        If m_objPool.AcidType = PoolAcidType.AcidTypeLiquid Then
+        If m_objPool.AcidType = PoolAcidType.LiquidAcid Then
             sngpHDoseWeeklyReturning = CSng(m_iVolume / 1000 * 20)
             sngpHDoseWeeklyReturning = (CLng(sngpHDoseWeeklyReturning) \ 10) * 10
 
@@ -262,7 +262,7 @@ Partial Public Class TestIdeals
             sngpHDoseWeeklyReturning = (CLng(sngpHDoseWeeklyReturning) \ 10) * 10
 
             selChemicalUnits = 0
-            UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, selChemicalUnits, CType(ChemicalLiquidOrDry.PowderGranular, ProTestBusinessDataLayer.ChemicalLiquidOrDry), m_iUnitMeasureType, True)
+            UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, selChemicalUnits, CType(ChemicalLiquidOrDry.Dry, ProTestBusinessDataLayer.ChemicalLiquidOrDry), m_iUnitMeasureType, True)
 
             spHUnitsWeeklyReturning = ChemicalUnitConversion.TypeToAbbrevString(selChemicalUnits)
         End If
@@ -437,7 +437,7 @@ Partial Public Class TestIdeals
         End If
 
         'pH
-        If m_objPool.AcidType = PoolAcidType.AcidTypeLiquid Then
+        If m_objPool.AcidType = PoolAcidType.LiquidAcid Then
             sngpHDoseWeeklyReturning = CSng(m_iVolume / 1000 * 20)
             sngpHDoseWeeklyReturning = (CLng(sngpHDoseWeeklyReturning) \ 10) * 10
 
@@ -450,7 +450,7 @@ Partial Public Class TestIdeals
             sngpHDoseWeeklyReturning = (CLng(sngpHDoseWeeklyReturning) \ 10) * 10
 
             selChemicalUnits = 0
-            UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, selChemicalUnits, CType(ChemicalLiquidOrDry.PowderGranular, ProTestBusinessDataLayer.ChemicalLiquidOrDry), m_iUnitMeasureType, True)
+            UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, selChemicalUnits, CType(ChemicalLiquidOrDry.Dry, ProTestBusinessDataLayer.ChemicalLiquidOrDry), m_iUnitMeasureType, True)
 
             spHUnitsWeeklyReturning = ChemicalUnitConversion.TypeToAbbrevString(selChemicalUnits)
         End If
@@ -491,7 +491,7 @@ Partial Public Class TestIdeals
         End If
 
         'pH
-        If m_objPool.AcidType = PoolAcidType.AcidTypeLiquid Then
+        If m_objPool.AcidType = PoolAcidType.LiquidAcid Then
             sngpHDoseWeeklyReturning = CSng(m_iVolume / 1000 * 20)
             sngpHDoseWeeklyReturning = (CLng(sngpHDoseWeeklyReturning) \ 10) * 10
 
@@ -504,7 +504,7 @@ Partial Public Class TestIdeals
             sngpHDoseWeeklyReturning = (CLng(sngpHDoseWeeklyReturning) \ 10) * 10
 
             selChemicalUnits = 0
-            UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, selChemicalUnits, CType(ChemicalLiquidOrDry.PowderGranular, ProTestBusinessDataLayer.ChemicalLiquidOrDry), m_iUnitMeasureType, True)
+            UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, selChemicalUnits, CType(ChemicalLiquidOrDry.Dry, ProTestBusinessDataLayer.ChemicalLiquidOrDry), m_iUnitMeasureType, True)
 
             spHUnitsWeeklyReturning = ChemicalUnitConversion.TypeToAbbrevString(selChemicalUnits)
         End If
@@ -570,7 +570,7 @@ Partial Public Class TestIdeals
         End If
 
         'pH
-        If m_objPool.AcidType = PoolAcidType.AcidTypeLiquid Then
+        If m_objPool.AcidType = PoolAcidType.LiquidAcid Then
             sngpHDoseWeeklyReturning = CSng(m_iVolume / 1000 * 20)
             sngpHDoseWeeklyReturning = (CLng(sngpHDoseWeeklyReturning) \ 10) * 10
 
@@ -583,7 +583,7 @@ Partial Public Class TestIdeals
             sngpHDoseWeeklyReturning = (CLng(sngpHDoseWeeklyReturning) \ 10) * 10
 
             selChemicalUnits = 0
-            UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, selChemicalUnits, CType(ChemicalLiquidOrDry.PowderGranular, ProTestBusinessDataLayer.ChemicalLiquidOrDry), m_iUnitMeasureType, True)
+            UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, selChemicalUnits, CType(ChemicalLiquidOrDry.Dry, ProTestBusinessDataLayer.ChemicalLiquidOrDry), m_iUnitMeasureType, True)
 
             spHUnitsWeeklyReturning = ChemicalUnitConversion.TypeToAbbrevString(selChemicalUnits)
         End If
@@ -622,7 +622,7 @@ Partial Public Class TestIdeals
         End If
 
         'pH
-        If m_objPool.AcidType = PoolAcidType.AcidTypeLiquid Then
+        If m_objPool.AcidType = PoolAcidType.LiquidAcid Then
             sngpHDoseWeeklyReturning = CSng(m_iVolume / 1000 * 20)
             sngpHDoseWeeklyReturning = (CLng(sngpHDoseWeeklyReturning) \ 10) * 10
 
@@ -635,7 +635,7 @@ Partial Public Class TestIdeals
             sngpHDoseWeeklyReturning = (CLng(sngpHDoseWeeklyReturning) \ 10) * 10
 
             selChemicalUnits = 0
-            UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, selChemicalUnits, CType(ChemicalLiquidOrDry.PowderGranular, ProTestBusinessDataLayer.ChemicalLiquidOrDry), m_iUnitMeasureType, True)
+            UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, selChemicalUnits, CType(ChemicalLiquidOrDry.Dry, ProTestBusinessDataLayer.ChemicalLiquidOrDry), m_iUnitMeasureType, True)
 
             spHUnitsWeeklyReturning = ChemicalUnitConversion.TypeToAbbrevString(selChemicalUnits)
         End If

@@ -172,7 +172,7 @@ Partial Public Class TestIdeals
     End If
     ' Any acid type other than Sulphuric takes the Else branch, which uses 1.35 times the amount
     ' and is converted as a dry chemical.
-    If (m_objPool.AcidType = PoolAcidType.Sulphuric) Then
+    If (m_objPool.AcidType = PoolAcidType.LiquidAcid) Then
       ' The dose is 20 per 1000 of m_iVolume. The division is floating point, so for a volume of
       ' 48300 this gives 48.3 × 20 = 966.
       sngpHDoseWeeklyReturning = (m_iVolume / 1000) * 20
@@ -247,7 +247,7 @@ Partial Public Class TestIdeals
       '' Then readjust ideals downwards as the salt will raise them
       sngCalciumIdealReturning = 200
     End If
-    If (m_objPool.AcidType = PoolAcidType.Sulphuric) Then
+    If (m_objPool.AcidType = PoolAcidType.LiquidAcid) Then
       ' The dose is 20 per 1000 of volume, rounded to a whole number and then down to a multiple
       ' of 10. For example, 48300 gives 960.
       sngpHDoseWeeklyReturning = (m_iVolume / 1000) * 20
@@ -339,7 +339,7 @@ Partial Public Class TestIdeals
       '' Then readjust ideals downwards as the salt will raise them
       sngCalciumIdealReturning = 200
     End If
-    If (m_objPool.AcidType = PoolAcidType.Sulphuric) Then
+    If (m_objPool.AcidType = PoolAcidType.LiquidAcid) Then
       ' For example, a volume of 48300 gives 966 here and 960 after the next line.
       sngpHDoseWeeklyReturning = (m_iVolume / 1000) * 20
       sngpHDoseWeeklyReturning = (CLng(sngpHDoseWeeklyReturning) \ 10) * 10
@@ -397,7 +397,7 @@ Partial Public Class TestIdeals
       '' Then readjust ideals downwards as the salt will raise them
       sngCalciumIdealReturning = 200
     End If
-    If (m_objPool.AcidType = PoolAcidType.Sulphuric) Then
+    If (m_objPool.AcidType = PoolAcidType.LiquidAcid) Then
       ' This is 20 per 1000 of volume, rounded as in the chlorine methods. For example, 48300
       ' gives 960.
       sngpHDoseWeeklyReturning = (m_iVolume / 1000) * 20
@@ -620,7 +620,7 @@ Partial Public Class TestIdeals
       '' Then readjust ideals downwards as the salt will raise them
       sngCalciumIdealReturning = 200
     End If
-    If (m_objPool.AcidType = PoolAcidType.Sulphuric) Then
+    If (m_objPool.AcidType = PoolAcidType.LiquidAcid) Then
       ' For example, a volume of 48300 gives 966 here and 960 after the next line.
       sngpHDoseWeeklyReturning = (m_iVolume / 1000) * 20
       sngpHDoseWeeklyReturning = (CLng(sngpHDoseWeeklyReturning) \ 10) * 10
@@ -683,7 +683,7 @@ Partial Public Class TestIdeals
       '' Then readjust ideals downwards as the salt will raise them
       sngCalciumIdealReturning = 200
     End If
-    If (m_objPool.AcidType = PoolAcidType.Sulphuric) Then
+    If (m_objPool.AcidType = PoolAcidType.LiquidAcid) Then
       ' This is 20 per 1000 of volume, rounded to a whole number and then down to a multiple of
       ' 10.
       sngpHDoseWeeklyReturning = (m_iVolume / 1000) * 20
@@ -774,7 +774,7 @@ Partial Public Class TestIdeals
       '' Then readjust ideals downwards as the salt will raise them
       sngCalciumIdealReturning = 200
     End If
-    If (m_objPool.AcidType = PoolAcidType.Sulphuric) Then
+    If (m_objPool.AcidType = PoolAcidType.LiquidAcid) Then
       ' For example, a volume of 48300 gives 966 here and 960 after the next line. A volume of 400
       ' gives 8 here, which becomes 0.
       sngpHDoseWeeklyReturning = (m_iVolume / 1000) * 20

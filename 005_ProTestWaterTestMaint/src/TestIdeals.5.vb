@@ -63,7 +63,7 @@ Partial Public Class TestIdeals
 		' including any added later, falls to the Else branch and is dosed dry in grams at 1.35
 		' times the rate. The base rate is 20 per 1000 of volume, so 50000 gives 1000 before
 		' rounding.
-		If m_objPool.AcidType = ProTestBusinessDataLayer.PoolAcidType.Hydrochloric Then
+		If m_objPool.AcidType = ProTestBusinessDataLayer.PoolAcidType.LiquidAcid Then
 			'UPGRADE_WARNING: Couldn't resolve default property of object sngpHDoseWeeklyReturning. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
 			sngpHDoseWeeklyReturning = m_iVolume / 1000 * 20
 			' CLng rounds to the nearest whole number, with halves going to the even neighbour.
@@ -145,7 +145,7 @@ Partial Public Class TestIdeals
 		If sngSaltIdeal > 0 Then
 			sngCalciumIdealReturning = 200
 		End If
-		If m_objPool.AcidType = ProTestBusinessDataLayer.PoolAcidType.Hydrochloric Then
+		If m_objPool.AcidType = ProTestBusinessDataLayer.PoolAcidType.LiquidAcid Then
 			'UPGRADE_WARNING: Couldn't resolve default property of object sngpHDoseWeeklyReturning. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
 			sngpHDoseWeeklyReturning = m_iVolume / 1000 * 20
 			sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
@@ -210,7 +210,7 @@ Partial Public Class TestIdeals
 		If sngSaltIdeal > 0 Then
 			sngCalciumIdealReturning = 200
 		End If
-		If m_objPool.AcidType = ProTestBusinessDataLayer.PoolAcidType.Hydrochloric Then
+		If m_objPool.AcidType = ProTestBusinessDataLayer.PoolAcidType.LiquidAcid Then
 			'UPGRADE_WARNING: Couldn't resolve default property of object sngpHDoseWeeklyReturning. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
 			sngpHDoseWeeklyReturning = m_iVolume / 1000 * 20
 			sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
@@ -295,7 +295,7 @@ Partial Public Class TestIdeals
 		If sngSaltIdeal > 0 Then
 			sngCalciumIdealReturning = 200
 		End If
-		If m_objPool.AcidType = ProTestBusinessDataLayer.PoolAcidType.Hydrochloric Then
+		If m_objPool.AcidType = ProTestBusinessDataLayer.PoolAcidType.LiquidAcid Then
 			'UPGRADE_WARNING: Couldn't resolve default property of object sngpHDoseWeeklyReturning. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
 			sngpHDoseWeeklyReturning = m_iVolume / 1000 * 20
 			sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
@@ -345,7 +345,7 @@ Partial Public Class TestIdeals
 		If sngSaltIdeal > 0 Then
 			sngCalciumIdealReturning = 200
 		End If
-		If m_objPool.AcidType = ProTestBusinessDataLayer.PoolAcidType.Hydrochloric Then
+		If m_objPool.AcidType = ProTestBusinessDataLayer.PoolAcidType.LiquidAcid Then
 			'UPGRADE_WARNING: Couldn't resolve default property of object sngpHDoseWeeklyReturning. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
 			sngpHDoseWeeklyReturning = m_iVolume / 1000 * 20
 			sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
@@ -418,7 +418,7 @@ Partial Public Class TestIdeals
 			sngCalciumIdealReturning = 200
 		End If
 		
-		If m_objPool.AcidType = ProTestBusinessDataLayer.PoolAcidType.Hydrochloric Then
+		If m_objPool.AcidType = ProTestBusinessDataLayer.PoolAcidType.LiquidAcid Then
 			'UPGRADE_WARNING: Couldn't resolve default property of object sngpHDoseWeeklyReturning. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
 			sngpHDoseWeeklyReturning = m_iVolume / 1000 * 20
 			sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
@@ -465,7 +465,7 @@ Partial Public Class TestIdeals
 			sngCalciumIdealReturning = 200
 		End If
 		
-		If m_objPool.AcidType = ProTestBusinessDataLayer.PoolAcidType.Hydrochloric Then
+		If m_objPool.AcidType = ProTestBusinessDataLayer.PoolAcidType.LiquidAcid Then
 			'UPGRADE_WARNING: Couldn't resolve default property of object sngpHDoseWeeklyReturning. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
 			sngpHDoseWeeklyReturning = m_iVolume / 1000 * 20
 			sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
@@ -530,7 +530,7 @@ Partial Public Class TestIdeals
 		If sngSaltIdeal > 0 Then
 			sngCalciumIdealReturning = 200
 		End If
-		If m_objPool.AcidType = ProTestBusinessDataLayer.PoolAcidType.Hydrochloric Then
+		If m_objPool.AcidType = ProTestBusinessDataLayer.PoolAcidType.LiquidAcid Then
 			'UPGRADE_WARNING: Couldn't resolve default property of object sngpHDoseWeeklyReturning. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
 			sngpHDoseWeeklyReturning = m_iVolume / 1000 * 20
 			sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
@@ -597,7 +597,7 @@ Partial Public Class TestIdeals
 		' Same acid dose rule as every dosing method here: hydrochloric in millilitres at 20 per
 		' 1000 of volume, anything else dry in grams at 1.35 times that, both rounded to a
 		' multiple of 10.
-		If m_objPool.AcidType = ProTestBusinessDataLayer.PoolAcidType.Hydrochloric Then
+		If m_objPool.AcidType = ProTestBusinessDataLayer.PoolAcidType.LiquidAcid Then
 			'UPGRADE_WARNING: Couldn't resolve default property of object sngpHDoseWeeklyReturning. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
 			sngpHDoseWeeklyReturning = m_iVolume / 1000 * 20
 			sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10

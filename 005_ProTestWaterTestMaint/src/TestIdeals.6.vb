@@ -54,7 +54,7 @@ Partial Public Class TestIdeals
 
 
         ' Every acid type other than ptLiquid takes the dry branch.
-        If m_objPool.AcidType = PoolAcidType.ptLiquid Then
+        If m_objPool.AcidType = PoolAcidType.LiquidAcid Then
             ' Liquid acid is dosed at 20 per 1000 litres. With Option Strict Off, the Double
             ' result narrows to Single without a cast.
             sngpHDoseWeeklyReturning = (m_iVolume / 1000) * 20
@@ -117,7 +117,7 @@ Partial Public Class TestIdeals
             sngCalciumIdealReturning = 200
         End If
 
-        If m_objPool.AcidType = PoolAcidType.ptLiquid Then
+        If m_objPool.AcidType = PoolAcidType.LiquidAcid Then
             sngpHDoseWeeklyReturning = (m_iVolume / 1000) * 20
             sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
             Dim iUnit As ChemicalUnit
@@ -201,7 +201,7 @@ Partial Public Class TestIdeals
             sngCalciumIdealReturning = 200
         End If
 
-        If m_objPool.AcidType = PoolAcidType.ptLiquid Then
+        If m_objPool.AcidType = PoolAcidType.LiquidAcid Then
             sngpHDoseWeeklyReturning = (m_iVolume / 1000) * 20
             sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
             Dim iUnit As ChemicalUnit
@@ -425,7 +425,7 @@ Partial Public Class TestIdeals
             sngCalciumIdealReturning = 200
         End If
 
-        If m_objPool.AcidType = PoolAcidType.ptLiquid Then
+        If m_objPool.AcidType = PoolAcidType.LiquidAcid Then
             ' This uses the same dose formula as sandstone; the surface does not change the
             ' pH-down dose.
             sngpHDoseWeeklyReturning = (m_iVolume / 1000) * 20
@@ -481,7 +481,7 @@ Partial Public Class TestIdeals
             sngCalciumIdealReturning = 200
         End If
 
-        If m_objPool.AcidType = PoolAcidType.ptLiquid Then
+        If m_objPool.AcidType = PoolAcidType.LiquidAcid Then
             sngpHDoseWeeklyReturning = (m_iVolume / 1000) * 20
             sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
             Dim iUnit As ChemicalUnit
@@ -561,7 +561,7 @@ Partial Public Class TestIdeals
             sngCalciumIdealReturning = 200
         End If
 
-        If m_objPool.AcidType = PoolAcidType.ptLiquid Then
+        If m_objPool.AcidType = PoolAcidType.LiquidAcid Then
             sngpHDoseWeeklyReturning = (m_iVolume / 1000) * 20
             sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
             Dim iUnit As ChemicalUnit
@@ -609,7 +609,7 @@ Partial Public Class TestIdeals
             sngCalciumIdealReturning = 200
         End If
 
-        If m_objPool.AcidType = PoolAcidType.ptLiquid Then
+        If m_objPool.AcidType = PoolAcidType.LiquidAcid Then
             sngpHDoseWeeklyReturning = (m_iVolume / 1000) * 20
             sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
             Dim iUnit As ChemicalUnit

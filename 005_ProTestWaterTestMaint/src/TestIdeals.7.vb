@@ -96,7 +96,7 @@ Partial Public Class TestIdeals
 
         ' Granular acid doses 20 per 1000 of m_iVolume. For example, 45000 gives 900, and 33333
         ' gives 666.66.
-        If m_objPool.AcidType = PoolAcidType.Granular Then
+        If m_objPool.AcidType = PoolAcidType.DryAcid Then
             sngpHDoseWeeklyReturning = ((m_iVolume / 1000) * 20)
             ' CLng rounds to the nearest whole number, with halves going to even, and then \ 10 *
             ' 10 drops the units digit. So 666.66 becomes 667 and then 660, and the dose is always
@@ -104,7 +104,7 @@ Partial Public Class TestIdeals
             sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
             ' The abbreviation below is built from whatever iUnitsType holds after the conversion
             ' call, so it starts from NotSet each time.
-            iUnitsType = ChemicalUnit.NotSet
+            iUnitsType = 0
 
             UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iUnitsType, ChemicalLiquidOrDry.Dry, m_iUnitMeasureType, True)
             spHUnitsWeeklyReturning = ChemicalUnitConversion.TypeToAbbrevString(iUnitsType)
@@ -114,7 +114,7 @@ Partial Public Class TestIdeals
             ' while 1.35 * 900 rounded would also be 1215 but 33333 gives 899.99, then 900.
             sngpHDoseWeeklyReturning = ((m_iVolume / 1000) * 20) * 1.35
             sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
-            iUnitsType = ChemicalUnit.NotSet
+            iUnitsType = 0
             UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iUnitsType, ChemicalLiquidOrDry.Liquid, m_iUnitMeasureType, True)
             spHUnitsWeeklyReturning = ChemicalUnitConversion.TypeToAbbrevString(iUnitsType)
         End If
@@ -169,16 +169,16 @@ Partial Public Class TestIdeals
 
         ' Dry or liquid units follow AcidType alone; the granular branch converts as Dry and the
         ' other as Liquid.
-        If m_objPool.AcidType = PoolAcidType.Granular Then
+        If m_objPool.AcidType = PoolAcidType.DryAcid Then
             sngpHDoseWeeklyReturning = ((m_iVolume / 1000) * 20)
             sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
-            iUnitsType = ChemicalUnit.NotSet
+            iUnitsType = 0
             UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iUnitsType, ChemicalLiquidOrDry.Dry, m_iUnitMeasureType, True)
             spHUnitsWeeklyReturning = ChemicalUnitConversion.TypeToAbbrevString(iUnitsType)
         Else
             sngpHDoseWeeklyReturning = ((m_iVolume / 1000) * 20) * 1.35
             sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
-            iUnitsType = ChemicalUnit.NotSet
+            iUnitsType = 0
             UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iUnitsType, ChemicalLiquidOrDry.Liquid, m_iUnitMeasureType, True)
             spHUnitsWeeklyReturning = ChemicalUnitConversion.TypeToAbbrevString(iUnitsType)
         End If
@@ -258,16 +258,16 @@ Partial Public Class TestIdeals
 
         Dim iUnitsType As ChemicalUnit
 
-        If m_objPool.AcidType = PoolAcidType.Granular Then
+        If m_objPool.AcidType = PoolAcidType.DryAcid Then
             sngpHDoseWeeklyReturning = ((m_iVolume / 1000) * 20)
             sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
-            iUnitsType = ChemicalUnit.NotSet
+            iUnitsType = 0
             UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iUnitsType, ChemicalLiquidOrDry.Dry, m_iUnitMeasureType, True)
             spHUnitsWeeklyReturning = ChemicalUnitConversion.TypeToAbbrevString(iUnitsType)
         Else
             sngpHDoseWeeklyReturning = ((m_iVolume / 1000) * 20) * 1.35
             sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
-            iUnitsType = ChemicalUnit.NotSet
+            iUnitsType = 0
             UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iUnitsType, ChemicalLiquidOrDry.Liquid, m_iUnitMeasureType, True)
             spHUnitsWeeklyReturning = ChemicalUnitConversion.TypeToAbbrevString(iUnitsType)
         End If
@@ -312,16 +312,16 @@ Partial Public Class TestIdeals
 
         Dim iUnitsType As ChemicalUnit
 
-        If m_objPool.AcidType = PoolAcidType.Granular Then
+        If m_objPool.AcidType = PoolAcidType.DryAcid Then
             sngpHDoseWeeklyReturning = ((m_iVolume / 1000) * 20)
             sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
-            iUnitsType = ChemicalUnit.NotSet
+            iUnitsType = 0
             UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iUnitsType, ChemicalLiquidOrDry.Dry, m_iUnitMeasureType, True)
             spHUnitsWeeklyReturning = ChemicalUnitConversion.TypeToAbbrevString(iUnitsType)
         Else
             sngpHDoseWeeklyReturning = ((m_iVolume / 1000) * 20) * 1.35
             sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
-            iUnitsType = ChemicalUnit.NotSet
+            iUnitsType = 0
             UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iUnitsType, ChemicalLiquidOrDry.Liquid, m_iUnitMeasureType, True)
             spHUnitsWeeklyReturning = ChemicalUnitConversion.TypeToAbbrevString(iUnitsType)
         End If
@@ -551,16 +551,16 @@ Partial Public Class TestIdeals
 
         ' The same dose rule applies as for vinyl: 20 per 1000 of m_iVolume, times 1.35 for
         ' liquid, rounded and then truncated to a multiple of 10.
-        If m_objPool.AcidType = PoolAcidType.Granular Then
+        If m_objPool.AcidType = PoolAcidType.DryAcid Then
             sngpHDoseWeeklyReturning = ((m_iVolume / 1000) * 20)
             sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
-            iUnitsType = ChemicalUnit.NotSet
+            iUnitsType = 0
             UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iUnitsType, ChemicalLiquidOrDry.Dry, m_iUnitMeasureType, True)
             spHUnitsWeeklyReturning = ChemicalUnitConversion.TypeToAbbrevString(iUnitsType)
         Else
             sngpHDoseWeeklyReturning = ((m_iVolume / 1000) * 20) * 1.35
             sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
-            iUnitsType = ChemicalUnit.NotSet
+            iUnitsType = 0
             UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iUnitsType, ChemicalLiquidOrDry.Liquid, m_iUnitMeasureType, True)
             spHUnitsWeeklyReturning = ChemicalUnitConversion.TypeToAbbrevString(iUnitsType)
         End If
@@ -612,16 +612,16 @@ Partial Public Class TestIdeals
 
         Dim iUnitsType As ChemicalUnit
 
-        If m_objPool.AcidType = PoolAcidType.Granular Then
+        If m_objPool.AcidType = PoolAcidType.DryAcid Then
             sngpHDoseWeeklyReturning = ((m_iVolume / 1000) * 20)
             sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
-            iUnitsType = ChemicalUnit.NotSet
+            iUnitsType = 0
             UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iUnitsType, ChemicalLiquidOrDry.Dry, m_iUnitMeasureType, True)
             spHUnitsWeeklyReturning = ChemicalUnitConversion.TypeToAbbrevString(iUnitsType)
         Else
             sngpHDoseWeeklyReturning = ((m_iVolume / 1000) * 20) * 1.35
             sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
-            iUnitsType = ChemicalUnit.NotSet
+            iUnitsType = 0
             UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iUnitsType, ChemicalLiquidOrDry.Liquid, m_iUnitMeasureType, True)
             spHUnitsWeeklyReturning = ChemicalUnitConversion.TypeToAbbrevString(iUnitsType)
         End If
@@ -701,16 +701,16 @@ Partial Public Class TestIdeals
 
         Dim iUnitsType As ChemicalUnit
 
-        If m_objPool.AcidType = PoolAcidType.Granular Then
+        If m_objPool.AcidType = PoolAcidType.DryAcid Then
             sngpHDoseWeeklyReturning = ((m_iVolume / 1000) * 20)
             sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
-            iUnitsType = ChemicalUnit.NotSet
+            iUnitsType = 0
             UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iUnitsType, ChemicalLiquidOrDry.Dry, m_iUnitMeasureType, True)
             spHUnitsWeeklyReturning = ChemicalUnitConversion.TypeToAbbrevString(iUnitsType)
         Else
             sngpHDoseWeeklyReturning = ((m_iVolume / 1000) * 20) * 1.35
             sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
-            iUnitsType = ChemicalUnit.NotSet
+            iUnitsType = 0
             UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iUnitsType, ChemicalLiquidOrDry.Liquid, m_iUnitMeasureType, True)
             spHUnitsWeeklyReturning = ChemicalUnitConversion.TypeToAbbrevString(iUnitsType)
         End If
@@ -755,16 +755,16 @@ Partial Public Class TestIdeals
 
         Dim iUnitsType As ChemicalUnit
 
-        If m_objPool.AcidType = PoolAcidType.Granular Then
+        If m_objPool.AcidType = PoolAcidType.DryAcid Then
             sngpHDoseWeeklyReturning = ((m_iVolume / 1000) * 20)
             sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
-            iUnitsType = ChemicalUnit.NotSet
+            iUnitsType = 0
             UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iUnitsType, ChemicalLiquidOrDry.Dry, m_iUnitMeasureType, True)
             spHUnitsWeeklyReturning = ChemicalUnitConversion.TypeToAbbrevString(iUnitsType)
         Else
             sngpHDoseWeeklyReturning = ((m_iVolume / 1000) * 20) * 1.35
             sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
-            iUnitsType = ChemicalUnit.NotSet
+            iUnitsType = 0
             UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iUnitsType, ChemicalLiquidOrDry.Liquid, m_iUnitMeasureType, True)
             spHUnitsWeeklyReturning = ChemicalUnitConversion.TypeToAbbrevString(iUnitsType)
         End If

@@ -64,7 +64,7 @@ Partial Public Class TestIdeals
             Case UnitMeasureType.Imperial
                 ' For example, 1000 Imperial gallons becomes 4550 litres.
                 Return CSng(sngVolume * IMPERIAL_TO_METRIC)
-            Case UnitMeasureType.US
+            Case UnitMeasureType.USImperial
                 ' For example, 1000 US gallons becomes 4000 litres.
                 Return CSng(sngVolume * US_TO_METRIC)
         End Select
@@ -101,11 +101,11 @@ Partial Public Class TestIdeals
                         ' Bromine setters get the spa flag but not the country group or the units
                         ' string, so spHUnitsWeeklyReturning keeps the caller's value for bromine.
                         SetConcreteBromineIdeals(sngSaltIdeal, sngpHIdealReturning, sngSanitiserIdealReturning, sngAlkalinityIdealReturning, sngCalciumIdealReturning, sngStabiliserIdealReturning, sngpHDoseWeeklyReturning, bSpa)
-                    Case PoolSanitiserType.DRY_CHLORINE
+                    Case PoolSanitiserType.DryChlorine
                         SetConcreteDryChlorineIdeals(iCountryGroup, sngSaltIdeal, sngpHIdealReturning, sngSanitiserIdealReturning, sngAlkalinityIdealReturning, sngCalciumIdealReturning, sngStabiliserIdealReturning, sngpHDoseWeeklyReturning, spHUnitsWeeklyReturning, bSpa)
-                    Case PoolSanitiserType.STABILSED_DRY_CHLORINE
+                    Case PoolSanitiserType.StabilisedDryChlorine
                         SetConcreteStabilisedDryChlorineIdeals(iCountryGroup, sngSaltIdeal, sngpHIdealReturning, sngSanitiserIdealReturning, sngAlkalinityIdealReturning, sngCalciumIdealReturning, sngStabiliserIdealReturning, sngpHDoseWeeklyReturning, spHUnitsWeeklyReturning, bSpa)
-                    Case PoolSanitiserType.LIQUID_CHLORINE
+                    Case PoolSanitiserType.LiquidChlorine
                         SetConcreteLiquidChlorineIdeals(iCountryGroup, sngSaltIdeal, sngpHIdealReturning, sngSanitiserIdealReturning, sngAlkalinityIdealReturning, sngCalciumIdealReturning, sngStabiliserIdealReturning, sngpHDoseWeeklyReturning, spHUnitsWeeklyReturning, bSpa)
                     Case PoolSanitiserType.LITHIUM
                         ' Lithium and peroxide setters get neither the country group, the units
@@ -114,96 +114,96 @@ Partial Public Class TestIdeals
                         SetConcreteLithiumIdeals(sngSaltIdeal, sngpHIdealReturning, sngSanitiserIdealReturning, sngAlkalinityIdealReturning, sngCalciumIdealReturning, sngStabiliserIdealReturning, sngpHDoseWeeklyReturning)
                     Case PoolSanitiserType.PEROXIDE
                         SetConcretePeroxideIdeals(sngSaltIdeal, sngpHIdealReturning, sngSanitiserIdealReturning, sngAlkalinityIdealReturning, sngCalciumIdealReturning, sngStabiliserIdealReturning, sngpHDoseWeeklyReturning)
-                    Case PoolSanitiserType.NON_CHLORINE_OXIDISER
+                    Case PoolSanitiserType.NonChlorineOxidiser
                         ' Non-chlorine oxidiser setters get the units string and spa flag but not
                         ' the country group.
                         SetConcreteNonChlorineOxidiserIdeals(sngSaltIdeal, sngpHIdealReturning, sngSanitiserIdealReturning, sngAlkalinityIdealReturning, sngCalciumIdealReturning, sngStabiliserIdealReturning, sngpHDoseWeeklyReturning, spHUnitsWeeklyReturning, bSpa)
                 End Select
             ' Plastic and spa surfaces use the fibreglass ideals. The bSpa argument is separate
             ' from the SPA surface and is still passed through on its own.
-            Case PoolSurface.FIBREGLASS, PoolSurface.PLASTIC, PoolSurface.SPA
+            Case PoolSurface.FIBREGLASS, PoolSurface.Acrylic, PoolSurface.FibreSheen
                 Select Case m_objPool.SanitiserType
                     Case PoolSanitiserType.BROMINE
                         SetFibreGlassBromineIdeals(sngSaltIdeal, sngpHIdealReturning, sngSanitiserIdealReturning, sngAlkalinityIdealReturning, sngCalciumIdealReturning, sngStabiliserIdealReturning, sngpHDoseWeeklyReturning, bSpa)
-                    Case PoolSanitiserType.DRY_CHLORINE
+                    Case PoolSanitiserType.DryChlorine
                         SetFibreGlassDryChlorineIdeals(iCountryGroup, sngSaltIdeal, sngpHIdealReturning, sngSanitiserIdealReturning, sngAlkalinityIdealReturning, sngCalciumIdealReturning, sngStabiliserIdealReturning, sngpHDoseWeeklyReturning, spHUnitsWeeklyReturning, bSpa)
-                    Case PoolSanitiserType.STABILSED_DRY_CHLORINE
+                    Case PoolSanitiserType.StabilisedDryChlorine
                         SetFibreGlassStabilisedDryChlorineIdeals(iCountryGroup, sngSaltIdeal, sngpHIdealReturning, sngSanitiserIdealReturning, sngAlkalinityIdealReturning, sngCalciumIdealReturning, sngStabiliserIdealReturning, sngpHDoseWeeklyReturning, spHUnitsWeeklyReturning, bSpa)
-                    Case PoolSanitiserType.LIQUID_CHLORINE
+                    Case PoolSanitiserType.LiquidChlorine
                         SetFibreGlassLiquidChlorineIdeals(iCountryGroup, sngSaltIdeal, sngpHIdealReturning, sngSanitiserIdealReturning, sngAlkalinityIdealReturning, sngCalciumIdealReturning, sngStabiliserIdealReturning, sngpHDoseWeeklyReturning, spHUnitsWeeklyReturning, bSpa)
                     Case PoolSanitiserType.LITHIUM
                         SetFibreGlassLithiumIdeals(sngSaltIdeal, sngpHIdealReturning, sngSanitiserIdealReturning, sngAlkalinityIdealReturning, sngCalciumIdealReturning, sngStabiliserIdealReturning, sngpHDoseWeeklyReturning)
                     Case PoolSanitiserType.PEROXIDE
                         SetFibreGlassPeroxideIdeals(sngSaltIdeal, sngpHIdealReturning, sngSanitiserIdealReturning, sngAlkalinityIdealReturning, sngCalciumIdealReturning, sngStabiliserIdealReturning, sngpHDoseWeeklyReturning)
-                    Case PoolSanitiserType.NON_CHLORINE_OXIDISER
+                    Case PoolSanitiserType.NonChlorineOxidiser
                         SetFibreGlassNonChlorineOxidiserIdeals(sngSaltIdeal, sngpHIdealReturning, sngSanitiserIdealReturning, sngAlkalinityIdealReturning, sngCalciumIdealReturning, sngStabiliserIdealReturning, sngpHDoseWeeklyReturning, spHUnitsWeeklyReturning, bSpa)
                 End Select
             Case PoolSurface.MARBLED
                 Select Case m_objPool.SanitiserType
                     Case PoolSanitiserType.BROMINE
                         SetMarbledBromineIdeals(sngSaltIdeal, sngpHIdealReturning, sngSanitiserIdealReturning, sngAlkalinityIdealReturning, sngCalciumIdealReturning, sngStabiliserIdealReturning, sngpHDoseWeeklyReturning, bSpa)
-                    Case PoolSanitiserType.DRY_CHLORINE
+                    Case PoolSanitiserType.DryChlorine
                         SetMarbledDryChlorineIdeals(iCountryGroup, sngSaltIdeal, sngpHIdealReturning, sngSanitiserIdealReturning, sngAlkalinityIdealReturning, sngCalciumIdealReturning, sngStabiliserIdealReturning, sngpHDoseWeeklyReturning, spHUnitsWeeklyReturning, bSpa)
-                    Case PoolSanitiserType.STABILSED_DRY_CHLORINE
+                    Case PoolSanitiserType.StabilisedDryChlorine
                         SetMarbledStabilisedDryChlorineIdeals(iCountryGroup, sngSaltIdeal, sngpHIdealReturning, sngSanitiserIdealReturning, sngAlkalinityIdealReturning, sngCalciumIdealReturning, sngStabiliserIdealReturning, sngpHDoseWeeklyReturning, spHUnitsWeeklyReturning, bSpa)
-                    Case PoolSanitiserType.LIQUID_CHLORINE
+                    Case PoolSanitiserType.LiquidChlorine
                         SetMarbledLiquidChlorineIdeals(iCountryGroup, sngSaltIdeal, sngpHIdealReturning, sngSanitiserIdealReturning, sngAlkalinityIdealReturning, sngCalciumIdealReturning, sngStabiliserIdealReturning, sngpHDoseWeeklyReturning, spHUnitsWeeklyReturning, bSpa)
                     Case PoolSanitiserType.LITHIUM
                         SetMarbledLithiumIdeals(sngSaltIdeal, sngpHIdealReturning, sngSanitiserIdealReturning, sngAlkalinityIdealReturning, sngCalciumIdealReturning, sngStabiliserIdealReturning, sngpHDoseWeeklyReturning)
                     Case PoolSanitiserType.PEROXIDE
                         SetMarbledPeroxideIdeals(sngSaltIdeal, sngpHIdealReturning, sngSanitiserIdealReturning, sngAlkalinityIdealReturning, sngCalciumIdealReturning, sngStabiliserIdealReturning, sngpHDoseWeeklyReturning)
-                    Case PoolSanitiserType.NON_CHLORINE_OXIDISER
+                    Case PoolSanitiserType.NonChlorineOxidiser
                         SetMarbledNonChlorineOxidiserIdeals(sngSaltIdeal, sngpHIdealReturning, sngSanitiserIdealReturning, sngAlkalinityIdealReturning, sngCalciumIdealReturning, sngStabiliserIdealReturning, sngpHDoseWeeklyReturning, spHUnitsWeeklyReturning, bSpa)
                 End Select
             Case PoolSurface.PAINTED
                 Select Case m_objPool.SanitiserType
                     Case PoolSanitiserType.BROMINE
                         SetPaintedBromineIdeals(sngSaltIdeal, sngpHIdealReturning, sngSanitiserIdealReturning, sngAlkalinityIdealReturning, sngCalciumIdealReturning, sngStabiliserIdealReturning, sngpHDoseWeeklyReturning, bSpa)
-                    Case PoolSanitiserType.DRY_CHLORINE
+                    Case PoolSanitiserType.DryChlorine
                         SetPaintedDryChlorineIdeals(iCountryGroup, sngSaltIdeal, sngpHIdealReturning, sngSanitiserIdealReturning, sngAlkalinityIdealReturning, sngCalciumIdealReturning, sngStabiliserIdealReturning, sngpHDoseWeeklyReturning, spHUnitsWeeklyReturning, bSpa)
-                    Case PoolSanitiserType.STABILSED_DRY_CHLORINE
+                    Case PoolSanitiserType.StabilisedDryChlorine
                         SetPaintedStabilisedDryChlorineIdeals(iCountryGroup, sngSaltIdeal, sngpHIdealReturning, sngSanitiserIdealReturning, sngAlkalinityIdealReturning, sngCalciumIdealReturning, sngStabiliserIdealReturning, sngpHDoseWeeklyReturning, spHUnitsWeeklyReturning, bSpa)
-                    Case PoolSanitiserType.LIQUID_CHLORINE
+                    Case PoolSanitiserType.LiquidChlorine
                         SetPaintedLiquidChlorineIdeals(iCountryGroup, sngSaltIdeal, sngpHIdealReturning, sngSanitiserIdealReturning, sngAlkalinityIdealReturning, sngCalciumIdealReturning, sngStabiliserIdealReturning, sngpHDoseWeeklyReturning, spHUnitsWeeklyReturning, bSpa)
                     Case PoolSanitiserType.LITHIUM
                         SetPaintedLithiumIdeals(sngSaltIdeal, sngpHIdealReturning, sngSanitiserIdealReturning, sngAlkalinityIdealReturning, sngCalciumIdealReturning, sngStabiliserIdealReturning, sngpHDoseWeeklyReturning)
                     Case PoolSanitiserType.PEROXIDE
                         SetPaintedPeroxideIdeals(sngSaltIdeal, sngpHIdealReturning, sngSanitiserIdealReturning, sngAlkalinityIdealReturning, sngCalciumIdealReturning, sngStabiliserIdealReturning, sngpHDoseWeeklyReturning)
-                    Case PoolSanitiserType.NON_CHLORINE_OXIDISER
+                    Case PoolSanitiserType.NonChlorineOxidiser
                         SetPaintedNonChlorineOxidiserIdeals(sngSaltIdeal, sngpHIdealReturning, sngSanitiserIdealReturning, sngAlkalinityIdealReturning, sngCalciumIdealReturning, sngStabiliserIdealReturning, sngpHDoseWeeklyReturning, spHUnitsWeeklyReturning, bSpa)
                 End Select
             Case PoolSurface.PEBBLED
                 Select Case m_objPool.SanitiserType
                     Case PoolSanitiserType.BROMINE
                         SetPebbledBromineIdeals(sngSaltIdeal, sngpHIdealReturning, sngSanitiserIdealReturning, sngAlkalinityIdealReturning, sngCalciumIdealReturning, sngStabiliserIdealReturning, sngpHDoseWeeklyReturning, bSpa)
-                    Case PoolSanitiserType.DRY_CHLORINE
+                    Case PoolSanitiserType.DryChlorine
                         SetPebbledDryChlorineIdeals(iCountryGroup, sngSaltIdeal, sngpHIdealReturning, sngSanitiserIdealReturning, sngAlkalinityIdealReturning, sngCalciumIdealReturning, sngStabiliserIdealReturning, sngpHDoseWeeklyReturning, spHUnitsWeeklyReturning, bSpa)
-                    Case PoolSanitiserType.STABILSED_DRY_CHLORINE
+                    Case PoolSanitiserType.StabilisedDryChlorine
                         SetPebbledStabilisedDryChlorineIdeals(iCountryGroup, sngSaltIdeal, sngpHIdealReturning, sngSanitiserIdealReturning, sngAlkalinityIdealReturning, sngCalciumIdealReturning, sngStabiliserIdealReturning, sngpHDoseWeeklyReturning, spHUnitsWeeklyReturning, bSpa)
-                    Case PoolSanitiserType.LIQUID_CHLORINE
+                    Case PoolSanitiserType.LiquidChlorine
                         SetPebbledLiquidChlorineIdeals(iCountryGroup, sngSaltIdeal, sngpHIdealReturning, sngSanitiserIdealReturning, sngAlkalinityIdealReturning, sngCalciumIdealReturning, sngStabiliserIdealReturning, sngpHDoseWeeklyReturning, spHUnitsWeeklyReturning, bSpa)
                     Case PoolSanitiserType.LITHIUM
                         SetPebbledLithiumIdeals(sngSaltIdeal, sngpHIdealReturning, sngSanitiserIdealReturning, sngAlkalinityIdealReturning, sngCalciumIdealReturning, sngStabiliserIdealReturning, sngpHDoseWeeklyReturning)
                     Case PoolSanitiserType.PEROXIDE
                         SetPebbledPeroxideIdeals(sngSaltIdeal, sngpHIdealReturning, sngSanitiserIdealReturning, sngAlkalinityIdealReturning, sngCalciumIdealReturning, sngStabiliserIdealReturning, sngpHDoseWeeklyReturning)
-                    Case PoolSanitiserType.NON_CHLORINE_OXIDISER
+                    Case PoolSanitiserType.NonChlorineOxidiser
                         SetPebbledNonChlorineOxidiserIdeals(sngSaltIdeal, sngpHIdealReturning, sngSanitiserIdealReturning, sngAlkalinityIdealReturning, sngCalciumIdealReturning, sngStabiliserIdealReturning, sngpHDoseWeeklyReturning, spHUnitsWeeklyReturning, bSpa)
                 End Select
             Case PoolSurface.QUARTZON
                 Select Case m_objPool.SanitiserType
                     Case PoolSanitiserType.BROMINE
                         SetQuartzonBromineIdeals(sngSaltIdeal, sngpHIdealReturning, sngSanitiserIdealReturning, sngAlkalinityIdealReturning, sngCalciumIdealReturning, sngStabiliserIdealReturning, sngpHDoseWeeklyReturning, bSpa)
-                    Case PoolSanitiserType.DRY_CHLORINE
+                    Case PoolSanitiserType.DryChlorine
                         SetQuartzonDryChlorineIdeals(iCountryGroup, sngSaltIdeal, sngpHIdealReturning, sngSanitiserIdealReturning, sngAlkalinityIdealReturning, sngCalciumIdealReturning, sngStabiliserIdealReturning, sngpHDoseWeeklyReturning, spHUnitsWeeklyReturning, bSpa)
-                    Case PoolSanitiserType.STABILSED_DRY_CHLORINE
+                    Case PoolSanitiserType.StabilisedDryChlorine
                         SetQuartzonStabilisedDryChlorineIdeals(iCountryGroup, sngSaltIdeal, sngpHIdealReturning, sngSanitiserIdealReturning, sngAlkalinityIdealReturning, sngCalciumIdealReturning, sngStabiliserIdealReturning, sngpHDoseWeeklyReturning, spHUnitsWeeklyReturning, bSpa)
-                    Case PoolSanitiserType.LIQUID_CHLORINE
+                    Case PoolSanitiserType.LiquidChlorine
                         SetQuartzonLiquidChlorineIdeals(iCountryGroup, sngSaltIdeal, sngpHIdealReturning, sngSanitiserIdealReturning, sngAlkalinityIdealReturning, sngCalciumIdealReturning, sngStabiliserIdealReturning, sngpHDoseWeeklyReturning, spHUnitsWeeklyReturning, bSpa)
                     Case PoolSanitiserType.LITHIUM
                         SetQuartzonLithiumIdeals(sngSaltIdeal, sngpHIdealReturning, sngSanitiserIdealReturning, sngAlkalinityIdealReturning, sngCalciumIdealReturning, sngStabiliserIdealReturning, sngpHDoseWeeklyReturning)
                     Case PoolSanitiserType.PEROXIDE
                         SetQuartzonPeroxideIdeals(sngSaltIdeal, sngpHIdealReturning, sngSanitiserIdealReturning, sngAlkalinityIdealReturning, sngCalciumIdealReturning, sngStabiliserIdealReturning, sngpHDoseWeeklyReturning)
-                    Case PoolSanitiserType.NON_CHLORINE_OXIDISER
+                    Case PoolSanitiserType.NonChlorineOxidiser
                         SetQuartzonNonChlorineOxidiserIdeals(sngSaltIdeal, sngpHIdealReturning, sngSanitiserIdealReturning, sngAlkalinityIdealReturning, sngCalciumIdealReturning, sngStabiliserIdealReturning, sngpHDoseWeeklyReturning, spHUnitsWeeklyReturning, bSpa)
                 End Select
 
@@ -211,34 +211,34 @@ Partial Public Class TestIdeals
                 Select Case m_objPool.SanitiserType
                     Case PoolSanitiserType.BROMINE
                         SetTiledBromineIdeals(sngSaltIdeal, sngpHIdealReturning, sngSanitiserIdealReturning, sngAlkalinityIdealReturning, sngCalciumIdealReturning, sngStabiliserIdealReturning, sngpHDoseWeeklyReturning, bSpa)
-                    Case PoolSanitiserType.DRY_CHLORINE
+                    Case PoolSanitiserType.DryChlorine
                         SetTiledDryChlorineIdeals(iCountryGroup, sngSaltIdeal, sngpHIdealReturning, sngSanitiserIdealReturning, sngAlkalinityIdealReturning, sngCalciumIdealReturning, sngStabiliserIdealReturning, sngpHDoseWeeklyReturning, spHUnitsWeeklyReturning, bSpa)
-                    Case PoolSanitiserType.STABILSED_DRY_CHLORINE
+                    Case PoolSanitiserType.StabilisedDryChlorine
                         SetTiledStabilisedDryChlorineIdeals(iCountryGroup, sngSaltIdeal, sngpHIdealReturning, sngSanitiserIdealReturning, sngAlkalinityIdealReturning, sngCalciumIdealReturning, sngStabiliserIdealReturning, sngpHDoseWeeklyReturning, spHUnitsWeeklyReturning, bSpa)
-                    Case PoolSanitiserType.LIQUID_CHLORINE
+                    Case PoolSanitiserType.LiquidChlorine
                         SetTiledLiquidChlorineIdeals(iCountryGroup, sngSaltIdeal, sngpHIdealReturning, sngSanitiserIdealReturning, sngAlkalinityIdealReturning, sngCalciumIdealReturning, sngStabiliserIdealReturning, sngpHDoseWeeklyReturning, spHUnitsWeeklyReturning, bSpa)
                     Case PoolSanitiserType.LITHIUM
                         SetTiledLithiumIdeals(sngSaltIdeal, sngpHIdealReturning, sngSanitiserIdealReturning, sngAlkalinityIdealReturning, sngCalciumIdealReturning, sngStabiliserIdealReturning, sngpHDoseWeeklyReturning)
                     Case PoolSanitiserType.PEROXIDE
                         SetTiledPeroxideIdeals(sngSaltIdeal, sngpHIdealReturning, sngSanitiserIdealReturning, sngAlkalinityIdealReturning, sngCalciumIdealReturning, sngStabiliserIdealReturning, sngpHDoseWeeklyReturning)
-                    Case PoolSanitiserType.NON_CHLORINE_OXIDISER
+                    Case PoolSanitiserType.NonChlorineOxidiser
                         SetTiledNonChlorineOxidiserIdeals(sngSaltIdeal, sngpHIdealReturning, sngSanitiserIdealReturning, sngAlkalinityIdealReturning, sngCalciumIdealReturning, sngStabiliserIdealReturning, sngpHDoseWeeklyReturning, spHUnitsWeeklyReturning, bSpa)
                 End Select
             Case PoolSurface.VINYL
                 Select Case m_objPool.SanitiserType
                     Case PoolSanitiserType.BROMINE
                         SetVinylBromineIdeals(sngSaltIdeal, sngpHIdealReturning, sngSanitiserIdealReturning, sngAlkalinityIdealReturning, sngCalciumIdealReturning, sngStabiliserIdealReturning, sngpHDoseWeeklyReturning, bSpa)
-                    Case PoolSanitiserType.DRY_CHLORINE
+                    Case PoolSanitiserType.DryChlorine
                         SetVinylDryChlorineIdeals(iCountryGroup, sngSaltIdeal, sngpHIdealReturning, sngSanitiserIdealReturning, sngAlkalinityIdealReturning, sngCalciumIdealReturning, sngStabiliserIdealReturning, sngpHDoseWeeklyReturning, spHUnitsWeeklyReturning, bSpa)
-                    Case PoolSanitiserType.STABILSED_DRY_CHLORINE
+                    Case PoolSanitiserType.StabilisedDryChlorine
                         SetVinylStabilisedDryChlorineIdeals(iCountryGroup, sngSaltIdeal, sngpHIdealReturning, sngSanitiserIdealReturning, sngAlkalinityIdealReturning, sngCalciumIdealReturning, sngStabiliserIdealReturning, sngpHDoseWeeklyReturning, spHUnitsWeeklyReturning, bSpa)
-                    Case PoolSanitiserType.LIQUID_CHLORINE
+                    Case PoolSanitiserType.LiquidChlorine
                         SetVinylLiquidChlorineIdeals(iCountryGroup, sngSaltIdeal, sngpHIdealReturning, sngSanitiserIdealReturning, sngAlkalinityIdealReturning, sngCalciumIdealReturning, sngStabiliserIdealReturning, sngpHDoseWeeklyReturning, spHUnitsWeeklyReturning, bSpa)
                     Case PoolSanitiserType.LITHIUM
                         SetVinylLithiumIdeals(sngSaltIdeal, sngpHIdealReturning, sngSanitiserIdealReturning, sngAlkalinityIdealReturning, sngCalciumIdealReturning, sngStabiliserIdealReturning, sngpHDoseWeeklyReturning)
                     Case PoolSanitiserType.PEROXIDE
                         SetVinylPeroxideIdeals(sngSaltIdeal, sngpHIdealReturning, sngSanitiserIdealReturning, sngAlkalinityIdealReturning, sngCalciumIdealReturning, sngStabiliserIdealReturning, sngpHDoseWeeklyReturning)
-                    Case PoolSanitiserType.NON_CHLORINE_OXIDISER
+                    Case PoolSanitiserType.NonChlorineOxidiser
                         SetVinylNonChlorineOxidiserIdeals(sngSaltIdeal, sngpHIdealReturning, sngSanitiserIdealReturning, sngAlkalinityIdealReturning, sngCalciumIdealReturning, sngStabiliserIdealReturning, sngpHDoseWeeklyReturning, spHUnitsWeeklyReturning, bSpa)
                 End Select
 
@@ -246,17 +246,17 @@ Partial Public Class TestIdeals
                 Select Case m_objPool.SanitiserType
                     Case PoolSanitiserType.BROMINE
                         SetWoodBromineIdeals(sngSaltIdeal, sngpHIdealReturning, sngSanitiserIdealReturning, sngAlkalinityIdealReturning, sngCalciumIdealReturning, sngStabiliserIdealReturning, sngpHDoseWeeklyReturning, bSpa)
-                    Case PoolSanitiserType.DRY_CHLORINE
+                    Case PoolSanitiserType.DryChlorine
                         SetWoodDryChlorineIdeals(iCountryGroup, sngSaltIdeal, sngpHIdealReturning, sngSanitiserIdealReturning, sngAlkalinityIdealReturning, sngCalciumIdealReturning, sngStabiliserIdealReturning, sngpHDoseWeeklyReturning, spHUnitsWeeklyReturning, bSpa)
-                    Case PoolSanitiserType.STABILSED_DRY_CHLORINE
+                    Case PoolSanitiserType.StabilisedDryChlorine
                         SetWoodStabilisedDryChlorineIdeals(iCountryGroup, sngSaltIdeal, sngpHIdealReturning, sngSanitiserIdealReturning, sngAlkalinityIdealReturning, sngCalciumIdealReturning, sngStabiliserIdealReturning, sngpHDoseWeeklyReturning, spHUnitsWeeklyReturning, bSpa)
-                    Case PoolSanitiserType.LIQUID_CHLORINE
+                    Case PoolSanitiserType.LiquidChlorine
                         SetWoodLiquidChlorineIdeals(iCountryGroup, sngSaltIdeal, sngpHIdealReturning, sngSanitiserIdealReturning, sngAlkalinityIdealReturning, sngCalciumIdealReturning, sngStabiliserIdealReturning, sngpHDoseWeeklyReturning, spHUnitsWeeklyReturning, bSpa)
                     Case PoolSanitiserType.LITHIUM
                         SetWoodLithiumIdeals(sngSaltIdeal, sngpHIdealReturning, sngSanitiserIdealReturning, sngAlkalinityIdealReturning, sngCalciumIdealReturning, sngStabiliserIdealReturning, sngpHDoseWeeklyReturning)
                     Case PoolSanitiserType.PEROXIDE
                         SetWoodPeroxideIdeals(sngSaltIdeal, sngpHIdealReturning, sngSanitiserIdealReturning, sngAlkalinityIdealReturning, sngCalciumIdealReturning, sngStabiliserIdealReturning, sngpHDoseWeeklyReturning)
-                    Case PoolSanitiserType.NON_CHLORINE_OXIDISER
+                    Case PoolSanitiserType.NonChlorineOxidiser
                         SetWoodNonChlorineOxidiserIdeals(sngSaltIdeal, sngpHIdealReturning, sngSanitiserIdealReturning, sngAlkalinityIdealReturning, sngCalciumIdealReturning, sngStabiliserIdealReturning, sngpHDoseWeeklyReturning, spHUnitsWeeklyReturning, bSpa)
                 End Select
         End Select

@@ -264,7 +264,7 @@ Public Class TreatmentCalc
 
         Dim bSportsPool As Boolean
 
-        If m_objPool.Type = PoolType.Sportspool Then
+        If m_objPool.Type = PoolType.Spa Then
             bSportsPool = True
         Else
             bSportsPool = False
@@ -412,7 +412,7 @@ Public Class TreatmentCalc
     ''' </summary>
     Private Sub CalculateFilterTimes()
 
-        If m_objPool.Type = PoolType.Sportspool Then
+        If m_objPool.Type = PoolType.Spa Then
             m_iFilterTime = 2
         Else
             If m_iVolume > 5000 Then
@@ -475,7 +475,7 @@ Public Class TreatmentCalc
             objChemical = objChemicals(iCount)
             Select Case objChemical.Type
 
-                Case ChemicalType.Algaecide
+                Case ChemicalType.AlgaecideStandard
                     bStdAlgaecidePresent = True
                     sStdAlgaecideDesc = objChemical.Description
                     sngStdAlgaecideStandardDose = objChemical.Dosage
@@ -490,7 +490,7 @@ Public Class TreatmentCalc
 
                     ' An algaecide whose rate is NotRequired is never treated as due. The
                     ' clarifier, cleaner and CalStop cases below make no rate check.
-                    If objChemical.Rate <> ChemicalRate.NotRequired Then
+                    If objChemical.Rate <> ChemicalRate.WhenNeeded Then
                         ' A due date equal to the test date counts as due.
                         If objChemical.DosageDueDate <= m_objWaterTest.TestDate Then
                             objChemicalGateway.UpdateDueDateForChemical(objChemical.ChemicalID, m_objWaterTest.TestDate, objChemical.Rate, objChemical.RateCoverage, m_iWinterStart, m_iSummerStart)
@@ -498,7 +498,7 @@ Public Class TreatmentCalc
                         End If
                     End If
 
-                Case ChemicalType.BlackSpotAlgaecide
+                Case ChemicalType.AlgaecideBlackSpot
                     bBlackSpotAlgaecidePresent = True
                     sBlackSpotAlgaecideDesc = objChemical.Description
                     sngBlackSpotAlgaecideStandardDose = objChemical.Dosage
@@ -507,7 +507,7 @@ Public Class TreatmentCalc
                         UnitMeasureTypeConversion.UnitConversion(sngBlackSpotAlgaecideStandardDose, iChemicalUnit, UnitMeasureType.Metric)
                     End If
                     m_sBlackSpotAlgaecideUnits = ChemicalUnitConversion.TypeToAbbrevString(iChemicalUnit)
-                    If objChemical.Rate <> ChemicalRate.NotRequired Then
+                    If objChemical.Rate <> ChemicalRate.WhenNeeded Then
                         If objChemical.DosageDueDate <= m_objWaterTest.TestDate Then
                             objChemicalGateway.UpdateDueDateForChemical(objChemical.ChemicalID, m_objWaterTest.TestDate, objChemical.Rate, objChemical.RateCoverage, m_iWinterStart, m_iSummerStart)
                             m_sngBlackSpotAlgaecideDose = sngBlackSpotAlgaecideStandardDose
@@ -594,7 +594,7 @@ Public Class TreatmentCalc
         sDaysString = ""
 
         If sngWaterTestValue < sngIdeal Then
-            If m_objPool.Type <> PoolType.Sportspool Then
+            If m_objPool.Type <> PoolType.Spa Then
                 sngDose = (m_iVolume / 1000) * sngFactor * (sngIdeal - sngWaterTestValue)
                 sngDose = sngDose * iDoseTimes
                 If bSplitIntoDays Then
@@ -649,7 +649,7 @@ Public Class TreatmentCalc
         Dim iChemicalUnit As ChemicalUnit
         Dim sngMaxDryDosePerDay As Single
 
-        If m_objPool.Type = PoolType.Sportspool Then
+        If m_objPool.Type = PoolType.Spa Then
             If m_objWaterTest.TotalAlkalinity < m_sngAlkalinityIdeal - 70 Then
                 m_sngAlkalinityDose = 100 * Math.Round(m_iVolume / 1000)
                 UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(m_sngAlkalinityDose, iChemicalUnit, ChemicalLiquidOrDry.Dry, m_iUnitMeasureType, True)
@@ -657,7 +657,7 @@ Public Class TreatmentCalc
             End If
         Else
             Select Case m_objWaterTest.WaterAppearance
-                Case TestWaterAppearance.MurkyWater, TestWaterAppearance.AlgaePoolIgnored, TestWaterAppearance.HazyOrCloudy, TestWaterAppearance.VeryOrExtremelyHazy, TestWaterAppearance.DesertedPool
+                Case TestWaterAppearance.GreenWater, TestWaterAppearance.GreenPool, TestWaterAppearance.BlackSpotAlgaeLight, TestWaterAppearance.BlackSpotAlgaeMedium, TestWaterAppearance.BlackSpotAlgaeHeavy
                     Exit Sub
                 Case Else
                     ' Painted concrete, rendered and limestone Quartzon surfaces allow at most
@@ -665,9 +665,9 @@ Public Class TreatmentCalc
                     ' volume 50000, ideal 100, reading 60 gives 50 × 1.72 × 40 = 3440. That is
                     ' spread " over 2 days" on those three surfaces (1.72 rounds to 2) and
                     ' given in one go on others (0.86 rounds to 1).
-                    If (m_objPool.Surface = PoolSurface.PaintedConcrete) Or _
-                       (m_objPool.Surface = PoolSurface.Rendered) Or _
-                       (m_objPool.Surface = PoolSurface.LimestoneQuartzon) Then
+                    If (m_objPool.Surface = PoolSurface.Painted) Or _
+                       (m_objPool.Surface = PoolSurface.Marbled) Or _
+                       (m_objPool.Surface = PoolSurface.Quartzon) Then
                         sngMaxDryDosePerDay = 2000
                     Else
                         sngMaxDryDosePerDay = 4000
@@ -682,17 +682,17 @@ Public Class TreatmentCalc
 
         Dim sngMaxDryDosePerDay As Single
 
-        If m_objPool.Type = PoolType.Sportspool Then
+        If m_objPool.Type = PoolType.Spa Then
             m_sngCalciumDose = 0
         Else
 
             Select Case m_objWaterTest.WaterAppearance
-                Case TestWaterAppearance.MurkyWater, TestWaterAppearance.AlgaePoolIgnored, TestWaterAppearance.HazyOrCloudy, TestWaterAppearance.VeryOrExtremelyHazy, TestWaterAppearance.DesertedPool
+                Case TestWaterAppearance.GreenWater, TestWaterAppearance.GreenPool, TestWaterAppearance.BlackSpotAlgaeLight, TestWaterAppearance.BlackSpotAlgaeMedium, TestWaterAppearance.BlackSpotAlgaeHeavy
                     Exit Sub
                 Case Else
-                    If (m_objPool.Surface = PoolSurface.PaintedConcrete) Or _
-                       (m_objPool.Surface = PoolSurface.Rendered) Or _
-                       (m_objPool.Surface = PoolSurface.LimestoneQuartzon) Then
+                    If (m_objPool.Surface = PoolSurface.Painted) Or _
+                       (m_objPool.Surface = PoolSurface.Marbled) Or _
+                       (m_objPool.Surface = PoolSurface.Quartzon) Then
                         sngMaxDryDosePerDay = 2000
                     Else
                         sngMaxDryDosePerDay = 4000
@@ -710,7 +710,7 @@ Public Class TreatmentCalc
     Private Sub CalculatepHDose()
         Dim iLiquidOrDry As ChemicalLiquidOrDry
         Dim sUnitsDummy As String
-        If m_objPool.Type = PoolType.Sportspool Then
+        If m_objPool.Type = PoolType.Spa Then
             m_sngpHDose = 0
         Else
             If m_objPool.AcidType = PoolAcidType.DryAcid Then
@@ -719,10 +719,10 @@ Public Class TreatmentCalc
                 iLiquidOrDry = ChemicalLiquidOrDry.Liquid
             End If
             Select Case m_objWaterTest.WaterAppearance
-                Case TestWaterAppearance.HazyOrCloudy, TestWaterAppearance.VeryOrExtremelyHazy, TestWaterAppearance.DesertedPool
+                Case TestWaterAppearance.BlackSpotAlgaeLight, TestWaterAppearance.BlackSpotAlgaeMedium, TestWaterAppearance.BlackSpotAlgaeHeavy
                     Exit Sub
 
-                Case TestWaterAppearance.MurkyWater, TestWaterAppearance.AlgaePoolIgnored
+                Case TestWaterAppearance.GreenWater, TestWaterAppearance.GreenPool
                     ' The arguments are deliberately swapped for pH. The target goes in as the
                     ' test value and the measured pH as the ideal, so CalculateDose gives a
                     ' dose only when the reading is above the target: volume / 1000 × 30 × (pH
@@ -764,15 +764,15 @@ Public Class TreatmentCalc
                 iLiquidOrDry = ChemicalLiquidOrDry.Dry
             Case PoolSanitiserType.LiquidChlorine
                 iLiquidOrDry = ChemicalLiquidOrDry.Liquid
-            Case PoolSanitiserType.Nature2
+            Case PoolSanitiserType.NonChlorineOxidiser
                 iLiquidOrDry = ChemicalLiquidOrDry.Dry
-            Case PoolSanitiserType.Other
+            Case PoolSanitiserType.Lithium
                 iLiquidOrDry = ChemicalLiquidOrDry.Dry
-            Case PoolSanitiserType.LimeSodaAsh
+            Case PoolSanitiserType.Peroxide
                 iLiquidOrDry = ChemicalLiquidOrDry.Dry
         End Select
 
-        If m_objPool.Type = PoolType.Sportspool And m_objPool.SanitiserType = PoolSanitiserType.Bromine Then
+        If m_objPool.Type = PoolType.Spa And m_objPool.SanitiserType = PoolSanitiserType.Bromine Then
             ' A spa on bromine is dosed only when the reading is more than 3 below the ideal:
             ' 100 per 1000 of volume of bromine spa shock, rounded half to even. That product
             ' name replaces m_sSanitiserTypeName for DoSanitiser. The sub exits either way, so
@@ -788,7 +788,7 @@ Public Class TreatmentCalc
 
         ' Dull white spa water with Nature2 or ozone gets 200 per 1000 of volume of stabilised
         ' dry chlorine, whatever the reading.
-        If m_objPool.Type = PoolType.Sportspool And m_objWaterTest.WaterAppearance = TestWaterAppearance.DullWhiteSuspension And (m_bNature2ChlorinatorsPresent = True Or m_bOzoneChlorinatorsPresent = True) Then
+        If m_objPool.Type = PoolType.Spa And m_objWaterTest.WaterAppearance = TestWaterAppearance.Cloudy And (m_bNature2ChlorinatorsPresent = True Or m_bOzoneChlorinatorsPresent = True) Then
             m_sngSanitiserDose = 200 * Math.Round(m_iVolume / 1000)
             UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(m_sngSanitiserDose, iSanitiserUnit, ChemicalLiquidOrDry.Dry, m_iUnitMeasureType, True)
             m_sSanitiserUnits = ChemicalUnitConversion.TypeToAbbrevString(iSanitiserUnit)
@@ -797,10 +797,10 @@ Public Class TreatmentCalc
         End If
 
         Select Case m_objWaterTest.WaterAppearance
-            Case TestWaterAppearance.HazyOrCloudy, TestWaterAppearance.VeryOrExtremelyHazy, TestWaterAppearance.DesertedPool
+            Case TestWaterAppearance.BlackSpotAlgaeLight, TestWaterAppearance.BlackSpotAlgaeMedium, TestWaterAppearance.BlackSpotAlgaeHeavy
                 Exit Sub
 
-            Case TestWaterAppearance.StainedOrGreen, TestWaterAppearance.MurkyWater, TestWaterAppearance.AlgaePoolIgnored
+            Case TestWaterAppearance.GreenWalls, TestWaterAppearance.GreenWater, TestWaterAppearance.GreenPool
                 Dim iPoolLiquidOrDry As ChemicalLiquidOrDry
                 iPoolLiquidOrDry = iLiquidOrDry
                 Select Case m_objPool.SanitiserType
@@ -811,16 +811,16 @@ Public Class TreatmentCalc
                     ' These types take the super dose as liquid, even when their regular dose
                     ' is dry. Only iPoolLiquidOrDry changes, so the standard dose further down
                     ' keeps the pool's own form.
-                    Case PoolSanitiserType.Bromine, PoolSanitiserType.LiquidChlorine, PoolSanitiserType.Other, PoolSanitiserType.LimeSodaAsh, PoolSanitiserType.Nature2
+                    Case PoolSanitiserType.Bromine, PoolSanitiserType.LiquidChlorine, PoolSanitiserType.Lithium, PoolSanitiserType.Peroxide, PoolSanitiserType.NonChlorineOxidiser
                         sngSanitiserFactor = mc_sngGreenLiquidChlorineSuperDoseFactor
                         iPoolLiquidOrDry = ChemicalLiquidOrDry.Liquid
                 End Select
                 ' Super dose multipliers: ×2 for stained or green water, ×5 for ignored algae,
                 ' ×1 for murky water. Example on the liquid path: volume 50000 with ignored
                 ' algae gives 50 × 200 × 5 = 50000 before conversion.
-                If m_objWaterTest.WaterAppearance = TestWaterAppearance.StainedOrGreen Then
+                If m_objWaterTest.WaterAppearance = TestWaterAppearance.GreenWalls Then
                     sngSanitiserFactor = sngSanitiserFactor * 2
-                ElseIf m_objWaterTest.WaterAppearance = TestWaterAppearance.AlgaePoolIgnored Then
+                ElseIf m_objWaterTest.WaterAppearance = TestWaterAppearance.GreenPool Then
                     sngSanitiserFactor = sngSanitiserFactor * 5
                 End If
                 ' A shortfall of exactly 1 makes this volume / 1000 × factor.
@@ -832,7 +832,7 @@ Public Class TreatmentCalc
                         sngSanitiserFactor = mc_sngStabilisedDryChlorineSanitiserFactor
                     Case PoolSanitiserType.LiquidChlorine
                         sngSanitiserFactor = mc_sngLiquidChlorineSanitiserFactor
-                    Case PoolSanitiserType.Bromine, PoolSanitiserType.Other, PoolSanitiserType.LimeSodaAsh, PoolSanitiserType.Nature2
+                    Case PoolSanitiserType.Bromine, PoolSanitiserType.Lithium, PoolSanitiserType.Peroxide, PoolSanitiserType.NonChlorineOxidiser
                         sngSanitiserFactor = 2
                 End Select
                 ' The (0, 3) pair gives a shortfall of 3, so the standard dose is volume /
@@ -848,7 +848,7 @@ Public Class TreatmentCalc
                         sngSanitiserFactor = mc_sngStabilisedDryChlorineSanitiserFactor
                     Case PoolSanitiserType.LiquidChlorine
                         sngSanitiserFactor = mc_sngLiquidChlorineSanitiserFactor
-                    Case PoolSanitiserType.Bromine, PoolSanitiserType.Other, PoolSanitiserType.LimeSodaAsh, PoolSanitiserType.Nature2
+                    Case PoolSanitiserType.Bromine, PoolSanitiserType.Lithium, PoolSanitiserType.Peroxide, PoolSanitiserType.NonChlorineOxidiser
                         sngSanitiserFactor = 1
                 End Select
                 ' A reading below 1, or silver strips showing free and total chlorine apart,
@@ -859,7 +859,7 @@ Public Class TreatmentCalc
                 If m_objWaterTest.Sanitiser1 < 1 Then
                     iDoseTimes = 3
                 ElseIf (m_objWaterTest.Sanitiser1 <> m_objWaterTest.Sanitiser2) And _
-                       m_objWaterTest.TestType = WaterTestType.AquaChekSilverStrips Then
+                       m_objWaterTest.TestType = WaterTestType.SilverTest Then
                     iDoseTimes = 3
                 ElseIf (m_objWaterTest.Sanitiser1 >= 1) And (m_objWaterTest.Sanitiser1 < 2) Then
                     iDoseTimes = 2
@@ -880,11 +880,11 @@ Public Class TreatmentCalc
 
         Dim sUnitsDummy As String
 
-        If m_objPool.Type = PoolType.Sportspool Then
+        If m_objPool.Type = PoolType.Spa Then
             m_sngStabiliserDose = 0
         Else
             Select Case m_objWaterTest.WaterAppearance
-                Case TestWaterAppearance.MurkyWater, TestWaterAppearance.AlgaePoolIgnored, TestWaterAppearance.HazyOrCloudy, TestWaterAppearance.VeryOrExtremelyHazy, TestWaterAppearance.DesertedPool
+                Case TestWaterAppearance.GreenWater, TestWaterAppearance.GreenPool, TestWaterAppearance.BlackSpotAlgaeLight, TestWaterAppearance.BlackSpotAlgaeMedium, TestWaterAppearance.BlackSpotAlgaeHeavy
                     Exit Sub
                 Case Else
                     CalculateDose(m_objWaterTest.Stabiliser, m_sngStabiliserIdeal, mc_sngStabiliserFactor, m_sngStabiliserDose, m_sStabiliserUnits, sUnitsDummy, False, ChemicalLiquidOrDry.Dry, 1, 0, 0)
@@ -903,11 +903,11 @@ Public Class TreatmentCalc
 
         Select Case m_objWaterTest.WaterAppearance
 
-            Case TestWaterAppearance.MurkyWater, TestWaterAppearance.AlgaePoolIgnored, TestWaterAppearance.HazyOrCloudy, TestWaterAppearance.VeryOrExtremelyHazy, TestWaterAppearance.DesertedPool
+            Case TestWaterAppearance.GreenWater, TestWaterAppearance.GreenPool, TestWaterAppearance.BlackSpotAlgaeLight, TestWaterAppearance.BlackSpotAlgaeMedium, TestWaterAppearance.BlackSpotAlgaeHeavy
                 Exit Sub
 
             Case Else
-                If m_objWaterTest.TestType = WaterTestType.AquaChekSilverStrips Then
+                If m_objWaterTest.TestType = WaterTestType.SilverTest Then
                     If m_bSaltChlorinatorPresent Then
                         CalculateDose(m_objWaterTest.SaltLevel, m_sngSaltIdeal, mc_sngSaltFactor, m_sngSaltDose, m_sSaltUnits, m_sSaltDaysString, True, ChemicalLiquidOrDry.Dry, 1, 0, 50000)
                     Else
@@ -929,11 +929,11 @@ Public Class TreatmentCalc
     ''' </summary>
     Private Sub SetupAutomaticClarifierAndAlgaecide()
         Select Case m_objWaterTest.WaterAppearance
-            Case TestWaterAppearance.DullWhiteSuspension
+            Case TestWaterAppearance.Cloudy
                 m_sngClarifierDose = m_sngClarifierStandardDose * 2
-            Case TestWaterAppearance.StainedOrGreen
+            Case TestWaterAppearance.GreenWalls
                 m_sngStdAlgaecideDose = m_sngStdAlgaecideStandardDose * 2
-            Case TestWaterAppearance.MurkyWater, TestWaterAppearance.AlgaePoolIgnored
+            Case TestWaterAppearance.GreenWater, TestWaterAppearance.GreenPool
                 m_sngClarifierDose = m_sngClarifierStandardDose * 2
                 m_sngStdAlgaecideDose = m_sngStdAlgaecideStandardDose * 2
         End Select
@@ -959,9 +959,9 @@ Public Class TreatmentCalc
                                             ByRef iUnitMeasureType As UnitMeasureType)
 
         Select Case sUnits 'due in mL
-            Case ChemicalUnitConversion.TypeToAbbrevString(ChemicalUnit.mL), ChemicalUnitConversion.TypeToAbbrevString(ChemicalUnit.L)
+            Case ChemicalUnitConversion.TypeToAbbrevString(ChemicalUnit.Millilitres), ChemicalUnitConversion.TypeToAbbrevString(ChemicalUnit.Litres)
 
-                If sUnits = ChemicalUnitConversion.TypeToAbbrevString(ChemicalUnit.L) Then
+                If sUnits = ChemicalUnitConversion.TypeToAbbrevString(ChemicalUnit.Litres) Then
                     sngDose = sngDose * 1000
                 End If
 
@@ -972,26 +972,26 @@ Public Class TreatmentCalc
                 If iUnitMeasureType = UnitMeasureType.USImperial Then
                     sngDose = sngDose * 0.03527
                     If sngDose >= 13.17 Then
-                        sUnits = ChemicalUnitConversion.TypeToAbbrevString(ChemicalUnit.Quart)
+                        sUnits = ChemicalUnitConversion.TypeToAbbrevString(ChemicalUnit.USPints)
                         sngDose = sngDose / 13.17
                     Else
-                        sUnits = ChemicalUnitConversion.TypeToAbbrevString(ChemicalUnit.Ounce)
+                        sUnits = ChemicalUnitConversion.TypeToAbbrevString(ChemicalUnit.Ounces)
                     End If
-                ElseIf iUnitMeasureType = UnitMeasureType.AustralianImperial Then
+                ElseIf iUnitMeasureType = UnitMeasureType.Imperial Then
                     sngDose = sngDose * 0.03527
                     If sngDose >= 16 Then
-                        sUnits = ChemicalUnitConversion.TypeToAbbrevString(ChemicalUnit.Cup)
+                        sUnits = ChemicalUnitConversion.TypeToAbbrevString(ChemicalUnit.Pints)
                         sngDose = sngDose / 16
                     Else
-                        sUnits = ChemicalUnitConversion.TypeToAbbrevString(ChemicalUnit.Ounce)
+                        sUnits = ChemicalUnitConversion.TypeToAbbrevString(ChemicalUnit.Ounces)
                     End If
                 End If
                 ' Rounded to one decimal place; Math.Round sends halves to the even digit.
                 sngDose = Math.Round(sngDose, 1)
 
-            Case ChemicalUnitConversion.TypeToAbbrevString(ChemicalUnit.mg), ChemicalUnitConversion.TypeToAbbrevString(ChemicalUnit.g)
+            Case ChemicalUnitConversion.TypeToAbbrevString(ChemicalUnit.Grams), ChemicalUnitConversion.TypeToAbbrevString(ChemicalUnit.Kilograms)
 
-                If sUnits = ChemicalUnitConversion.TypeToAbbrevString(ChemicalUnit.g) Then
+                If sUnits = ChemicalUnitConversion.TypeToAbbrevString(ChemicalUnit.Kilograms) Then
                     sngDose = sngDose * 1000
                 End If
 
@@ -1005,15 +1005,15 @@ Public Class TreatmentCalc
                         sUnits = ChemicalUnitConversion.TypeToAbbrevString(ChemicalUnit.Pounds)
                         sngDose = sngDose / 8.18
                     Else
-                        sUnits = ChemicalUnitConversion.TypeToAbbrevString(ChemicalUnit.Ounce_dry)
+                        sUnits = ChemicalUnitConversion.TypeToAbbrevString(ChemicalUnit.Ounces)
                     End If
-                ElseIf iUnitMeasureType = UnitMeasureType.AustralianImperial Then
+                ElseIf iUnitMeasureType = UnitMeasureType.Imperial Then
                     sngDose = sngDose * 0.0021
                     If sngDose >= 8.08 Then
-                        sUnits = ChemicalUnitConversion.TypeToAbbrevString(ChemicalUnit.Pounds_And_Ounces)
+                        sUnits = ChemicalUnitConversion.TypeToAbbrevString(ChemicalUnit.Pounds)
                         sngDose = sngDose / 8.08
                     Else
-                        sUnits = ChemicalUnitConversion.TypeToAbbrevString(ChemicalUnit.Ounce_dry_Imperial)
+                        sUnits = ChemicalUnitConversion.TypeToAbbrevString(ChemicalUnit.Ounces)
                     End If
                 End If
                 sngDose = Math.Round(sngDose, 1)
@@ -1045,13 +1045,13 @@ Public Class TreatmentCalc
         With frmTmtRpt
             .ReportTitle.Append(TestWaterAppearanceConversion.TypeToString(m_objWaterTest.WaterAppearance))
             Select Case m_objWaterTest.WaterAppearance
-                Case TestWaterAppearance.AlgaePoolIgnored
+                Case TestWaterAppearance.GreenPool
                     .ReportTitle.Append(" (Walls and Water)")
 
-                Case TestWaterAppearance.StainedOrGreen
+                Case TestWaterAppearance.GreenWalls
                     .ReportTitle.Append(" (But Not Water)")
 
-                Case TestWaterAppearance.MurkyWater
+                Case TestWaterAppearance.GreenWater
                     .ReportTitle.Append(" (But Not Walls)")
 
             End Select
@@ -1066,12 +1066,12 @@ Public Class TreatmentCalc
             ' Shows the volume as stored on the pool, before metric conversion.
             .PoolDetails1.Append(Convert.ToString(m_objPool.Volume) & " ")
 
-            If m_iUnitMeasureType = UnitMeasureType.AustralianImperial Then
-                .PoolDetails1.Append(ChemicalUnitConversion.TypeToAbbrevString(ChemicalUnit.Pounds_And_Ounces))
+            If m_iUnitMeasureType = UnitMeasureType.Imperial Then
+                .PoolDetails1.Append(ChemicalUnitConversion.TypeToAbbrevString(ChemicalUnit.Gallons))
             ElseIf m_iUnitMeasureType = UnitMeasureType.USImperial Then
-                .PoolDetails1.Append(ChemicalUnitConversion.TypeToAbbrevString(ChemicalUnit.Pounds))
+                .PoolDetails1.Append(ChemicalUnitConversion.TypeToAbbrevString(ChemicalUnit.USGallons))
             Else
-                .PoolDetails1.Append(ChemicalUnitConversion.TypeToFullStringSingle(ChemicalUnit.g))
+                .PoolDetails1.Append(ChemicalUnitConversion.TypeToFullStringSingle(ChemicalUnit.Litres))
             End If
 
             .PoolDetails1.Append(" " & PoolSurfaceConversion.TypeToString(m_objPool.Surface))
@@ -1114,13 +1114,13 @@ Public Class TreatmentCalc
             .AcidType.Append(PoolAcidTypeConversion.TypeToString(m_objPool.AcidType))
 
             Select Case m_objWaterTest.TestType
-                Case WaterTestType.LiquidKit
+                Case WaterTestType.BlackTest
                     .TestDetails.Append("Liquid Test Kit")
-                Case WaterTestType.AquaChekRedStrips
+                Case WaterTestType.RedTest
                     .TestDetails.Append("AquaChek RED Test Strips")
-                Case WaterTestType.AquaChekSilverStrips
+                Case WaterTestType.SilverTest
                     .TestDetails.Append("AquaChek SILVER Test Strips")
-                Case WaterTestType.AquaChekYellowStrips
+                Case WaterTestType.YellowTest
                     .TestDetails.Append("AquaChek YELLOW Test Strips")
             End Select
 
@@ -1145,7 +1145,7 @@ Public Class TreatmentCalc
             ' Nature2 shows no sanitiser rows. Chlorine types show total chlorine only for
             ' silver-strip tests. Any type not listed shows both rows.
             Select Case m_objWaterTest.SanitiserType
-                Case PoolSanitiserType.Bromine, PoolSanitiserType.Other, PoolSanitiserType.LimeSodaAsh
+                Case PoolSanitiserType.Bromine, PoolSanitiserType.Lithium, PoolSanitiserType.Peroxide
                     .Sanitiser1Label.Append(PoolSanitiserTypeConversion.TypeToString(m_objWaterTest.SanitiserType))
                     .Sanitiser1Value.Append(Convert.ToString(m_objWaterTest.Sanitiser1) & " ppm")
                     .Sanitiser1Ideal.Append(Convert.ToString(m_sngSanitiserIdeal) & " ppm")
@@ -1154,13 +1154,13 @@ Public Class TreatmentCalc
                     .Sanitiser1Label.Append("Free Chlorine")
                     .Sanitiser1Value.Append(Convert.ToString(m_objWaterTest.Sanitiser1) & " ppm")
                     .Sanitiser1Ideal.Append(Convert.ToString(m_sngSanitiserIdeal) & " ppm")
-                    If m_objWaterTest.TestType = WaterTestType.AquaChekSilverStrips Then
+                    If m_objWaterTest.TestType = WaterTestType.SilverTest Then
                         .Sanitiser2Label.Append("Total Chlorine")
                         .Sanitiser2Value.Append(Convert.ToString(m_objWaterTest.Sanitiser2) & " ppm")
                         .Sanitiser2Ideal.Append(Convert.ToString(m_sngSanitiserIdeal) & " ppm")
                     End If
 
-                Case PoolSanitiserType.Nature2
+                Case PoolSanitiserType.NonChlorineOxidiser
 
                 Case Else
                     .Sanitiser1Label.Append("Free Chlorine")
@@ -1186,11 +1186,11 @@ Public Class TreatmentCalc
 
             With m_objWaterTest
                 Select Case .WaterAppearance
-                    Case TestWaterAppearance.StainedOrGreen, TestWaterAppearance.MurkyWater, TestWaterAppearance.AlgaePoolIgnored
+                    Case TestWaterAppearance.GreenWalls, TestWaterAppearance.GreenWater, TestWaterAppearance.GreenPool
                         sImagePath = "GreenPool.jpg"
-                    Case TestWaterAppearance.SaltWaterPool
+                    Case TestWaterAppearance.Osmosis
                         sImagePath = "OsmosisPool.jpg"
-                    Case TestWaterAppearance.HazyOrCloudy, TestWaterAppearance.VeryOrExtremelyHazy, TestWaterAppearance.DesertedPool
+                    Case TestWaterAppearance.BlackSpotAlgaeLight, TestWaterAppearance.BlackSpotAlgaeMedium, TestWaterAppearance.BlackSpotAlgaeHeavy
                         sImagePath = "BlackSpotAlgaePool.jpg"
                     Case Else
                         ' The ideals are rounded with CInt. Readings outside 40 to 400 for
@@ -1251,9 +1251,9 @@ Public Class TreatmentCalc
         ' A spa with green, ignored-algae or murky water gets only the drain advice and a
         ' start-up pointer. No dose from this class is quoted, and the CalStop step is not
         ' added.
-        If m_objPool.Type = PoolType.Sportspool And (m_objWaterTest.WaterAppearance = TestWaterAppearance.AlgaePoolIgnored Or _
-                                                     m_objWaterTest.WaterAppearance = TestWaterAppearance.StainedOrGreen Or _
-                                                     m_objWaterTest.WaterAppearance = TestWaterAppearance.MurkyWater) Then
+        If m_objPool.Type = PoolType.Spa And (m_objWaterTest.WaterAppearance = TestWaterAppearance.GreenPool Or _
+                                                     m_objWaterTest.WaterAppearance = TestWaterAppearance.GreenWalls Or _
+                                                     m_objWaterTest.WaterAppearance = TestWaterAppearance.GreenWater) Then
             objReportGateway.InsertIntoTreatmentProgram(iStepCounter, "Please drain the spa, wipe the walls down and refill spa with fresh water.")
             iStepCounter = iStepCounter + 1
             If m_objPool.SanitiserType = PoolSanitiserType.StabilisedDryChlorine Then
@@ -1269,7 +1269,7 @@ Public Class TreatmentCalc
         Else
             Select Case m_objWaterTest.WaterAppearance
 
-                Case TestWaterAppearance.YellowishWhiteSuspension, TestWaterAppearance.DullWhiteSuspension
+                Case TestWaterAppearance.Clear, TestWaterAppearance.Cloudy
 
                     ' If nothing is to be dosed, then inform the user of this and exit routine.
 
@@ -1292,8 +1292,8 @@ Public Class TreatmentCalc
                         ' Dull white water always gets a clarifier step, even for a spa.
                         ' DoClarifier then recomputes the amount for that appearance.
                         If (m_sngClarifierDose <> 0 And _
-                            m_objPool.Type <> PoolType.Sportspool) Or _
-                            m_objWaterTest.WaterAppearance = TestWaterAppearance.DullWhiteSuspension Then
+                            m_objPool.Type <> PoolType.Spa) Or _
+                            m_objWaterTest.WaterAppearance = TestWaterAppearance.Cloudy Then
                             InsertStep(objReportGateway, iStepCounter, DoClarifier(DoClarifierType.Balance))
                         End If
 
@@ -1312,7 +1312,7 @@ Public Class TreatmentCalc
                         ' On a pool, free and total chlorine that differ replace the normal
                         ' sanitiser step with a chloramine dose, and that dose overwrites
                         ' m_sngSanitiserDose.
-                        If m_objPool.Type <> PoolType.Sportspool And Not (m_objWaterTest.Sanitiser1 = m_objWaterTest.Sanitiser2) Then
+                        If m_objPool.Type <> PoolType.Spa And Not (m_objWaterTest.Sanitiser1 = m_objWaterTest.Sanitiser2) Then
                             InsertStep(objReportGateway, iStepCounter, DoSanitiser(DoSanitiserType.BalanceChloromines))
                         Else
                             If m_sngSanitiserDose > 0 Then
@@ -1322,11 +1322,11 @@ Public Class TreatmentCalc
 
                         ' The stabiliser and calcium steps appear only for silver-strip tests,
                         ' even when a dose was worked out.
-                        If (m_sngStabiliserDose > 0) And (m_objWaterTest.TestType = WaterTestType.AquaChekSilverStrips) Then
+                        If (m_sngStabiliserDose > 0) And (m_objWaterTest.TestType = WaterTestType.SilverTest) Then
                             InsertStep(objReportGateway, iStepCounter, DoStabiliser(DoStabiliserType.Balance))
                         End If
 
-                        If (m_sngCalciumDose > 0) And (m_objWaterTest.TestType = WaterTestType.AquaChekSilverStrips) Then
+                        If (m_sngCalciumDose > 0) And (m_objWaterTest.TestType = WaterTestType.SilverTest) Then
                             InsertStep(objReportGateway, iStepCounter, DoCalcium(DoCalciumType.Balance))
                         End If
 
@@ -1343,7 +1343,7 @@ Public Class TreatmentCalc
 
                         ' For spas are (pH is not green for spas) cloudy or milky - Algaiccide is still required
                         If m_sngStdAlgaecideDose <> 0 Or _
-                            m_objWaterTest.WaterAppearance = TestWaterAppearance.StainedOrGreen Then
+                            m_objWaterTest.WaterAppearance = TestWaterAppearance.GreenWalls Then
                             InsertStep(objReportGateway, iStepCounter, DoAlgaecide(DoAlgaecideType.Balance))
                         End If
 
@@ -1353,13 +1353,13 @@ Public Class TreatmentCalc
 
                         InsertStep(objReportGateway, iStepCounter, DoTmtCommon(DoTmtCommonType.TurnOnEquipment))
 
-                        If (m_objWaterTest.WaterAppearance = TestWaterAppearance.StainedOrGreen) Then
+                        If (m_objWaterTest.WaterAppearance = TestWaterAppearance.GreenWalls) Then
                             InsertStep(objReportGateway, iStepCounter, DoTmtCommon(DoTmtCommonType.NextWaterTest))
                         End If
 
                     End If
 
-                Case TestWaterAppearance.MurkyWater
+                Case TestWaterAppearance.GreenWater
 
                     If m_sngpHDose = 0 And _
                         m_sngSanitiserDose = 0 And _
@@ -1383,7 +1383,7 @@ Public Class TreatmentCalc
                         Else
                             ' The chloramine step is used only when no green-water sanitiser
                             ' dose was listed.
-                            If m_objPool.Type <> PoolType.Sportspool And Not (m_objWaterTest.Sanitiser1 = m_objWaterTest.Sanitiser2) Then
+                            If m_objPool.Type <> PoolType.Spa And Not (m_objWaterTest.Sanitiser1 = m_objWaterTest.Sanitiser2) Then
                                 InsertStep(objReportGateway, iStepCounter, DoSanitiser(DoSanitiserType.BalanceChloromines))
                             End If
                         End If
@@ -1392,16 +1392,16 @@ Public Class TreatmentCalc
                             InsertStep(objReportGateway, iStepCounter, DoAlgaecide(DoAlgaecideType.Balance))
                         End If
 
-                        If (m_sngClarifierDose <> 0 And m_objPool.Type <> PoolType.Sportspool) Or _
-                             m_objWaterTest.WaterAppearance = TestWaterAppearance.DullWhiteSuspension Then
+                        If (m_sngClarifierDose <> 0 And m_objPool.Type <> PoolType.Spa) Or _
+                             m_objWaterTest.WaterAppearance = TestWaterAppearance.Cloudy Then
                             InsertStep(objReportGateway, iStepCounter, DoClarifier(DoClarifierType.Balance))
                         End If
 
-                        If (m_sngStabiliserDose > 0) And (m_objWaterTest.TestType = WaterTestType.AquaChekSilverStrips) Then
+                        If (m_sngStabiliserDose > 0) And (m_objWaterTest.TestType = WaterTestType.SilverTest) Then
                             InsertStep(objReportGateway, iStepCounter, DoStabiliser(DoStabiliserType.Balance))
                         End If
 
-                        If (m_sngCalciumDose > 0) And (m_objWaterTest.TestType = WaterTestType.AquaChekSilverStrips) Then
+                        If (m_sngCalciumDose > 0) And (m_objWaterTest.TestType = WaterTestType.SilverTest) Then
                             InsertStep(objReportGateway, iStepCounter, DoCalcium(DoCalciumType.Balance))
                         End If
 
@@ -1420,15 +1420,15 @@ Public Class TreatmentCalc
                     End If
 
 
-                Case TestWaterAppearance.StainedOrGreen, TestWaterAppearance.AlgaePoolIgnored
+                Case TestWaterAppearance.GreenWalls, TestWaterAppearance.GreenPool
 
                     ' With no filter on record, all three filter variants are listed, and
                     ' DoGreen marks each with a "FILTERS ONLY" prefix.
-                    If Not (m_bFilterPresent) Or (m_iFilterType = EquipmentType.DEFilter) Then
+                    If Not (m_bFilterPresent) Or (m_iFilterType = EquipmentType.FilterDE) Then
                         InsertStep(objReportGateway, iStepCounter, DoGreen(DoGreenType.DEFilterClean))
                     End If
 
-                    If Not (m_bFilterPresent) Or (m_iFilterType = EquipmentType.CartridgeFilter) Then
+                    If Not (m_bFilterPresent) Or (m_iFilterType = EquipmentType.FilterCartridge) Then
                         InsertStep(objReportGateway, iStepCounter, DoGreen(DoGreenType.CartridgeFilterClean))
                     End If
 
@@ -1438,7 +1438,7 @@ Public Class TreatmentCalc
 
                     InsertStep(objReportGateway, iStepCounter, DoGreen(DoGreenType.TurnOffEquipment))
 
-                    If (m_iFilterType = EquipmentType.SandFilter) Or Not m_bFilterPresent Then
+                    If (m_iFilterType = EquipmentType.FilterSand) Or Not m_bFilterPresent Then
                         InsertStep(objReportGateway, iStepCounter, DoGreen(DoGreenType.SandFilterClean))
                     End If
 
@@ -1466,15 +1466,15 @@ Public Class TreatmentCalc
 
                     InsertStep(objReportGateway, iStepCounter, DoGreen(DoGreenType.SettleAndEvaluate))
 
-                    If Not (m_bFilterPresent) Or (m_iFilterType = EquipmentType.DEFilter) Then
+                    If Not (m_bFilterPresent) Or (m_iFilterType = EquipmentType.FilterDE) Then
                         InsertStep(objReportGateway, iStepCounter, DoGreen(DoGreenType.DEFilterCleanFinish))
                     End If
 
-                    If Not (m_bFilterPresent) Or (m_iFilterType = EquipmentType.CartridgeFilter) Then
+                    If Not (m_bFilterPresent) Or (m_iFilterType = EquipmentType.FilterCartridge) Then
                         InsertStep(objReportGateway, iStepCounter, DoGreen(DoGreenType.CartridgeFilterCleanFinish))
                     End If
 
-                    If Not (m_bFilterPresent) Or (m_iFilterType = EquipmentType.SandFilter) Then
+                    If Not (m_bFilterPresent) Or (m_iFilterType = EquipmentType.FilterSand) Then
                         InsertStep(objReportGateway, iStepCounter, DoGreen(DoGreenType.SandFilterCleanFinish))
                     End If
 
@@ -1485,7 +1485,7 @@ Public Class TreatmentCalc
                     InsertStep(objReportGateway, iStepCounter, DoTmtCommon(DoTmtCommonType.NextWaterTest))
 
 
-                Case TestWaterAppearance.HazyOrCloudy, TestWaterAppearance.VeryOrExtremelyHazy, TestWaterAppearance.DesertedPool
+                Case TestWaterAppearance.BlackSpotAlgaeLight, TestWaterAppearance.BlackSpotAlgaeMedium, TestWaterAppearance.BlackSpotAlgaeHeavy
 
                     ' This list is numbered from 0, with the description as step 0.
                     iStepCounter = 0
@@ -1504,7 +1504,7 @@ Public Class TreatmentCalc
 
                     InsertStep(objReportGateway, iStepCounter, DoBlackSpot(DoBlackSpotType.Maintenance))
 
-                Case TestWaterAppearance.SaltWaterPool
+                Case TestWaterAppearance.Osmosis
 
                     iStepCounter = 0
 
@@ -1543,7 +1543,7 @@ Public Class TreatmentCalc
 
         frmTmtRpt.MaintenanceProgramTitle.Append(sSeason.ToUpper & " MAINTENANCE PROGRAM")
 
-        If m_objPool.Type = PoolType.Sportspool Then
+        If m_objPool.Type = PoolType.Spa Then
 
             iStepCounter = 1
             If m_objPool.SanitiserType = PoolSanitiserType.StabilisedDryChlorine Then
@@ -1679,7 +1679,7 @@ Public Class TreatmentCalc
                             iStepCounter = iStepCounter + 1
                             objReportGateway.InsertIntoMaintenanceProgram(iStepCounter, "SUNDAY NIGHT (and after heavy rain, topping up or heavy bather loads): After all swimmers have finished for the day, add " & Convert.ToString(m_sngpHDoseWeekly) & " " & m_spHUnitsWeekly & " of ''" & LCase(PoolAcidTypeConversion.TypeToString(m_objPool.AcidType)) & "'' to a bucket of water and distribute around your " & PoolTypeConversion.TypeToString(m_objPool.Type) & " away from the walls and filter for 1 hour. Then add " & Convert.ToString(m_sngSanitiserDose) & " " & m_sSanitiserUnits & " of ''" & LCase(PoolSanitiserTypeConversion.TypeToString(m_iSanitiserType)) & "'' into your " & PoolTypeConversion.TypeToString(m_objPool.Type) & " away from the walls.")
 
-                        Case PoolSanitiserType.Other
+                        Case PoolSanitiserType.Lithium
                             m_sngSanitiserDose = m_iVolume / 100
                             iChemicalUnit = 0
                             UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(m_sngSanitiserDose, iChemicalUnit, ChemicalLiquidOrDry.Dry, m_iUnitMeasureType, True)
@@ -1688,7 +1688,7 @@ Public Class TreatmentCalc
                             iStepCounter = iStepCounter + 1
                             objReportGateway.InsertIntoMaintenanceProgram(iStepCounter, "SUNDAY NIGHT: After all swimmers have finished for the day, add " & Convert.ToString(m_sngSanitiserDose) & " " & m_sSanitiserUnits & " of ''" & LCase(PoolSanitiserTypeConversion.TypeToString(m_iSanitiserType)) & "'' into your " & PoolTypeConversion.TypeToString(m_objPool.Type) & " away from the walls.")
 
-                        Case PoolSanitiserType.LimeSodaAsh
+                        Case PoolSanitiserType.Peroxide
                             m_sngSanitiserDose = m_iVolume / 100
                             iChemicalUnit = 0
                             UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(m_sngSanitiserDose, iChemicalUnit, ChemicalLiquidOrDry.Dry, m_iUnitMeasureType, True)
@@ -1697,7 +1697,7 @@ Public Class TreatmentCalc
                             iStepCounter = iStepCounter + 1
                             objReportGateway.InsertIntoMaintenanceProgram(iStepCounter, "SUNDAY NIGHT: After all swimmers have finished for the day, add " & Convert.ToString(m_sngSanitiserDose) & " " & m_sSanitiserUnits & " of ''" & LCase(PoolSanitiserTypeConversion.TypeToString(m_iSanitiserType)) & "'' into your " & PoolTypeConversion.TypeToString(m_objPool.Type) & " away from the walls.")
 
-                        Case PoolSanitiserType.Nature2
+                        Case PoolSanitiserType.NonChlorineOxidiser
                             ' Nature2 uses volume / 200 weekly (250 for volume 50000).
                             m_sngSanitiserDose = m_iVolume / 200
                             iChemicalUnit = 0
@@ -1754,7 +1754,7 @@ Public Class TreatmentCalc
                             iStepCounter = iStepCounter + 1
                             objReportGateway.InsertIntoMaintenanceProgram(iStepCounter, "SUNDAY NIGHT (and after heavy rain, topping up or heavy bather loads): After all swimmers have finished for the day, add " & Convert.ToString(m_sngSanitiserDose) & " " & m_sSanitiserUnits & " of ''" & LCase(PoolSanitiserTypeConversion.TypeToString(m_iSanitiserType)) & "'' into your " & PoolTypeConversion.TypeToString(m_objPool.Type) & " away from the walls.")
 
-                        Case PoolSanitiserType.Other
+                        Case PoolSanitiserType.Lithium
                             m_sngSanitiserDose = m_iVolume / 100
                             iChemicalUnit = 0
                             UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(m_sngSanitiserDose, iChemicalUnit, ChemicalLiquidOrDry.Dry, m_iUnitMeasureType, True)
@@ -1762,7 +1762,7 @@ Public Class TreatmentCalc
                             iStepCounter = iStepCounter + 1
                             objReportGateway.InsertIntoMaintenanceProgram(iStepCounter, "SUNDAY NIGHT: After all swimmers have finished for the day, add " & Convert.ToString(m_sngSanitiserDose) & " " & m_sSanitiserUnits & " of ''" & LCase(PoolSanitiserTypeConversion.TypeToString(m_iSanitiserType)) & "'' into your " & PoolTypeConversion.TypeToString(m_objPool.Type) & " away from the walls.")
 
-                        Case PoolSanitiserType.LimeSodaAsh
+                        Case PoolSanitiserType.Peroxide
                             m_sngSanitiserDose = m_iVolume / 100
                             iChemicalUnit = 0
                             UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(m_sngSanitiserDose, iChemicalUnit, ChemicalLiquidOrDry.Dry, m_iUnitMeasureType, True)
@@ -1770,7 +1770,7 @@ Public Class TreatmentCalc
                             iStepCounter = iStepCounter + 1
                             objReportGateway.InsertIntoMaintenanceProgram(iStepCounter, "SUNDAY NIGHT: After all swimmers have finished for the day, add " & Convert.ToString(m_sngSanitiserDose) & " " & m_sSanitiserUnits & " of ''" & LCase(PoolSanitiserTypeConversion.TypeToString(m_iSanitiserType)) & "'' into your " & PoolTypeConversion.TypeToString(m_objPool.Type) & " away from the walls.")
 
-                        Case PoolSanitiserType.Nature2
+                        Case PoolSanitiserType.NonChlorineOxidiser
                             m_sngSanitiserDose = m_iVolume / 200
                             iChemicalUnit = 0
                             UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(m_sngSanitiserDose, iChemicalUnit, ChemicalLiquidOrDry.Dry, m_iUnitMeasureType, True)
@@ -1942,7 +1942,7 @@ Public Class TreatmentCalc
                 ' The wait is 2 seconds per metre of distance, expressed as 2 seconds per 3.3
                 ' feet for imperial users.
                 Select Case m_iUnitMeasureType
-                    Case UnitMeasureType.USImperial, UnitMeasureType.AustralianImperial
+                    Case UnitMeasureType.USImperial, UnitMeasureType.Imperial
                         sType = sType & "2 seconds per 3.3 feet"
                     Case Else
                         sType = sType & "2 seconds per metre"
@@ -1976,9 +1976,9 @@ Public Class TreatmentCalc
                 ' The valve wording follows the filter type; a pool with no recorded filter
                 ' gets the generic wording.
                 Select Case m_iFilterType
-                    Case EquipmentType.CartridgeFilter
+                    Case EquipmentType.FilterCartridge
                         sType = sType & " Turn your pump on."
-                    Case EquipmentType.SandFilter, EquipmentType.DEFilter
+                    Case EquipmentType.FilterSand, EquipmentType.FilterDE
                         sType = sType & " Turn your filter valve to ''recirculate'' and turn the pump on."
                     Case Else
                         sType = sType & " Turn any filter valves that you may have to ''recirculate'' and turn your pump on."
@@ -2048,13 +2048,13 @@ Public Class TreatmentCalc
 
             Case DoBlackSpotType.SprinkleSanitiser
                 Select Case m_objWaterTest.WaterAppearance
-                    Case TestWaterAppearance.HazyOrCloudy
+                    Case TestWaterAppearance.BlackSpotAlgaeLight
                         ' Fixed dry amounts in the smallest metric measure: 500 for hazy, 1000
                         ' for very hazy, 2000 for deserted water.
                         sngDose = 500
-                    Case TestWaterAppearance.VeryOrExtremelyHazy
+                    Case TestWaterAppearance.BlackSpotAlgaeMedium
                         sngDose = 1000
-                    Case TestWaterAppearance.DesertedPool
+                    Case TestWaterAppearance.BlackSpotAlgaeHeavy
                         sngDose = 2000
                 End Select
                 UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngDose, iChemicalUnit, ChemicalLiquidOrDry.Dry, m_iUnitMeasureType, True)
@@ -2067,7 +2067,7 @@ Public Class TreatmentCalc
 
                     ' These surfaces are scrubbed with a stainless steel brush; all others
                     ' with a nylon brush.
-                    Case PoolSurface.StainlessSteel, PoolSurface.Pebblecrete, PoolSurface.Glass, PoolSurface.Tiled, PoolSurface.LimestonePaintedOrRendered
+                    Case PoolSurface.Concrete, PoolSurface.Pebbled, PoolSurface.Marbled, PoolSurface.Tiled, PoolSurface.Quartzon
                         sProduct = sProduct & "stainless steel brush."
 
                     Case Else
@@ -2082,7 +2082,7 @@ Public Class TreatmentCalc
                 ' water.
                 sngDose = 500
                 Select Case m_objWaterTest.WaterAppearance
-                    Case TestWaterAppearance.HazyOrCloudy
+                    Case TestWaterAppearance.BlackSpotAlgaeLight
                         UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngDose, iChemicalUnit, ChemicalLiquidOrDry.Liquid, m_iUnitMeasureType, True)
                         sProduct = sProduct & sngDose & " " & ChemicalUnitConversion.TypeToAbbrevString(iChemicalUnit)
                         If m_bBlackSpotAlgaecidePresent Then
@@ -2091,7 +2091,7 @@ Public Class TreatmentCalc
                             sProduct = sProduct & " of ''black spot algaecide (organic copper algaecide - cupric ammonium complex)''"
                         End If
 
-                    Case TestWaterAppearance.VeryOrExtremelyHazy
+                    Case TestWaterAppearance.BlackSpotAlgaeMedium
                         sngDose = sngDose * 2
                         UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngDose, iChemicalUnit, ChemicalLiquidOrDry.Liquid, m_iUnitMeasureType, True)
                         sProduct = sProduct & sngDose & " " & ChemicalUnitConversion.TypeToAbbrevString(iChemicalUnit)
@@ -2101,7 +2101,7 @@ Public Class TreatmentCalc
                             sProduct = sProduct & " of ''black spot algaecide (organic copper algaecide - cupric ammonium complex)''"
                         End If
 
-                    Case TestWaterAppearance.DesertedPool
+                    Case TestWaterAppearance.BlackSpotAlgaeHeavy
                         sngDose = sngDose * 2
                         UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngDose, iChemicalUnit, ChemicalLiquidOrDry.Liquid, m_iUnitMeasureType, True)
                         sProduct = sProduct & sngDose & " " & ChemicalUnitConversion.TypeToAbbrevString(iChemicalUnit)
@@ -2117,7 +2117,7 @@ Public Class TreatmentCalc
                 Return sProduct
 
             Case DoBlackSpotType.Maintenance
-                If m_objWaterTest.WaterAppearance = TestWaterAppearance.DesertedPool Then
+                If m_objWaterTest.WaterAppearance = TestWaterAppearance.BlackSpotAlgaeHeavy Then
                     sProduct = "Add a weekly maintenance dose of "
                     ' 0.002 × volume, so 100 for volume 50000.
                     sngDose = 0.002 * m_iVolume
@@ -2170,7 +2170,7 @@ Public Class TreatmentCalc
                 sProduct = ChemicalUnitConversion.TypeToAbbrevString(iChemicalUnit)
                 sStringTemp = sStringTemp & sngDose & " " & sProduct & " of ''" & LCase(PoolAcidTypeConversion.TypeToString(m_objPool.AcidType)) & _
                     "'' to a bucket of water and distribute around your " & LCase(PoolTypeConversion.TypeToString(m_objPool.Type)) & _
-                    " away from the walls.  The black " & LCase(TestWaterAppearanceConversion.TypeToString(TestWaterAppearance.SaltWaterPool)) & _
+                    " away from the walls.  The black " & LCase(TestWaterAppearanceConversion.TypeToString(TestWaterAppearance.Osmosis)) & _
                     " spots will fade over the next 2 to 4 weeks.  <br>DO NOT SWIM in your " & LCase(PoolTypeConversion.TypeToString(m_objPool.Type)) & _
                     " until the water has been rebalanced which should be done in 4 weeks or just before summer."
                 Return sStringTemp
@@ -2213,7 +2213,7 @@ Public Class TreatmentCalc
             Case DoClarifierType.Balance
                 ' Dull white water ignores the doubled standard dose and uses 0.02 × volume
                 ' instead, for example 800 for volume 40000.
-                If m_objWaterTest.WaterAppearance = TestWaterAppearance.DullWhiteSuspension Then
+                If m_objWaterTest.WaterAppearance = TestWaterAppearance.Cloudy Then
                     m_sngClarifierDose = 0.02 * Me.m_iVolume
                     Call UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(m_sngClarifierDose, iChemicalUnit, ChemicalLiquidOrDry.Liquid, m_iUnitMeasureType, True)
                     Me.m_sClarifierUnits = ChemicalUnitConversion.TypeToAbbrevString(iChemicalUnit)
@@ -2254,7 +2254,7 @@ Public Class TreatmentCalc
                 ' Reached with a dose of 0 only when no doubled amount was set earlier. A
                 ' named product then gets twice its standard dose; with no name, generic
                 ' wording is used without an amount.
-                If m_sngStdAlgaecideDose = 0 And m_objWaterTest.WaterAppearance = TestWaterAppearance.StainedOrGreen Then
+                If m_sngStdAlgaecideDose = 0 And m_objWaterTest.WaterAppearance = TestWaterAppearance.GreenWalls Then
                     If m_sStdAlgaecideDesc = String.Empty Then
                         sString = "Add double the standard dose of ''algaecide'' into your " & PoolTypeConversion.TypeToString(m_objPool.Type) & " and broom the walls.  NO SWIMMING for 24 hours."
                     Else
@@ -2378,7 +2378,7 @@ Public Class TreatmentCalc
                 Return sString
 
             Case DoSanitiserType.Balance
-                If m_objPool.Type = PoolType.Sportspool Then
+                If m_objPool.Type = PoolType.Spa Then
                     sString = "Add "
                     sString = sString & m_sngSanitiserDose & " " & m_sSanitiserUnits & " of ''" & m_sSanitiserTypeName
                     sString = sString & "'' into the spa and filter for 1 hour."
@@ -2390,7 +2390,7 @@ Public Class TreatmentCalc
                 Return sString
 
             Case DoSanitiserType.GreenWaterBombDose
-                If m_objPool.Type = PoolType.Sportspool Then
+                If m_objPool.Type = PoolType.Spa Then
                     sString = "Add "
                     sString = sString & m_sngSanitiserDose & " " & m_sSanitiserUnits & " of ''" & LCase(m_sSanitiserTypeName)
                     sString = sString & "'' into the spa and filter for 1 hour."

@@ -7,7 +7,7 @@ Public Class WaterTestMgr
     ''' <summary>
     ''' Returns the id that SaveNewWaterTest gives the new record.
     ''' </summary>
-    Public Function NewWaterTest(ByVal iPoolId As Integer, ByVal iPoolSurface As PoolSurface, ByVal bPoolHaveSaltChlorinator As Boolean, Optional ByVal iWaterTestType As WaterTestType = WaterTestType.RegularTest) As Integer
+    Public Function NewWaterTest(ByVal iPoolId As Integer, ByVal iPoolSurface As PoolSurface, ByVal bPoolHaveSaltChlorinator As Boolean, Optional ByVal iWaterTestType As WaterTestType = WaterTestType.YellowTest) As Integer
         Dim iNewWaterTestId As Integer
         TraceLog.Write("Displaying Water Test Details Screen")
         TraceLog.Write("  PoolId=" + iPoolId.ToString)
@@ -79,7 +79,7 @@ Public Class WaterTestMgr
 
 
         'initialising test details form- existing water test
-        Dim FWaterTest As New FWaterTestDetails(thisWaterTest.PoolId, iPoolSurface, bPoolHaveSaltChlorinator, WaterTestType.RegularTest, m_iUnitMeasureType)
+        Dim FWaterTest As New FWaterTestDetails(thisWaterTest.PoolId, iPoolSurface, bPoolHaveSaltChlorinator, WaterTestType.YellowTest, m_iUnitMeasureType)
         TraceLog.Write("About to Load Water Test Data")
         FWaterTest.LoadWaterTestData(thisWaterTest)
         TraceLog.Write("About To ShowDialog")
