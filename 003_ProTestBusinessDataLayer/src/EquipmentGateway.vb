@@ -137,7 +137,12 @@ Public Class EquipmentGateway
         Dim iCounter, iEquipmentId As Integer
         Dim lstEquipment As New EquipmentList
 
+        ' The list is read with the dispose flag held off, so the grabber stays open for the
+        ' delete below.
+        Dim bDisposeAfterCall As Boolean = m_bDisposeImmediatelyAfterCall
+        m_bDisposeImmediatelyAfterCall = False
         lstEquipment = GetListOfEquipmentForPoolId(iPoolId)
+        m_bDisposeImmediatelyAfterCall = bDisposeAfterCall
 
         ' Pictures are removed using ids read while the rows still exist, before the pool's rows
         ' are deleted below.
