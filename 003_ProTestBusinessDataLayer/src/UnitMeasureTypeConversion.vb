@@ -236,7 +236,7 @@ Public Class UnitMeasureTypeConversion
 					' to tens, so 1234.6 becomes 1230. This happens before the 1000 test, so 1004
 					' becomes 1000 and is shown as 1.0. CLng raises OverflowException for values
 					' outside the Long range.
-					sngDose = CLng(sngDose) \ 10 * 10
+					sngDose = (CLng(sngDose) \ 10) * 10
 				End If
 
 				'if the dose is more than 1000 just convert it to kgs or l as is more useful on the tank
