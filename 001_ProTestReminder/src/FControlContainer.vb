@@ -247,7 +247,8 @@ Public Class FControlContainer
     End Sub
 
     Private Sub ReminderChecker_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ReminderCheckTimer.Tick
-        CheckReminders(False)
+        ' While "Don't Remind Me" is on, due reminders do not pop the window up.
+        If m_bRemindMe Then CheckReminders(False)
         RemindIntervalChanged(RemindInterval)
     End Sub
 

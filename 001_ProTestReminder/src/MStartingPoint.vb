@@ -22,6 +22,13 @@ Module MStartingPoint
 
         Next
 
+        ' In trace mode the data layer's (encrypted) trace lines go to the trace log file.
+        If TraceMode Then
+            ProTestBusinessDataLayer.TraceLog.Switch.Level = TraceLevel.Verbose
+            Trace.Listeners.Add(New TextWriterTraceListener(TraceLogFile))
+            Trace.AutoFlush = True
+        End If
+
         objContainerForm = New FControlContainer
         objContainerForm.ShowDialog()
         objContainerForm = Nothing

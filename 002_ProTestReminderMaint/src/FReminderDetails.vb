@@ -108,7 +108,7 @@ Partial Public Class FReminderDetails
         cmbActionType.Text = ProTestBusinessDataLayer.ReminderActionTypeConversion.TypeToString(ProTestBusinessDataLayer.ReminderActionType.OtherReminder)
 
         'default date to today
-        dtDueDate.Text = CStr(Now)
+        dtDueDate.Value = Now
 
         'populate values from the object, if passed in
         If Not objReminder Is Nothing Then
@@ -118,7 +118,7 @@ Partial Public Class FReminderDetails
                 cmbType.Text = ReminderTypeConversion.TypeToString(.Type)
                 txtDesc.Text = .Description
                 cmbActionType.Text = ProTestBusinessDataLayer.ReminderActionTypeConversion.TypeToString(.ActionType)
-                dtDueDate.Text = CStr(.DueDate)
+                dtDueDate.Value = .DueDate
             End With
         End If
     End Sub

@@ -29,9 +29,9 @@ Public Class Dialogs
                 Messages.Add(CStr(objText.GetValue(objForm)))
                 objForm.DialogResult = If(m_aAnswers.Count > 1, m_aAnswers.Dequeue(), m_aAnswers.Peek())
             ElseIf OnForm IsNot Nothing Then
-                Dim objAction As Action(Of Form) = OnForm
+                ' Run after this tick, so that a message box the action brings up is answered too.
+                objForm.BeginInvoke(OnForm, objForm)
                 OnForm = Nothing
-                objAction(objForm)
             End If
         Next
     End Sub
