@@ -160,7 +160,7 @@ Public Class WebComm
                 If bSuccess = True Then
                     iSizeOfNewZip = byPTHZip.Length
                     If iSizeOfNewZip > 0 Then
-                        objNewZipFile = New FileStream(AppPathWithLastSlash() & "PTH_Update.zip", FileMode.CreateNew, FileAccess.Write)
+                        objNewZipFile = New FileStream(AppPathWithLastSlash() & "PTH_Update.zip", FileMode.Create, FileAccess.Write)
                         objNewZipFile.Write(byPTHZip, 0, iSizeOfNewZip)
                         objNewZipFile.Close()
                         UnzipAll(AppPathWithLastSlash() & "PTH_Update.zip", AppPathWithLastSlash())

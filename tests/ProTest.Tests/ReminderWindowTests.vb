@@ -283,6 +283,15 @@ Public Class ReminderWindowTests
         End Using
     End Sub
 
+    ''' <summary>The lines of the browser stand-in's log, once it holds iCount of them.</summary>
+    Private Shared Function Opened(ByVal iCount As Integer) As String()
+        Dim dtEnd As Date = Now.AddSeconds(10)
+        Do Until (File.Exists("browser.log") AndAlso File.ReadAllLines("browser.log").Length >= iCount) OrElse Now > dtEnd
+            Threading.Thread.Sleep(100)
+        Loop
+        Return File.ReadAllLines("browser.log")
+    End Function
+
     <Test>
     Public Sub TheBannerOpensTheShopForTheClientsCountry()
         Dim sBrowser As String = Path.GetFullPath(Path.Combine(TestContext.CurrentContext.TestDirectory, "..", "..", "..", "..", "..", "stubs", "browser"))
@@ -292,17 +301,14 @@ Public Class ReminderWindowTests
             Using objContainer As New FControlContainer()
                 objContainer.ShowReminders(Nothing, EventArgs.Empty)
                 Handle(Window(objContainer), "picBanner_Click")
+                CollectionAssert.AreEqual({"http://au.poolshop.example"}, Opened(1))
                 SaveClient(sCountry:="New Zealand")
                 Handle(Window(objContainer), "picBanner_Click")
+                CollectionAssert.AreEqual({"http://au.poolshop.example", "http://www.poolshop.example"}, Opened(2))
             End Using
         Finally
             Environment.SetEnvironmentVariable("PATH", sPath)
         End Try
-        Dim dtEnd As Date = Now.AddSeconds(10)
-        Do Until (File.Exists("browser.log") AndAlso File.ReadAllLines("browser.log").Length = 2) OrElse Now > dtEnd
-            Threading.Thread.Sleep(100)
-        Loop
-        CollectionAssert.AreEqual({"http://au.poolshop.example", "http://www.poolshop.example"}, File.ReadAllLines("browser.log"))
     End Sub
 
 End Class
