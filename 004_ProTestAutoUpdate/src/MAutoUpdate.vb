@@ -62,13 +62,13 @@ Module MAutoUpdate
 
         If GotoReminder Then
             If GotoClient Then
-                System.Diagnostics.Process.Start("PTR.exe", "\trace")
+                System.Diagnostics.Process.Start("PTR.exe", "/trace")
             Else
                 System.Diagnostics.Process.Start("PTR.exe")
             End If
         Else
             If GotoClient Then
-                System.Diagnostics.Process.Start("PT.exe", "\trace")
+                System.Diagnostics.Process.Start("PT.exe", "/trace")
             Else
                 System.Diagnostics.Process.Start("PT.exe")
             End If
