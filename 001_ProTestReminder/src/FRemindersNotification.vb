@@ -253,11 +253,11 @@ Partial Public Class FRemindersNotification
                 If objReminder.ActionType = ReminderActionType.BasicWaterTestReminder Then
                     ' A new blank water test
                     iWaterTestId = objWaterTestMgr.NewWaterTest(iPoolId, _
-                                            CType(bIsSaltChlorinator, PoolSurface), _
+                                            New PoolGateway(True).GetPoolFromId(iPoolId).Surface, _
                                             True, WaterTestType.YellowTest)
                 Else
                     ' A blank water test in the form of an existing water test
-                    iWaterTestId = objWaterTestMgr.NewWaterTest(iPoolId, CType(bIsSaltChlorinator, PoolSurface), True, WaterTestType.YellowTest)
+                    iWaterTestId = objWaterTestMgr.NewWaterTest(iPoolId, New PoolGateway(True).GetPoolFromId(iPoolId).Surface, True, WaterTestType.YellowTest)
                 End If
 
 

@@ -41,7 +41,7 @@ Public Class FSelectPool
             cmbPoolList.Focus()
         Else
             m_mbrResponse = MsgBoxResult.Ok
-            Me.Hide()
+            Me.Close()
         End If
 
     End Sub
@@ -50,7 +50,7 @@ Public Class FSelectPool
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
         m_mbrResponse = MsgBoxResult.Cancel
 
-        Me.Hide()
+        Me.Close()
     End Sub
 
 End Class

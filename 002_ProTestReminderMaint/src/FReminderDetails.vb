@@ -143,14 +143,14 @@ Partial Public Class FReminderDetails
 
         m_mbrResponse = MsgBoxResult.Ok
 
-        ' Hiding ends ShowDialog without disposing the form, so the caller can still read the
-        ' properties.
-        Me.Hide()
+        ' Closing ends ShowDialog without disposing the form, so the caller can still read the
+        ' properties (Hide would leave the other windows disabled under Mono).
+        Me.Close()
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
         m_mbrResponse = MsgBoxResult.Cancel
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Private Sub txtDesc_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtDesc.TextChanged

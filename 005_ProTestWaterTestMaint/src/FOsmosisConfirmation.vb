@@ -56,32 +56,33 @@ Public Class FOsmosisConfirmation
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
         m_mbrResponse = MsgBoxResult.Cancel
-        ' Hide keeps the form and its Response readable by the caller after the dialog goes away.
-        Me.Hide()
+        ' Closing a dialog shown with ShowDialog does not dispose it, so its Response stays readable
+        ' by the caller (Hide would leave the other windows disabled under Mono).
+        Me.Close()
     End Sub
 
     Private Sub btnOsmosis_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOsmosis.Click
         m_iSelectedTestWaterAppearance = TestWaterAppearance.Osmosis
         m_mbrResponse = MsgBoxResult.Ok
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Private Sub btnBlackSpotAlgaeLight_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBlackSpotAlgaeLight.Click
         m_iSelectedTestWaterAppearance = TestWaterAppearance.BlackSpotAlgaeLight
         m_mbrResponse = MsgBoxResult.Ok
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Private Sub btnBlackSpotAlgaeMedium_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBlackSpotAlgaeMedium.Click
         m_iSelectedTestWaterAppearance = TestWaterAppearance.BlackSpotAlgaeMedium
         m_mbrResponse = MsgBoxResult.Ok
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Private Sub btnBlackSpotAlgaeHeavy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBlackSpotAlgaeHeavy.Click
         m_iSelectedTestWaterAppearance = TestWaterAppearance.BlackSpotAlgaeHeavy
         m_mbrResponse = MsgBoxResult.Ok
-        Me.Hide()
+        Me.Close()
     End Sub
 
 End Class

@@ -439,8 +439,9 @@ Partial Public Class FWaterTestDetails
             Me.txtSaltLevel.Focus()
         Else
             m_mbrResponse = MsgBoxResult.Ok
-            ' Hide keeps the form alive, so the caller can still read the properties after this.
-            Me.Hide()
+            ' Closing a dialog shown with ShowDialog does not dispose it, so the caller can still read
+            ' the properties after this (Hide would leave the other windows disabled under Mono).
+            Me.Close()
         End If
     End Sub
     ''' <summary>
@@ -448,7 +449,7 @@ Partial Public Class FWaterTestDetails
     ''' </summary>
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
         m_mbrResponse = MsgBoxResult.Cancel
-        Me.Hide()
+        Me.Close()
     End Sub
 #End Region
 

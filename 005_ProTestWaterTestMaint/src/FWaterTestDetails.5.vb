@@ -321,8 +321,8 @@ Partial Public Class FWaterTestDetails
     Private Sub cmbWaterAppearance_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbWaterAppearance.SelectedIndexChanged
         If m_bCancelWaterAppearanceSelectedIndexChanged Then Exit Sub
         If (m_iPoolSurface = PoolSurface.FibreGlass) Then
-            ' The osmosis dialog is offered only on a plaster surface and only for the three mild
-            ' algae appearances. If it is not closed with Ok, the appearance stays as picked.
+            ' The osmosis dialog is offered only on a fibreglass surface and only for the three black
+            ' spot algae appearances. If it is not closed with Ok, the appearance stays as picked.
             If cmbWaterAppearance.Text = ProTestBusinessDataLayer.TestWaterAppearanceConversion.TypeToString(TestWaterAppearance.BlackSpotAlgaeLight) Or _
                cmbWaterAppearance.Text = ProTestBusinessDataLayer.TestWaterAppearanceConversion.TypeToString(TestWaterAppearance.BlackSpotAlgaeMedium) Or _
                cmbWaterAppearance.Text = ProTestBusinessDataLayer.TestWaterAppearanceConversion.TypeToString(TestWaterAppearance.BlackSpotAlgaeHeavy) Then

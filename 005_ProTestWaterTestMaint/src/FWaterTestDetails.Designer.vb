@@ -479,7 +479,6 @@ Partial Class FWaterTestDetails
         Me.txtSaltLevel.Name = "txtSaltLevel"
         Me.txtSaltLevel.Size = New System.Drawing.Size(56, 20)
         Me.txtSaltLevel.TabIndex = 8
-        Me.txtSaltLevel.Value = New Decimal(New Integer() {1, 0, 0, 65536})
         '
         'lblSaltLevel
         '
@@ -746,6 +745,8 @@ Partial Class FWaterTestDetails
         Me.TrackSalt.TabIndex = 465
         Me.TrackSalt.TickFrequency = 5
         Me.TrackSalt.TickStyle = System.Windows.Forms.TickStyle.TopLeft
+        ' Set once TrackSalt has its range: Mono raises ValueChanged during initialisation.
+        Me.txtSaltLevel.Value = New Decimal(New Integer() {1, 0, 0, 65536})
         '
         'Label16
         '

@@ -5,7 +5,7 @@ Public Class WaterTestMgr
     Private m_iUnitMeasureType As UnitMeasureType
 
     ''' <summary>
-    ''' Returns the id that SaveNewWaterTest gives the new record.
+    ''' Returns the id that SaveNewWaterTest gives the new record, or 0 when the form was cancelled.
     ''' </summary>
     Public Function NewWaterTest(ByVal iPoolId As Integer, ByVal iPoolSurface As PoolSurface, ByVal bPoolHaveSaltChlorinator As Boolean, Optional ByVal iWaterTestType As WaterTestType = WaterTestType.YellowTest) As Integer
         Dim iNewWaterTestId As Integer
@@ -25,6 +25,9 @@ Public Class WaterTestMgr
         'display water test screen
         TraceLog.Write("About To ShowDialog")
         FWaterTest.ShowDialog()
+
+        ' Nothing is saved unless the form was closed with OK, as ReminderMgr.NewReminder does.
+        If FWaterTest.Response <> MsgBoxResult.Ok Then Return 0
 
         'create new test from test details form values
         Dim PoolManager As New PoolGateway(True)
@@ -88,7 +91,7 @@ Public Class WaterTestMgr
 
         ' Only an OK result writes the edited values back. Any other result returns False and
         ' leaves the stored test unchanged.
-        If FWaterTest.DialogResult = Windows.Forms.DialogResult.OK Then
+        If FWaterTest.Response = MsgBoxResult.Ok Then
 
             'update test from test details form values
             Dim PoolManager As New PoolGateway(True)

@@ -92,16 +92,15 @@ Namespace CrystalReports.Engine
             Next
             For Each objTable As Table In Database.Tables
                 If objTable.Data Is Nothing Then Continue For
-                Dim aRows() As DataRow = objTable.Data.Select("", If(objTable.Data.Columns.Contains("OrderNum"), "OrderNum", ""))
-                If aRows.Length = 0 Then Continue For
-                sb.AppendLine().AppendLine(objTable.Name)
-                For Each objRow As DataRow In aRows
+                Dim aLines As New List(Of String)
+                For Each objRow As DataRow In objTable.Data.Select("", If(objTable.Data.Columns.Contains("OrderNum"), "OrderNum", ""))
                     Dim aText As New List(Of String)
                     For Each objColumn As DataColumn In objTable.Data.Columns
                         If Not TypeOf objRow(objColumn) Is Byte() Then aText.Add(objRow(objColumn).ToString().Trim())
                     Next
-                    If aText.Count > 0 Then sb.AppendLine(String.Join(" ", aText))
+                    If aText.Count > 0 Then aLines.Add(String.Join(" ", aText))
                 Next
+                If aLines.Count > 0 Then sb.AppendLine().AppendLine(objTable.Name).AppendLine(String.Join(Environment.NewLine, aLines))
             Next
             Return sb.ToString()
         End Function

@@ -2,7 +2,8 @@ Imports System.IO
 
 ''' <summary>
 ''' Base of the tests that touch data: each test runs in a folder of its own holding fresh copies
-''' of the databases the build made, as the programs find them in their current directory.
+''' of the databases the build made and the report images, as the programs find them in their
+''' current directory.
 ''' </summary>
 Public MustInherit Class DatabaseTest
 
@@ -14,8 +15,9 @@ Public MustInherit Class DatabaseTest
         m_sStartFolder = Environment.CurrentDirectory
         Folder = Path.Combine(Path.GetTempPath(), "protest-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(Folder)
-        For Each sFile As String In New String() {"ProTest.mdb", "Globals.mdb"}
-            File.Copy(Path.Combine(TestContext.CurrentContext.TestDirectory, sFile), Path.Combine(Folder, sFile))
+        Dim sProgramFolder As String = TestContext.CurrentContext.TestDirectory
+        For Each sFile As String In Directory.GetFiles(sProgramFolder, "*.jpg").Concat({"ProTest.mdb", "Globals.mdb"})
+            File.Copy(Path.Combine(sProgramFolder, sFile), Path.Combine(Folder, Path.GetFileName(sFile)))
         Next
         Environment.CurrentDirectory = Folder
     End Sub

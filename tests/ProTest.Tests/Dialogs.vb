@@ -22,18 +22,18 @@ Public Class Dialogs
     Public Property OnForm As Action(Of Form)
 
     Private Sub Answer(ByVal sender As Object, ByVal e As EventArgs)
-        For Each objForm As Form In Application.OpenForms.Cast(Of Form).ToList()
-            If Not objForm.Visible OrElse Not objForm.Modal Then Continue For
-            If objForm.GetType().Name = "MessageBoxForm" Then
-                Dim objText As FieldInfo = objForm.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-                Messages.Add(CStr(objText.GetValue(objForm)))
-                objForm.DialogResult = If(m_aAnswers.Count > 1, m_aAnswers.Dequeue(), m_aAnswers.Peek())
-            ElseIf OnForm IsNot Nothing Then
-                ' Run after this tick, so that a message box the action brings up is answered too.
-                objForm.BeginInvoke(OnForm, objForm)
-                OnForm = Nothing
-            End If
-        Next
+        ' Only the newest modal window is the one a user could click.
+        Dim objForm As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Visible AndAlso f.Modal)
+        If objForm Is Nothing Then Return
+        If objForm.GetType().Name = "MessageBoxForm" Then
+            Dim objText As FieldInfo = objForm.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+            Messages.Add(CStr(objText.GetValue(objForm)))
+            objForm.DialogResult = If(m_aAnswers.Count > 1, m_aAnswers.Dequeue(), m_aAnswers.Peek())
+        ElseIf OnForm IsNot Nothing Then
+            ' Run after this tick, so that a message box the action brings up is answered too.
+            objForm.BeginInvoke(OnForm, objForm)
+            OnForm = Nothing
+        End If
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

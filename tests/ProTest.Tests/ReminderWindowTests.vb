@@ -199,6 +199,7 @@ Public Class ReminderWindowTests
                                     End Sub
                 Click(objWindow, "btnAddReminder")
                 Assert.AreEqual("FReminderDetails", sForm)
+                Assert.IsTrue(objWindow.Enabled, "the window is usable again")
                 Assert.AreEqual("Please select a reminder type.", objDialogs.Messages.Single())
             End Using
             Dim objNew As ListViewItem = Rows(objWindow).Cast(Of ListViewItem).Single(Function(i) i.SubItems(1).Text = "Top up salt")

@@ -1,0 +1,97 @@
+Imports ProTestWaterTestMaint
+
+''' <summary>The water test jobs of 005: new and edited tests through WaterTestMgr and FWaterTestDetails, and the osmosis check.</summary>
+<TestFixture>
+Public Class WaterTestTests
+    Inherits DatabaseTest
+
+    Private m_iPoolId As Integer
+
+    <SetUp>
+    Public Sub SavePoolWithClient()
+        SaveClient()
+        SaveGeneralInfo()
+        m_iPoolId = SavePool("Glass", PoolSurface.FibreGlass)
+    End Sub
+
+    Private Shared Function Find(Of T As Control)(ByVal objForm As Form, ByVal sName As String) As T
+        Return ReminderWindowTests.Find(Of T)(objForm, sName)
+    End Function
+
+    ''' <summary>Fills the water test form as a user would: the appearance and the pH, then OK.</summary>
+    Friend Shared Sub FillTest(ByVal objForm As Form, ByVal sAppearance As String, ByVal dPH As Decimal)
+        Find(Of ComboBox)(objForm, "cmbWaterAppearance").SelectedItem = sAppearance
+        Find(Of NumericUpDown)(objForm, "txtpH").Value = dPH
+        Find(Of Button)(objForm, "btnOK").PerformClick()
+    End Sub
+
+    <Test>
+    Public Sub ANewTestIsSavedOnOKAndNotWhenCancelled()
+        Dim objManager As New WaterTestMgr(UnitMeasureType.Metric)
+        Using objDialogs As New Dialogs()
+            objDialogs.OnForm = Sub(f) Find(Of Button)(f, "btnCancel").PerformClick()
+            Assert.AreEqual(0, objManager.NewWaterTest(m_iPoolId, PoolSurface.FibreGlass, False))
+            Assert.AreEqual(0, New WaterTestGateway(True).GetListOfWaterTestsForPoolId(m_iPoolId).Count)
+
+            objDialogs.OnForm = Sub(f)
+                                    ' No appearance: refused, the form stays.
+                                    Find(Of Button)(f, "btnOK").PerformClick()
+                                    objDialogs.OnForm = Sub(g) FillTest(g, "Cloudy", 7.8D)
+                                End Sub
+            Dim iTestId As Integer = objManager.NewWaterTest(m_iPoolId, PoolSurface.Concrete, False)
+            Assert.AreEqual("Please select the water appearance.", objDialogs.Messages.Single())
+            Dim objTest As WaterTest = New WaterTestGateway(True).GetWaterTestFromId(iTestId)
+            Assert.AreEqual(TestWaterAppearance.Cloudy, objTest.WaterAppearance)
+            Assert.AreEqual(7.8!, objTest.pH)
+            Assert.AreEqual(WaterTestType.YellowTest, objTest.TestType)
+            Assert.AreEqual(PoolSanitiserType.LiquidChlorine, objTest.SanitiserType)
+        End Using
+    End Sub
+
+    <Test>
+    Public Sub BlackSpotsOnFibreglassAskOsmosisOrAlgaeAndTheAnswerIsTheAppearance()
+        Dim objManager As New WaterTestMgr(UnitMeasureType.Metric)
+        Dim bEnabled As Boolean
+        Using objDialogs As New Dialogs()
+            objDialogs.OnForm = Sub(f)
+                                    objDialogs.OnForm = Sub(o) Find(Of Button)(o, "btnOsmosis").PerformClick()
+                                    Find(Of ComboBox)(f, "cmbWaterAppearance").SelectedItem = "Black Spot Algae (Light)"
+                                    bEnabled = f.Enabled
+                                    Find(Of Button)(f, "btnOK").PerformClick()
+                                End Sub
+            Dim iTestId As Integer = objManager.NewWaterTest(m_iPoolId, PoolSurface.FibreGlass, False)
+            Assert.IsTrue(bEnabled)
+            Assert.AreEqual(TestWaterAppearance.Osmosis, New WaterTestGateway(True).GetWaterTestFromId(iTestId).WaterAppearance)
+        End Using
+    End Sub
+
+    <Test>
+    Public Sub ADueWaterTestReminderLeadsToTheSavedTestAndItsReport()
+        Dim sReport As String = ""
+        Using objContainer As New ProTestReminder.FControlContainer()
+            objContainer.ShowReminders(Nothing, EventArgs.Empty)
+            Dim objWindow As Form = CType(ReminderWindowTests.Member(objContainer, "m_frmReminderNotify"), Form)
+            Dim objList As ListView = Find(Of ListView)(objWindow, "lvwReminderList")
+            objList.Items.Cast(Of ListViewItem).First(Function(i) i.SubItems(1).Text = "System - Basic Water Test Due").Selected = True
+            Assert.AreEqual("Do &Water Test...", Find(Of Button)(objWindow, "btnAction").Text)
+            Using objDialogs As New Dialogs()
+                objDialogs.OnForm = Sub(f)
+                                        objDialogs.OnForm = Sub(g)
+                                                                Dim dtEnd As Date = Now.AddSeconds(30)
+                                                                Do While g.Controls.Find("pnlProgress", True)(0).Visible AndAlso Now < dtEnd
+                                                                    Application.DoEvents()
+                                                                Loop
+                                                                sReport = CType(ReminderWindowTests.Member(g, "CrystalReportViewer1"), CrystalDecisions.Windows.Forms.CrystalReportViewer).ReportText
+                                                                g.Close()
+                                                            End Sub
+                                        FillTest(f, "Cloudy", 7.4D)
+                                    End Sub
+                Find(Of Button)(objWindow, "btnAction").PerformClick()
+            End Using
+        End Using
+        Assert.AreEqual(TestWaterAppearance.Cloudy, New WaterTestGateway(True).GetListOfWaterTestsForPoolId(m_iPoolId)(0).WaterAppearance)
+        StringAssert.Contains("sName: Pat O'Brien", sReport)
+        StringAssert.Contains("STEP 1:", sReport)
+    End Sub
+
+End Class
