@@ -49,6 +49,30 @@ Public Class WaterTestTests
     End Sub
 
     <Test>
+    Public Sub AnEditIsSavedOnOKAndNotWhenCancelled()
+        Dim iTestId As Integer = New WaterTestGateway(True).SaveNewWaterTest(New WaterTest() With {.PoolId = m_iPoolId, .TestDate = Today, _
+            .WaterAppearance = TestWaterAppearance.Clear, .pH = 7.2!, .TotalAlkalinity = 100, .TestType = WaterTestType.SilverTest})
+        Dim objManager As New WaterTestMgr(UnitMeasureType.Metric)
+        Using objDialogs As New Dialogs()
+            objDialogs.OnForm = Sub(f)
+                                    Find(Of NumericUpDown)(f, "txtpH").Value = 7.9D
+                                    Find(Of Button)(f, "btnCancel").PerformClick()
+                                End Sub
+            Assert.IsFalse(objManager.EditWaterTest(iTestId, PoolSurface.FibreGlass, False))
+            Assert.AreEqual(7.2!, New WaterTestGateway(True).GetWaterTestFromId(iTestId).pH)
+
+            objDialogs.OnForm = Sub(f)
+                                    Assert.AreEqual("AquaChek SILVER Test Strips", Find(Of ComboBox)(f, "cmbTestType").Text)
+                                    FillTest(f, "Green Walls", 7.9D)
+                                End Sub
+            Assert.IsTrue(objManager.EditWaterTest(iTestId, PoolSurface.FibreGlass, False))
+        End Using
+        Dim objTest As WaterTest = New WaterTestGateway(True).GetWaterTestFromId(iTestId)
+        Assert.AreEqual(7.9!, objTest.pH)
+        Assert.AreEqual(TestWaterAppearance.GreenWalls, objTest.WaterAppearance)
+    End Sub
+
+    <Test>
     Public Sub BlackSpotsOnFibreglassAskOsmosisOrAlgaeAndTheAnswerIsTheAppearance()
         Dim objManager As New WaterTestMgr(UnitMeasureType.Metric)
         Dim bEnabled As Boolean
