@@ -16,12 +16,34 @@ Namespace CrystalReports.Engine
         Public ReadOnly Property SectionFormat As New SectionFormat
     End Class
 
-    Public Class Table
+    ''' <summary>A report object found by its name.</summary>
+    Public MustInherit Class NamedObject
         Public ReadOnly Property Name As String
+
+        Protected Sub New(ByVal sName As String)
+            Name = sName
+        End Sub
+    End Class
+
+    ''' <summary>A collection whose items are found by name; an unknown name throws.</summary>
+    Public Class NamedObjects(Of T As NamedObject)
+        Inherits List(Of T)
+
+        Default Public Overloads ReadOnly Property Item(ByVal sName As String) As T
+            Get
+                Dim objItem As T = Find(Function(o) String.Equals(o.Name, sName, StringComparison.OrdinalIgnoreCase))
+                If objItem Is Nothing Then Throw New ArgumentException("Invalid name: " & sName)
+                Return objItem
+            End Get
+        End Property
+    End Class
+
+    Public Class Table
+        Inherits NamedObject
         Public Property Data As DataTable
 
         Public Sub New(ByVal sName As String)
-            Name = sName
+            MyBase.New(sName)
         End Sub
 
         ''' <summary>The table takes the DataSet's table of its own name.</summary>
@@ -31,15 +53,7 @@ Namespace CrystalReports.Engine
     End Class
 
     Public Class Tables
-        Inherits List(Of Table)
-
-        Default Public Overloads ReadOnly Property Item(ByVal sName As String) As Table
-            Get
-                Dim objTable As Table = Find(Function(t) String.Equals(t.Name, sName, StringComparison.OrdinalIgnoreCase))
-                If objTable Is Nothing Then Throw New ArgumentException("Invalid table name: " & sName)
-                Return objTable
-            End Get
-        End Property
+        Inherits NamedObjects(Of Table)
     End Class
 
     Public Class Database
@@ -47,11 +61,11 @@ Namespace CrystalReports.Engine
     End Class
 
     Public Class FormulaFieldDefinition
-        Public ReadOnly Property Name As String
+        Inherits NamedObject
         Public Property Text As String = ""
 
         Public Sub New(ByVal sName As String)
-            Name = sName
+            MyBase.New(sName)
         End Sub
 
         ''' <summary>The value of the formula: a ToText ('...') string literal, with '' for a quote.</summary>
@@ -65,15 +79,7 @@ Namespace CrystalReports.Engine
     End Class
 
     Public Class FormulaFieldDefinitions
-        Inherits List(Of FormulaFieldDefinition)
-
-        Default Public Overloads ReadOnly Property Item(ByVal sName As String) As FormulaFieldDefinition
-            Get
-                Dim objField As FormulaFieldDefinition = Find(Function(f) String.Equals(f.Name, sName, StringComparison.OrdinalIgnoreCase))
-                If objField Is Nothing Then Throw New ArgumentException("Invalid field name: " & sName)
-                Return objField
-            End Get
-        End Property
+        Inherits NamedObjects(Of FormulaFieldDefinition)
     End Class
 
     Public Class DataDefinition
