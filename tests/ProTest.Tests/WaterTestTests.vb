@@ -99,23 +99,29 @@ Public Class WaterTestTests
             objList.Items.Cast(Of ListViewItem).First(Function(i) i.SubItems(1).Text = "System - Basic Water Test Due").Selected = True
             Assert.AreEqual("Do &Water Test...", Find(Of Button)(objWindow, "btnAction").Text)
             Using objDialogs As New Dialogs()
+                Dim objReport As Action(Of Form) = Sub(g)
+                                                       Dim dtEnd As Date = Now.AddSeconds(30)
+                                                       Do While g.Controls.Find("pnlProgress", True)(0).Visible AndAlso Now < dtEnd
+                                                           Application.DoEvents()
+                                                       Loop
+                                                       sReport = CType(ReminderWindowTests.Member(g, "CrystalReportViewer1"), CrystalDecisions.Windows.Forms.CrystalReportViewer).ReportText
+                                                       g.Close()
+                                                   End Sub
+                ' The pool is fibreglass: black spots bring up the osmosis check, answered "osmosis".
                 objDialogs.OnForm = Sub(f)
-                                        objDialogs.OnForm = Sub(g)
-                                                                Dim dtEnd As Date = Now.AddSeconds(30)
-                                                                Do While g.Controls.Find("pnlProgress", True)(0).Visible AndAlso Now < dtEnd
-                                                                    Application.DoEvents()
-                                                                Loop
-                                                                sReport = CType(ReminderWindowTests.Member(g, "CrystalReportViewer1"), CrystalDecisions.Windows.Forms.CrystalReportViewer).ReportText
-                                                                g.Close()
+                                        objDialogs.OnForm = Sub(o)
+                                                                objDialogs.OnForm = objReport
+                                                                Find(Of Button)(o, "btnOsmosis").PerformClick()
                                                             End Sub
-                                        FillTest(f, "Cloudy", 7.4D)
+                                        FillTest(f, "Black Spot Algae (Light)", 7.4D)
                                     End Sub
                 Find(Of Button)(objWindow, "btnAction").PerformClick()
             End Using
         End Using
-        Assert.AreEqual(TestWaterAppearance.Cloudy, New WaterTestGateway(True).GetListOfWaterTestsForPoolId(m_iPoolId)(0).WaterAppearance)
+        Assert.AreEqual(TestWaterAppearance.Osmosis, New WaterTestGateway(True).GetListOfWaterTestsForPoolId(m_iPoolId)(0).WaterAppearance)
+        StringAssert.Contains("sReportTitle: Osmosis Treatment", sReport)
         StringAssert.Contains("sName: Pat O'Brien", sReport)
-        StringAssert.Contains("STEP 1:", sReport)
+        StringAssert.Contains("1 STEP 1: WARNING :This treatment should only be done during the winter months.", sReport)
     End Sub
 
 End Class
