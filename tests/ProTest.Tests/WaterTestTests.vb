@@ -73,6 +73,32 @@ Public Class WaterTestTests
     End Sub
 
     <Test>
+    Public Sub TheKitChoiceSetsTheReadingsAndTheSlidersSetTheBoxes()
+        Call New EquipmentGateway(True).SaveNewEquipment("P-Glass", New Equipment() With {.PoolId = m_iPoolId, .Type = EquipmentType.ChlorinatorSalt, .SaltLevel = 0.5!, .DateNew = Today})
+        Using objForm As New FWaterTestDetails(m_iPoolId, PoolSurface.FibreGlass, True, WaterTestType.YellowTest, UnitMeasureType.Metric)
+            objForm.LoadWaterTestData(Nothing)
+            objForm.Show()
+            Dim objKit As ComboBox = Find(Of ComboBox)(objForm, "cmbTestType")
+            Assert.IsFalse(Find(Of NumericUpDown)(objForm, "txtStabiliser").Enabled, "the yellow strips read no stabiliser")
+            Assert.IsTrue(Find(Of NumericUpDown)(objForm, "txtSaltLevel").Enabled, "a salt pool reads salt")
+            Assert.AreEqual("0.5 %", Find(Of Label)(objForm, "lblSaltIdeal").Text)
+            objKit.SelectedItem = "Liquid Test Kit"
+            Assert.IsTrue(Find(Of NumericUpDown)(objForm, "txtStabiliser").Enabled)
+            Assert.IsTrue(Find(Of NumericUpDown)(objForm, "txtSanitiser2").Enabled)
+            Assert.IsTrue(Find(Of PictureBox)(objForm, "pbLiqTest").Visible)
+            Assert.IsFalse(Find(Of PictureBox)(objForm, "pbAC_Yellow").Visible)
+            objKit.SelectedItem = "AquaChek RED Test Strips"
+            Assert.IsFalse(Find(Of NumericUpDown)(objForm, "txtSanitiser2").Enabled)
+            Assert.AreEqual("AquaCHECK - RED", Find(Of GroupBox)(objForm, "grpTest").Text)
+            Assert.AreEqual(WaterTestType.RedTest, objForm.TestType)
+
+            Find(Of TrackBar)(objForm, "TrackPH").Value = 9
+            ReminderWindowTests.Handle(objForm, "TrackPH_Scroll")
+            Assert.AreEqual("7.8", objForm.pH)
+        End Using
+    End Sub
+
+    <Test>
     Public Sub BlackSpotsOnFibreglassAskOsmosisOrAlgaeAndTheAnswerIsTheAppearance()
         Dim objManager As New WaterTestMgr(UnitMeasureType.Metric)
         Dim bEnabled As Boolean
