@@ -59,18 +59,10 @@ Namespace Global.System.Data.OleDb
             For Each sColumn As String In New String() {"TABLE_CATALOG", "TABLE_SCHEMA", "TABLE_NAME", sLast}
                 objDT.Columns.Add(sColumn, GetType(String))
             Next
-            Dim objTables As New DataTable()
-            Using objAdapter As New SqliteDataAdapter("SELECT name, type FROM sqlite_master WHERE type IN ('table', 'view')", Sqlite)
-                objAdapter.Fill(objTables)
-            End Using
-            For Each objTable As DataRow In objTables.Rows
+            For Each objTable As DataRow In Query("SELECT name, type FROM sqlite_master WHERE type IN ('table', 'view')").Rows
                 Dim sName As String = objTable(0).ToString()
                 If schema = OleDbSchemaGuid.Columns Then
-                    Dim objColumns As New DataTable()
-                    Using objAdapter As New SqliteDataAdapter("PRAGMA table_info(""" & sName & """)", Sqlite)
-                        objAdapter.Fill(objColumns)
-                    End Using
-                    For Each objColumn As DataRow In objColumns.Rows
+                    For Each objColumn As DataRow In Query("PRAGMA table_info(""" & sName & """)").Rows
                         objDT.Rows.Add(Nothing, Nothing, sName, objColumn("name").ToString())
                     Next
                 Else
@@ -86,6 +78,14 @@ Namespace Global.System.Data.OleDb
                 Next
                 objDT.AcceptChanges()
             End If
+            Return objDT
+        End Function
+
+        Private Function Query(ByVal sSQL As String) As DataTable
+            Dim objDT As New DataTable()
+            Using objAdapter As New SqliteDataAdapter(sSQL, Sqlite)
+                objAdapter.Fill(objDT)
+            End Using
             Return objDT
         End Function
     End Class

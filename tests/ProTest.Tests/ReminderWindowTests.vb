@@ -145,11 +145,7 @@ Public Class ReminderWindowTests
             End Using
             File.Copy(Path.Combine(TestContext.CurrentContext.TestDirectory, "PT.exe"), "PT.exe")
             objContainer.OpenProTest(Nothing, EventArgs.Empty)
-            Dim dtEnd As Date = Now.AddSeconds(20)
-            Do Until File.Exists("PT.started.log") OrElse Now > dtEnd
-                Threading.Thread.Sleep(100)
-            Loop
-            StringAssert.Contains("PT.exe started", File.ReadAllText("PT.started.log"))
+            StringAssert.Contains("PT.exe started", WrittenLines("PT.started.log", 1).Single())
         End Using
     End Sub
 
@@ -284,13 +280,13 @@ Public Class ReminderWindowTests
         End Using
     End Sub
 
-    ''' <summary>The lines of the browser stand-in's log, once it holds iCount of them.</summary>
-    Private Shared Function Opened(ByVal iCount As Integer) As String()
-        Dim dtEnd As Date = Now.AddSeconds(10)
-        Do Until (File.Exists("browser.log") AndAlso File.ReadAllLines("browser.log").Length >= iCount) OrElse Now > dtEnd
+    ''' <summary>The lines a started program wrote to a file, once it holds iCount of them (30 seconds at most).</summary>
+    Friend Shared Function WrittenLines(ByVal sFile As String, ByVal iCount As Integer) As String()
+        Dim dtEnd As Date = Now.AddSeconds(30)
+        Do Until (File.Exists(sFile) AndAlso File.ReadAllLines(sFile).Length >= iCount) OrElse Now > dtEnd
             Threading.Thread.Sleep(100)
         Loop
-        Return File.ReadAllLines("browser.log")
+        Return File.ReadAllLines(sFile)
     End Function
 
     <Test>
@@ -302,10 +298,10 @@ Public Class ReminderWindowTests
             Using objContainer As New FControlContainer()
                 objContainer.ShowReminders(Nothing, EventArgs.Empty)
                 Handle(Window(objContainer), "picBanner_Click")
-                CollectionAssert.AreEqual({"http://au.poolshop.example"}, Opened(1))
+                CollectionAssert.AreEqual({"http://au.poolshop.example"}, WrittenLines("browser.log", 1))
                 SaveClient(sCountry:="New Zealand")
                 Handle(Window(objContainer), "picBanner_Click")
-                CollectionAssert.AreEqual({"http://au.poolshop.example", "http://www.poolshop.example"}, Opened(2))
+                CollectionAssert.AreEqual({"http://au.poolshop.example", "http://www.poolshop.example"}, WrittenLines("browser.log", 2))
             End Using
         Finally
             Environment.SetEnvironmentVariable("PATH", sPath)

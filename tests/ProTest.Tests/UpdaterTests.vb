@@ -32,12 +32,7 @@ Public Class UpdaterTests
             Assert.IsTrue(objProcess.WaitForExit(30000))
         End Using
         Dim sLog As String = Path.Combine(m_sFolder, "PT.started.log")
-        Dim dtEnd As Date = Now.AddSeconds(30)
-        Do Until File.Exists(sLog) OrElse Now > dtEnd
-            Threading.Thread.Sleep(100)
-        Loop
-        Threading.Thread.Sleep(200)
-        Dim sStarted As String = File.ReadAllText(sLog).Trim()
+        Dim sStarted As String = ReminderWindowTests.WrittenLines(sLog, 1).Single()
         File.Delete(sLog)
         Return sStarted.Substring(sStarted.IndexOf(" "c, 11) + 1)
     End Function
