@@ -206,7 +206,8 @@ Public Class FControlContainer
         RemindersAll = RemindersDueGateway.GetListOfReminders("")
         RemindersDueGateway.Dispose()
         RemindersDueGateway = Nothing
-        If RemindersDue.Count > 0 Or bShowFormAnyway = True Then
+        ' While "Don't Remind Me" is on, due reminders do not pop the window up.
+        If (RemindersDue.Count > 0 And m_bRemindMe) Or bShowFormAnyway = True Then
             'then populate the form with ALL the reminders if there are any due
             With m_frmReminderNotify
                 .Visible = True
@@ -247,8 +248,7 @@ Public Class FControlContainer
     End Sub
 
     Private Sub ReminderChecker_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ReminderCheckTimer.Tick
-        ' While "Don't Remind Me" is on, due reminders do not pop the window up.
-        If m_bRemindMe Then CheckReminders(False)
+        CheckReminders(False)
         RemindIntervalChanged(RemindInterval)
     End Sub
 

@@ -90,7 +90,7 @@ Public Class UnitMeasureTypeConversion
 				Select Case (iUnitMeasureTypeToConvertTo)
 					Case UnitMeasureType.Metric
 						'convert the pounds into grams
-						sngAmt = sngAmt * 373.27
+						sngAmt = sngAmt * 453.59
 
 						'convert into metric
 						DoseConversionFromSmallestMetricMeasure(sngAmt, iUnits, ChemicalLiquidOrDry.Dry, iUnitMeasureTypeToConvertTo, False)

@@ -369,7 +369,7 @@ Partial Public Class TestIdeals
       ' drops the remainder, so the dose always ends on a multiple of 10. For a volume of 43,700
       ' the raw dose is 874 and becomes 870. For any volume below 475 the raw dose rounds to under
       ' 10 and becomes 0.
-      sngpHDoseWeeklyReturning = CSng(CLng(sngpHDoseWeeklyReturning) \ 10 * 10)
+      sngpHDoseWeeklyReturning = CSng((CLng(sngpHDoseWeeklyReturning) \ 10) * 10)
       'Set unit measure to weeklys testing bottle's smallest amount for unit of measure
       iChemicalUnit = ProTestBusinessDataLayer.ChemicalUnit.Grams
       ' The conversion receives the rounded gram figure, so the rounding above must stay ahead of
@@ -385,7 +385,7 @@ Partial Public Class TestIdeals
       ' Same rounding as the dry branch, applied after the 1.35 factor. For a volume of 43,000 the
       ' raw dose is 1,161 and becomes 1,160. For 50,000 it is exactly 1,350. Any volume below 352
       ' gives 0.
-      sngpHDoseWeeklyReturning = CSng(CLng(sngpHDoseWeeklyReturning) \ 10 * 10)
+      sngpHDoseWeeklyReturning = CSng((CLng(sngpHDoseWeeklyReturning) \ 10) * 10)
       'Set unit measure to weeklys testing bottle's smallest amount for unit of measure
       iChemicalUnit = ProTestBusinessDataLayer.ChemicalUnit.Grams
       ProTestBusinessDataLayer.UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iChemicalUnit, ProTestBusinessDataLayer.ChemicalLiquidOrDry.Liquid, m_iUnitMeasureType, True)
@@ -443,7 +443,7 @@ Partial Public Class TestIdeals
     If (m_objPool.AcidType = ProTestBusinessDataLayer.PoolAcidType.DryAcid) Then
       'Calculate dose for acid
       sngpHDoseWeeklyReturning = CSng((m_iVolume / 1000) * 20)
-      sngpHDoseWeeklyReturning = CSng(CLng(sngpHDoseWeeklyReturning) \ 10 * 10)
+      sngpHDoseWeeklyReturning = CSng((CLng(sngpHDoseWeeklyReturning) \ 10) * 10)
       'Set unit measure to weeklys testing bottle's smallest amount for unit of measure
       iChemicalUnit = ProTestBusinessDataLayer.ChemicalUnit.Grams
       ProTestBusinessDataLayer.UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iChemicalUnit, ProTestBusinessDataLayer.ChemicalLiquidOrDry.Dry, m_iUnitMeasureType, True)
@@ -451,7 +451,7 @@ Partial Public Class TestIdeals
     Else
       'Calculate dose for acid
       sngpHDoseWeeklyReturning = CSng((m_iVolume / 1000) * 20 * 1.35)
-      sngpHDoseWeeklyReturning = CSng(CLng(sngpHDoseWeeklyReturning) \ 10 * 10)
+      sngpHDoseWeeklyReturning = CSng((CLng(sngpHDoseWeeklyReturning) \ 10) * 10)
       'Set unit measure to weeklys testing bottle's smallest amount for unit of measure
       iChemicalUnit = ProTestBusinessDataLayer.ChemicalUnit.Grams
       ProTestBusinessDataLayer.UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iChemicalUnit, ProTestBusinessDataLayer.ChemicalLiquidOrDry.Liquid, m_iUnitMeasureType, True)
@@ -541,7 +541,7 @@ Partial Public Class TestIdeals
     If (m_objPool.AcidType = ProTestBusinessDataLayer.PoolAcidType.DryAcid) Then
       'Calculate dose for acid
       sngpHDoseWeeklyReturning = CSng((m_iVolume / 1000) * 20)
-      sngpHDoseWeeklyReturning = CSng(CLng(sngpHDoseWeeklyReturning) \ 10 * 10)
+      sngpHDoseWeeklyReturning = CSng((CLng(sngpHDoseWeeklyReturning) \ 10) * 10)
       'Set unit measure to weeklys testing bottle's smallest amount for unit of measure
       iChemicalUnit = ProTestBusinessDataLayer.ChemicalUnit.Grams
       ProTestBusinessDataLayer.UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iChemicalUnit, ProTestBusinessDataLayer.ChemicalLiquidOrDry.Dry, m_iUnitMeasureType, True)
@@ -549,7 +549,7 @@ Partial Public Class TestIdeals
     Else
       'Calculate dose for acid
       sngpHDoseWeeklyReturning = CSng((m_iVolume / 1000) * 20 * 1.35)
-      sngpHDoseWeeklyReturning = CSng(CLng(sngpHDoseWeeklyReturning) \ 10 * 10)
+      sngpHDoseWeeklyReturning = CSng((CLng(sngpHDoseWeeklyReturning) \ 10) * 10)
       'Set unit measure to weeklys testing bottle's smallest amount for unit of measure
       iChemicalUnit = ProTestBusinessDataLayer.ChemicalUnit.Grams
       ProTestBusinessDataLayer.UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iChemicalUnit, ProTestBusinessDataLayer.ChemicalLiquidOrDry.Liquid, m_iUnitMeasureType, True)
@@ -602,7 +602,7 @@ Partial Public Class TestIdeals
     If (m_objPool.AcidType = ProTestBusinessDataLayer.PoolAcidType.DryAcid) Then
       'Calculate dose for acid
       sngpHDoseWeeklyReturning = CSng((m_iVolume / 1000) * 20)
-      sngpHDoseWeeklyReturning = CSng(CLng(sngpHDoseWeeklyReturning) \ 10 * 10)
+      sngpHDoseWeeklyReturning = CSng((CLng(sngpHDoseWeeklyReturning) \ 10) * 10)
       'Set unit measure to weeklys testing bottle's smallest amount for unit of measure
       iChemicalUnit = ProTestBusinessDataLayer.ChemicalUnit.Grams
       ProTestBusinessDataLayer.UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iChemicalUnit, ProTestBusinessDataLayer.ChemicalLiquidOrDry.Dry, m_iUnitMeasureType, True)
@@ -610,7 +610,7 @@ Partial Public Class TestIdeals
     Else
       'Calculate dose for acid
       sngpHDoseWeeklyReturning = CSng((m_iVolume / 1000) * 20 * 1.35)
-      sngpHDoseWeeklyReturning = CSng(CLng(sngpHDoseWeeklyReturning) \ 10 * 10)
+      sngpHDoseWeeklyReturning = CSng((CLng(sngpHDoseWeeklyReturning) \ 10) * 10)
       'Set unit measure to weeklys testing bottle's smallest amount for unit of measure
       iChemicalUnit = ProTestBusinessDataLayer.ChemicalUnit.Grams
       ProTestBusinessDataLayer.UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iChemicalUnit, ProTestBusinessDataLayer.ChemicalLiquidOrDry.Liquid, m_iUnitMeasureType, True)

@@ -71,7 +71,7 @@ Partial Public Class TestIdeals
 			' For a volume of 12345: 12345 / 1000 * 20 = 246.9, CLng gives 247, and 247 \ 10 * 10
 			' gives 240. Any amount under 10 after rounding becomes 0, such as the 8 from a volume
 			' of 400.
-			sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
+			sngpHDoseWeeklyReturning = CSng((CLng(sngpHDoseWeeklyReturning) \ 10) * 10)
 			' The unit starts at the smallest metric unit because the dose above was worked out in
 			' that unit. Rounding to a multiple of 10 happens before this conversion, so any
 			' converted figure comes from the rounded metric amount.
@@ -88,7 +88,7 @@ Partial Public Class TestIdeals
 			' volume of 12345: 12345 / 1000 * 20 * 1.35 = 333.315, CLng gives 333, and the stored
 			' dose is 330. A volume of 400 gives 10.8, rounds to 11 and is stored as 10, where
 			' hydrochloric gives 0.
-			sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
+			sngpHDoseWeeklyReturning = CSng((CLng(sngpHDoseWeeklyReturning) \ 10) * 10)
 			Dim iSmallestMetricMeasureUnit As ProTestBusinessDataLayer.ChemicalUnit = ProTestBusinessDataLayer.ChemicalUnit.Grams 'default
 			ProTestBusinessDataLayer.UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iSmallestMetricMeasureUnit, ProTestBusinessDataLayer.ChemicalLiquidOrDry.Dry, m_iUnitMeasureType, True)
 			spHUnitsWeeklyReturning = ProTestBusinessDataLayer.ChemicalUnitConversion.TypeToAbbrevString(iSmallestMetricMeasureUnit)
@@ -148,14 +148,14 @@ Partial Public Class TestIdeals
 		If m_objPool.AcidType = ProTestBusinessDataLayer.PoolAcidType.LiquidAcid Then
 			'UPGRADE_WARNING: Couldn't resolve default property of object sngpHDoseWeeklyReturning. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
 			sngpHDoseWeeklyReturning = m_iVolume / 1000 * 20
-			sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
+			sngpHDoseWeeklyReturning = CSng((CLng(sngpHDoseWeeklyReturning) \ 10) * 10)
 			Dim iSmallestMetricMeasureUnit As ProTestBusinessDataLayer.ChemicalUnit = ProTestBusinessDataLayer.ChemicalUnit.MilliLitres 'default
 			ProTestBusinessDataLayer.UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iSmallestMetricMeasureUnit, ProTestBusinessDataLayer.ChemicalLiquidOrDry.Liquid, m_iUnitMeasureType, True)
 			spHUnitsWeeklyReturning = ProTestBusinessDataLayer.ChemicalUnitConversion.TypeToAbbrevString(iSmallestMetricMeasureUnit)
 		Else
 			'UPGRADE_WARNING: Couldn't resolve default property of object sngpHDoseWeeklyReturning. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
 			sngpHDoseWeeklyReturning = m_iVolume / 1000 * 20 * 1.35
-			sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
+			sngpHDoseWeeklyReturning = CSng((CLng(sngpHDoseWeeklyReturning) \ 10) * 10)
 			Dim iSmallestMetricMeasureUnit As ProTestBusinessDataLayer.ChemicalUnit = ProTestBusinessDataLayer.ChemicalUnit.Grams 'default
 			ProTestBusinessDataLayer.UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iSmallestMetricMeasureUnit, ProTestBusinessDataLayer.ChemicalLiquidOrDry.Dry, m_iUnitMeasureType, True)
 			spHUnitsWeeklyReturning = ProTestBusinessDataLayer.ChemicalUnitConversion.TypeToAbbrevString(iSmallestMetricMeasureUnit)
@@ -213,14 +213,14 @@ Partial Public Class TestIdeals
 		If m_objPool.AcidType = ProTestBusinessDataLayer.PoolAcidType.LiquidAcid Then
 			'UPGRADE_WARNING: Couldn't resolve default property of object sngpHDoseWeeklyReturning. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
 			sngpHDoseWeeklyReturning = m_iVolume / 1000 * 20
-			sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
+			sngpHDoseWeeklyReturning = CSng((CLng(sngpHDoseWeeklyReturning) \ 10) * 10)
 			Dim iSmallestMetricMeasureUnit As ProTestBusinessDataLayer.ChemicalUnit = ProTestBusinessDataLayer.ChemicalUnit.MilliLitres 'default
 			ProTestBusinessDataLayer.UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iSmallestMetricMeasureUnit, ProTestBusinessDataLayer.ChemicalLiquidOrDry.Liquid, m_iUnitMeasureType, True)
 			spHUnitsWeeklyReturning = ProTestBusinessDataLayer.ChemicalUnitConversion.TypeToAbbrevString(iSmallestMetricMeasureUnit)
 		Else
 			'UPGRADE_WARNING: Couldn't resolve default property of object sngpHDoseWeeklyReturning. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
 			sngpHDoseWeeklyReturning = m_iVolume / 1000 * 20 * 1.35
-			sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
+			sngpHDoseWeeklyReturning = CSng((CLng(sngpHDoseWeeklyReturning) \ 10) * 10)
 			Dim iSmallestMetricMeasureUnit As ProTestBusinessDataLayer.ChemicalUnit = ProTestBusinessDataLayer.ChemicalUnit.Grams 'default
 			ProTestBusinessDataLayer.UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iSmallestMetricMeasureUnit, ProTestBusinessDataLayer.ChemicalLiquidOrDry.Dry, m_iUnitMeasureType, True)
 			spHUnitsWeeklyReturning = ProTestBusinessDataLayer.ChemicalUnitConversion.TypeToAbbrevString(iSmallestMetricMeasureUnit)
@@ -298,14 +298,14 @@ Partial Public Class TestIdeals
 		If m_objPool.AcidType = ProTestBusinessDataLayer.PoolAcidType.LiquidAcid Then
 			'UPGRADE_WARNING: Couldn't resolve default property of object sngpHDoseWeeklyReturning. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
 			sngpHDoseWeeklyReturning = m_iVolume / 1000 * 20
-			sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
+			sngpHDoseWeeklyReturning = CSng((CLng(sngpHDoseWeeklyReturning) \ 10) * 10)
 			Dim iSmallestMetricMeasureUnit As ProTestBusinessDataLayer.ChemicalUnit = ProTestBusinessDataLayer.ChemicalUnit.MilliLitres 'default
 			ProTestBusinessDataLayer.UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iSmallestMetricMeasureUnit, ProTestBusinessDataLayer.ChemicalLiquidOrDry.Liquid, m_iUnitMeasureType, True)
 			spHUnitsWeeklyReturning = ProTestBusinessDataLayer.ChemicalUnitConversion.TypeToAbbrevString(iSmallestMetricMeasureUnit)
 		Else
 			'UPGRADE_WARNING: Couldn't resolve default property of object sngpHDoseWeeklyReturning. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
 			sngpHDoseWeeklyReturning = m_iVolume / 1000 * 20 * 1.35
-			sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
+			sngpHDoseWeeklyReturning = CSng((CLng(sngpHDoseWeeklyReturning) \ 10) * 10)
 			Dim iSmallestMetricMeasureUnit As ProTestBusinessDataLayer.ChemicalUnit = ProTestBusinessDataLayer.ChemicalUnit.Grams 'default
 			ProTestBusinessDataLayer.UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iSmallestMetricMeasureUnit, ProTestBusinessDataLayer.ChemicalLiquidOrDry.Dry, m_iUnitMeasureType, True)
 			spHUnitsWeeklyReturning = ProTestBusinessDataLayer.ChemicalUnitConversion.TypeToAbbrevString(iSmallestMetricMeasureUnit)
@@ -348,14 +348,14 @@ Partial Public Class TestIdeals
 		If m_objPool.AcidType = ProTestBusinessDataLayer.PoolAcidType.LiquidAcid Then
 			'UPGRADE_WARNING: Couldn't resolve default property of object sngpHDoseWeeklyReturning. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
 			sngpHDoseWeeklyReturning = m_iVolume / 1000 * 20
-			sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
+			sngpHDoseWeeklyReturning = CSng((CLng(sngpHDoseWeeklyReturning) \ 10) * 10)
 			Dim iSmallestMetricMeasureUnit As ProTestBusinessDataLayer.ChemicalUnit = ProTestBusinessDataLayer.ChemicalUnit.MilliLitres 'default
 			ProTestBusinessDataLayer.UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iSmallestMetricMeasureUnit, ProTestBusinessDataLayer.ChemicalLiquidOrDry.Liquid, m_iUnitMeasureType, True)
 			spHUnitsWeeklyReturning = ProTestBusinessDataLayer.ChemicalUnitConversion.TypeToAbbrevString(iSmallestMetricMeasureUnit)
 		Else
 			'UPGRADE_WARNING: Couldn't resolve default property of object sngpHDoseWeeklyReturning. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
 			sngpHDoseWeeklyReturning = m_iVolume / 1000 * 20 * 1.35
-			sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
+			sngpHDoseWeeklyReturning = CSng((CLng(sngpHDoseWeeklyReturning) \ 10) * 10)
 			Dim iSmallestMetricMeasureUnit As ProTestBusinessDataLayer.ChemicalUnit = ProTestBusinessDataLayer.ChemicalUnit.Grams 'default
 			ProTestBusinessDataLayer.UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iSmallestMetricMeasureUnit, ProTestBusinessDataLayer.ChemicalLiquidOrDry.Dry, m_iUnitMeasureType, True)
 			spHUnitsWeeklyReturning = ProTestBusinessDataLayer.ChemicalUnitConversion.TypeToAbbrevString(iSmallestMetricMeasureUnit)
@@ -421,14 +421,14 @@ Partial Public Class TestIdeals
 		If m_objPool.AcidType = ProTestBusinessDataLayer.PoolAcidType.LiquidAcid Then
 			'UPGRADE_WARNING: Couldn't resolve default property of object sngpHDoseWeeklyReturning. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
 			sngpHDoseWeeklyReturning = m_iVolume / 1000 * 20
-			sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
+			sngpHDoseWeeklyReturning = CSng((CLng(sngpHDoseWeeklyReturning) \ 10) * 10)
 			Dim iSmallestMetricMeasureUnit As ProTestBusinessDataLayer.ChemicalUnit = ProTestBusinessDataLayer.ChemicalUnit.MilliLitres 'default
 			ProTestBusinessDataLayer.UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iSmallestMetricMeasureUnit, ProTestBusinessDataLayer.ChemicalLiquidOrDry.Liquid, m_iUnitMeasureType, True)
 			spHUnitsWeeklyReturning = ProTestBusinessDataLayer.ChemicalUnitConversion.TypeToAbbrevString(iSmallestMetricMeasureUnit)
 		Else
 			'UPGRADE_WARNING: Couldn't resolve default property of object sngpHDoseWeeklyReturning. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
 			sngpHDoseWeeklyReturning = m_iVolume / 1000 * 20 * 1.35
-			sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
+			sngpHDoseWeeklyReturning = CSng((CLng(sngpHDoseWeeklyReturning) \ 10) * 10)
 			Dim iSmallestMetricMeasureUnit As ProTestBusinessDataLayer.ChemicalUnit = ProTestBusinessDataLayer.ChemicalUnit.Grams 'default
 			ProTestBusinessDataLayer.UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iSmallestMetricMeasureUnit, ProTestBusinessDataLayer.ChemicalLiquidOrDry.Dry, m_iUnitMeasureType, True)
 			spHUnitsWeeklyReturning = ProTestBusinessDataLayer.ChemicalUnitConversion.TypeToAbbrevString(iSmallestMetricMeasureUnit)
@@ -468,14 +468,14 @@ Partial Public Class TestIdeals
 		If m_objPool.AcidType = ProTestBusinessDataLayer.PoolAcidType.LiquidAcid Then
 			'UPGRADE_WARNING: Couldn't resolve default property of object sngpHDoseWeeklyReturning. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
 			sngpHDoseWeeklyReturning = m_iVolume / 1000 * 20
-			sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
+			sngpHDoseWeeklyReturning = CSng((CLng(sngpHDoseWeeklyReturning) \ 10) * 10)
 			Dim iSmallestMetricMeasureUnit As ProTestBusinessDataLayer.ChemicalUnit = ProTestBusinessDataLayer.ChemicalUnit.MilliLitres 'default
 			ProTestBusinessDataLayer.UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iSmallestMetricMeasureUnit, ProTestBusinessDataLayer.ChemicalLiquidOrDry.Liquid, m_iUnitMeasureType, True)
 			spHUnitsWeeklyReturning = ProTestBusinessDataLayer.ChemicalUnitConversion.TypeToAbbrevString(iSmallestMetricMeasureUnit)
 		Else
 			'UPGRADE_WARNING: Couldn't resolve default property of object sngpHDoseWeeklyReturning. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
 			sngpHDoseWeeklyReturning = m_iVolume / 1000 * 20 * 1.35
-			sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
+			sngpHDoseWeeklyReturning = CSng((CLng(sngpHDoseWeeklyReturning) \ 10) * 10)
 			Dim iSmallestMetricMeasureUnit As ProTestBusinessDataLayer.ChemicalUnit = ProTestBusinessDataLayer.ChemicalUnit.Grams 'default
 			ProTestBusinessDataLayer.UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iSmallestMetricMeasureUnit, ProTestBusinessDataLayer.ChemicalLiquidOrDry.Dry, m_iUnitMeasureType, True)
 			spHUnitsWeeklyReturning = ProTestBusinessDataLayer.ChemicalUnitConversion.TypeToAbbrevString(iSmallestMetricMeasureUnit)
@@ -533,14 +533,14 @@ Partial Public Class TestIdeals
 		If m_objPool.AcidType = ProTestBusinessDataLayer.PoolAcidType.LiquidAcid Then
 			'UPGRADE_WARNING: Couldn't resolve default property of object sngpHDoseWeeklyReturning. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
 			sngpHDoseWeeklyReturning = m_iVolume / 1000 * 20
-			sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
+			sngpHDoseWeeklyReturning = CSng((CLng(sngpHDoseWeeklyReturning) \ 10) * 10)
 			Dim iSmallestMetricMeasureUnit As ProTestBusinessDataLayer.ChemicalUnit = ProTestBusinessDataLayer.ChemicalUnit.MilliLitres 'default
 			ProTestBusinessDataLayer.UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iSmallestMetricMeasureUnit, ProTestBusinessDataLayer.ChemicalLiquidOrDry.Liquid, m_iUnitMeasureType, True)
 			spHUnitsWeeklyReturning = ProTestBusinessDataLayer.ChemicalUnitConversion.TypeToAbbrevString(iSmallestMetricMeasureUnit)
 		Else
 			'UPGRADE_WARNING: Couldn't resolve default property of object sngpHDoseWeeklyReturning. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
 			sngpHDoseWeeklyReturning = m_iVolume / 1000 * 20 * 1.35
-			sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
+			sngpHDoseWeeklyReturning = CSng((CLng(sngpHDoseWeeklyReturning) \ 10) * 10)
 			Dim iSmallestMetricMeasureUnit As ProTestBusinessDataLayer.ChemicalUnit = ProTestBusinessDataLayer.ChemicalUnit.Grams 'default
 			ProTestBusinessDataLayer.UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iSmallestMetricMeasureUnit, ProTestBusinessDataLayer.ChemicalLiquidOrDry.Dry, m_iUnitMeasureType, True)
 			spHUnitsWeeklyReturning = ProTestBusinessDataLayer.ChemicalUnitConversion.TypeToAbbrevString(iSmallestMetricMeasureUnit)
@@ -600,14 +600,14 @@ Partial Public Class TestIdeals
 		If m_objPool.AcidType = ProTestBusinessDataLayer.PoolAcidType.LiquidAcid Then
 			'UPGRADE_WARNING: Couldn't resolve default property of object sngpHDoseWeeklyReturning. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
 			sngpHDoseWeeklyReturning = m_iVolume / 1000 * 20
-			sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
+			sngpHDoseWeeklyReturning = CSng((CLng(sngpHDoseWeeklyReturning) \ 10) * 10)
 			Dim iSmallestMetricMeasureUnit As ProTestBusinessDataLayer.ChemicalUnit = ProTestBusinessDataLayer.ChemicalUnit.MilliLitres 'default
 			ProTestBusinessDataLayer.UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iSmallestMetricMeasureUnit, ProTestBusinessDataLayer.ChemicalLiquidOrDry.Liquid, m_iUnitMeasureType, True)
 			spHUnitsWeeklyReturning = ProTestBusinessDataLayer.ChemicalUnitConversion.TypeToAbbrevString(iSmallestMetricMeasureUnit)
 		Else
 			'UPGRADE_WARNING: Couldn't resolve default property of object sngpHDoseWeeklyReturning. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
 			sngpHDoseWeeklyReturning = m_iVolume / 1000 * 20 * 1.35
-			sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
+			sngpHDoseWeeklyReturning = CSng((CLng(sngpHDoseWeeklyReturning) \ 10) * 10)
 			Dim iSmallestMetricMeasureUnit As ProTestBusinessDataLayer.ChemicalUnit = ProTestBusinessDataLayer.ChemicalUnit.Grams 'default
 			ProTestBusinessDataLayer.UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iSmallestMetricMeasureUnit, ProTestBusinessDataLayer.ChemicalLiquidOrDry.Dry, m_iUnitMeasureType, True)
 			spHUnitsWeeklyReturning = ProTestBusinessDataLayer.ChemicalUnitConversion.TypeToAbbrevString(iSmallestMetricMeasureUnit)

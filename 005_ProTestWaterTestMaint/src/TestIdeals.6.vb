@@ -61,7 +61,7 @@ Partial Public Class TestIdeals
             ' CLng rounds to the nearest whole number, with halves going to even, and the integer
             ' division then drops the result to a multiple of 10. For example, 12,345 L gives
             ' 246.9, which becomes 247 and then 240.
-            sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
+            sngpHDoseWeeklyReturning = CSng((CLng(sngpHDoseWeeklyReturning) \ 10) * 10)
             ' iUnit starts at the enum's zero value and is read after the call, so the call is
             ' relied on to fill it.
             Dim iUnit As ChemicalUnit
@@ -71,7 +71,7 @@ Partial Public Class TestIdeals
             ' Dry acid uses 1.35 times the liquid rate, which is 27 per 1000 litres. For example,
             ' 45,000 L gives 45 × 27 = 1215, which is rounded down to 1210.
             sngpHDoseWeeklyReturning = (m_iVolume / 1000) * 20 * 1.35
-            sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
+            sngpHDoseWeeklyReturning = CSng((CLng(sngpHDoseWeeklyReturning) \ 10) * 10)
             Dim iUnit As ChemicalUnit
             UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iUnit, ChemicalLiquidOrDry.Dry, m_iUnitMeasureType, True)
             spHUnitsWeeklyReturning = ChemicalUnitConversion.TypeToAbbrevString(iUnit)
@@ -119,13 +119,13 @@ Partial Public Class TestIdeals
 
         If m_objPool.AcidType = PoolAcidType.LiquidAcid Then
             sngpHDoseWeeklyReturning = (m_iVolume / 1000) * 20
-            sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
+            sngpHDoseWeeklyReturning = CSng((CLng(sngpHDoseWeeklyReturning) \ 10) * 10)
             Dim iUnit As ChemicalUnit
             UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iUnit, ChemicalLiquidOrDry.Liquid, m_iUnitMeasureType, True)
             spHUnitsWeeklyReturning = ChemicalUnitConversion.TypeToAbbrevString(iUnit)
         Else
             sngpHDoseWeeklyReturning = (m_iVolume / 1000) * 20 * 1.35
-            sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
+            sngpHDoseWeeklyReturning = CSng((CLng(sngpHDoseWeeklyReturning) \ 10) * 10)
             Dim iUnit As ChemicalUnit
             UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iUnit, ChemicalLiquidOrDry.Dry, m_iUnitMeasureType, True)
             spHUnitsWeeklyReturning = ChemicalUnitConversion.TypeToAbbrevString(iUnit)
@@ -203,13 +203,13 @@ Partial Public Class TestIdeals
 
         If m_objPool.AcidType = PoolAcidType.LiquidAcid Then
             sngpHDoseWeeklyReturning = (m_iVolume / 1000) * 20
-            sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
+            sngpHDoseWeeklyReturning = CSng((CLng(sngpHDoseWeeklyReturning) \ 10) * 10)
             Dim iUnit As ChemicalUnit
             UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iUnit, ChemicalLiquidOrDry.Liquid, m_iUnitMeasureType, True)
             spHUnitsWeeklyReturning = ChemicalUnitConversion.TypeToAbbrevString(iUnit)
         Else
             sngpHDoseWeeklyReturning = (m_iVolume / 1000) * 20 * 1.35
-            sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
+            sngpHDoseWeeklyReturning = CSng((CLng(sngpHDoseWeeklyReturning) \ 10) * 10)
             Dim iUnit As ChemicalUnit
             UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iUnit, ChemicalLiquidOrDry.Dry, m_iUnitMeasureType, True)
             spHUnitsWeeklyReturning = ChemicalUnitConversion.TypeToAbbrevString(iUnit)
@@ -429,13 +429,13 @@ Partial Public Class TestIdeals
             ' This uses the same dose formula as sandstone; the surface does not change the
             ' pH-down dose.
             sngpHDoseWeeklyReturning = (m_iVolume / 1000) * 20
-            sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
+            sngpHDoseWeeklyReturning = CSng((CLng(sngpHDoseWeeklyReturning) \ 10) * 10)
             Dim iUnit As ChemicalUnit
             UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iUnit, ChemicalLiquidOrDry.Liquid, m_iUnitMeasureType, True)
             spHUnitsWeeklyReturning = ChemicalUnitConversion.TypeToAbbrevString(iUnit)
         Else
             sngpHDoseWeeklyReturning = (m_iVolume / 1000) * 20 * 1.35
-            sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
+            sngpHDoseWeeklyReturning = CSng((CLng(sngpHDoseWeeklyReturning) \ 10) * 10)
             Dim iUnit As ChemicalUnit
             UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iUnit, ChemicalLiquidOrDry.Dry, m_iUnitMeasureType, True)
             spHUnitsWeeklyReturning = ChemicalUnitConversion.TypeToAbbrevString(iUnit)
@@ -483,13 +483,13 @@ Partial Public Class TestIdeals
 
         If m_objPool.AcidType = PoolAcidType.LiquidAcid Then
             sngpHDoseWeeklyReturning = (m_iVolume / 1000) * 20
-            sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
+            sngpHDoseWeeklyReturning = CSng((CLng(sngpHDoseWeeklyReturning) \ 10) * 10)
             Dim iUnit As ChemicalUnit
             UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iUnit, ChemicalLiquidOrDry.Liquid, m_iUnitMeasureType, True)
             spHUnitsWeeklyReturning = ChemicalUnitConversion.TypeToAbbrevString(iUnit)
         Else
             sngpHDoseWeeklyReturning = (m_iVolume / 1000) * 20 * 1.35
-            sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
+            sngpHDoseWeeklyReturning = CSng((CLng(sngpHDoseWeeklyReturning) \ 10) * 10)
             Dim iUnit As ChemicalUnit
             UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iUnit, ChemicalLiquidOrDry.Dry, m_iUnitMeasureType, True)
             spHUnitsWeeklyReturning = ChemicalUnitConversion.TypeToAbbrevString(iUnit)
@@ -563,13 +563,13 @@ Partial Public Class TestIdeals
 
         If m_objPool.AcidType = PoolAcidType.LiquidAcid Then
             sngpHDoseWeeklyReturning = (m_iVolume / 1000) * 20
-            sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
+            sngpHDoseWeeklyReturning = CSng((CLng(sngpHDoseWeeklyReturning) \ 10) * 10)
             Dim iUnit As ChemicalUnit
             UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iUnit, ChemicalLiquidOrDry.Liquid, m_iUnitMeasureType, True)
             spHUnitsWeeklyReturning = ChemicalUnitConversion.TypeToAbbrevString(iUnit)
         Else
             sngpHDoseWeeklyReturning = (m_iVolume / 1000) * 20 * 1.35
-            sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
+            sngpHDoseWeeklyReturning = CSng((CLng(sngpHDoseWeeklyReturning) \ 10) * 10)
             Dim iUnit As ChemicalUnit
             UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iUnit, ChemicalLiquidOrDry.Dry, m_iUnitMeasureType, True)
             spHUnitsWeeklyReturning = ChemicalUnitConversion.TypeToAbbrevString(iUnit)
@@ -611,13 +611,13 @@ Partial Public Class TestIdeals
 
         If m_objPool.AcidType = PoolAcidType.LiquidAcid Then
             sngpHDoseWeeklyReturning = (m_iVolume / 1000) * 20
-            sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
+            sngpHDoseWeeklyReturning = CSng((CLng(sngpHDoseWeeklyReturning) \ 10) * 10)
             Dim iUnit As ChemicalUnit
             UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iUnit, ChemicalLiquidOrDry.Liquid, m_iUnitMeasureType, True)
             spHUnitsWeeklyReturning = ChemicalUnitConversion.TypeToAbbrevString(iUnit)
         Else
             sngpHDoseWeeklyReturning = (m_iVolume / 1000) * 20 * 1.35
-            sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
+            sngpHDoseWeeklyReturning = CSng((CLng(sngpHDoseWeeklyReturning) \ 10) * 10)
             Dim iUnit As ChemicalUnit
             UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iUnit, ChemicalLiquidOrDry.Dry, m_iUnitMeasureType, True)
             spHUnitsWeeklyReturning = ChemicalUnitConversion.TypeToAbbrevString(iUnit)

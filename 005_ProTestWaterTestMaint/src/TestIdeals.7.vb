@@ -101,7 +101,7 @@ Partial Public Class TestIdeals
             ' CLng rounds to the nearest whole number, with halves going to even, and then \ 10 *
             ' 10 drops the units digit. So 666.66 becomes 667 and then 660, and the dose is always
             ' a multiple of 10. A volume of 400 gives 8, which comes out as 0.
-            sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
+            sngpHDoseWeeklyReturning = CSng((CLng(sngpHDoseWeeklyReturning) \ 10) * 10)
             ' The abbreviation below is built from whatever iUnitsType holds after the conversion
             ' call, so it starts from NotSet each time.
             iUnitsType = 0
@@ -113,7 +113,7 @@ Partial Public Class TestIdeals
             ' rounded dry dose. For 45000, 900 * 1.35 = 1215 rounds to 1215 and truncates to 1210,
             ' while 1.35 * 900 rounded would also be 1215 but 33333 gives 899.99, then 900.
             sngpHDoseWeeklyReturning = ((m_iVolume / 1000) * 20) * 1.35
-            sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
+            sngpHDoseWeeklyReturning = CSng((CLng(sngpHDoseWeeklyReturning) \ 10) * 10)
             iUnitsType = 0
             UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iUnitsType, ChemicalLiquidOrDry.Liquid, m_iUnitMeasureType, True)
             spHUnitsWeeklyReturning = ChemicalUnitConversion.TypeToAbbrevString(iUnitsType)
@@ -171,13 +171,13 @@ Partial Public Class TestIdeals
         ' other as Liquid.
         If m_objPool.AcidType = PoolAcidType.DryAcid Then
             sngpHDoseWeeklyReturning = ((m_iVolume / 1000) * 20)
-            sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
+            sngpHDoseWeeklyReturning = CSng((CLng(sngpHDoseWeeklyReturning) \ 10) * 10)
             iUnitsType = 0
             UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iUnitsType, ChemicalLiquidOrDry.Dry, m_iUnitMeasureType, True)
             spHUnitsWeeklyReturning = ChemicalUnitConversion.TypeToAbbrevString(iUnitsType)
         Else
             sngpHDoseWeeklyReturning = ((m_iVolume / 1000) * 20) * 1.35
-            sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
+            sngpHDoseWeeklyReturning = CSng((CLng(sngpHDoseWeeklyReturning) \ 10) * 10)
             iUnitsType = 0
             UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iUnitsType, ChemicalLiquidOrDry.Liquid, m_iUnitMeasureType, True)
             spHUnitsWeeklyReturning = ChemicalUnitConversion.TypeToAbbrevString(iUnitsType)
@@ -260,13 +260,13 @@ Partial Public Class TestIdeals
 
         If m_objPool.AcidType = PoolAcidType.DryAcid Then
             sngpHDoseWeeklyReturning = ((m_iVolume / 1000) * 20)
-            sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
+            sngpHDoseWeeklyReturning = CSng((CLng(sngpHDoseWeeklyReturning) \ 10) * 10)
             iUnitsType = 0
             UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iUnitsType, ChemicalLiquidOrDry.Dry, m_iUnitMeasureType, True)
             spHUnitsWeeklyReturning = ChemicalUnitConversion.TypeToAbbrevString(iUnitsType)
         Else
             sngpHDoseWeeklyReturning = ((m_iVolume / 1000) * 20) * 1.35
-            sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
+            sngpHDoseWeeklyReturning = CSng((CLng(sngpHDoseWeeklyReturning) \ 10) * 10)
             iUnitsType = 0
             UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iUnitsType, ChemicalLiquidOrDry.Liquid, m_iUnitMeasureType, True)
             spHUnitsWeeklyReturning = ChemicalUnitConversion.TypeToAbbrevString(iUnitsType)
@@ -314,13 +314,13 @@ Partial Public Class TestIdeals
 
         If m_objPool.AcidType = PoolAcidType.DryAcid Then
             sngpHDoseWeeklyReturning = ((m_iVolume / 1000) * 20)
-            sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
+            sngpHDoseWeeklyReturning = CSng((CLng(sngpHDoseWeeklyReturning) \ 10) * 10)
             iUnitsType = 0
             UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iUnitsType, ChemicalLiquidOrDry.Dry, m_iUnitMeasureType, True)
             spHUnitsWeeklyReturning = ChemicalUnitConversion.TypeToAbbrevString(iUnitsType)
         Else
             sngpHDoseWeeklyReturning = ((m_iVolume / 1000) * 20) * 1.35
-            sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
+            sngpHDoseWeeklyReturning = CSng((CLng(sngpHDoseWeeklyReturning) \ 10) * 10)
             iUnitsType = 0
             UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iUnitsType, ChemicalLiquidOrDry.Liquid, m_iUnitMeasureType, True)
             spHUnitsWeeklyReturning = ChemicalUnitConversion.TypeToAbbrevString(iUnitsType)
@@ -553,13 +553,13 @@ Partial Public Class TestIdeals
         ' liquid, rounded and then truncated to a multiple of 10.
         If m_objPool.AcidType = PoolAcidType.DryAcid Then
             sngpHDoseWeeklyReturning = ((m_iVolume / 1000) * 20)
-            sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
+            sngpHDoseWeeklyReturning = CSng((CLng(sngpHDoseWeeklyReturning) \ 10) * 10)
             iUnitsType = 0
             UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iUnitsType, ChemicalLiquidOrDry.Dry, m_iUnitMeasureType, True)
             spHUnitsWeeklyReturning = ChemicalUnitConversion.TypeToAbbrevString(iUnitsType)
         Else
             sngpHDoseWeeklyReturning = ((m_iVolume / 1000) * 20) * 1.35
-            sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
+            sngpHDoseWeeklyReturning = CSng((CLng(sngpHDoseWeeklyReturning) \ 10) * 10)
             iUnitsType = 0
             UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iUnitsType, ChemicalLiquidOrDry.Liquid, m_iUnitMeasureType, True)
             spHUnitsWeeklyReturning = ChemicalUnitConversion.TypeToAbbrevString(iUnitsType)
@@ -614,13 +614,13 @@ Partial Public Class TestIdeals
 
         If m_objPool.AcidType = PoolAcidType.DryAcid Then
             sngpHDoseWeeklyReturning = ((m_iVolume / 1000) * 20)
-            sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
+            sngpHDoseWeeklyReturning = CSng((CLng(sngpHDoseWeeklyReturning) \ 10) * 10)
             iUnitsType = 0
             UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iUnitsType, ChemicalLiquidOrDry.Dry, m_iUnitMeasureType, True)
             spHUnitsWeeklyReturning = ChemicalUnitConversion.TypeToAbbrevString(iUnitsType)
         Else
             sngpHDoseWeeklyReturning = ((m_iVolume / 1000) * 20) * 1.35
-            sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
+            sngpHDoseWeeklyReturning = CSng((CLng(sngpHDoseWeeklyReturning) \ 10) * 10)
             iUnitsType = 0
             UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iUnitsType, ChemicalLiquidOrDry.Liquid, m_iUnitMeasureType, True)
             spHUnitsWeeklyReturning = ChemicalUnitConversion.TypeToAbbrevString(iUnitsType)
@@ -703,13 +703,13 @@ Partial Public Class TestIdeals
 
         If m_objPool.AcidType = PoolAcidType.DryAcid Then
             sngpHDoseWeeklyReturning = ((m_iVolume / 1000) * 20)
-            sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
+            sngpHDoseWeeklyReturning = CSng((CLng(sngpHDoseWeeklyReturning) \ 10) * 10)
             iUnitsType = 0
             UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iUnitsType, ChemicalLiquidOrDry.Dry, m_iUnitMeasureType, True)
             spHUnitsWeeklyReturning = ChemicalUnitConversion.TypeToAbbrevString(iUnitsType)
         Else
             sngpHDoseWeeklyReturning = ((m_iVolume / 1000) * 20) * 1.35
-            sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
+            sngpHDoseWeeklyReturning = CSng((CLng(sngpHDoseWeeklyReturning) \ 10) * 10)
             iUnitsType = 0
             UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iUnitsType, ChemicalLiquidOrDry.Liquid, m_iUnitMeasureType, True)
             spHUnitsWeeklyReturning = ChemicalUnitConversion.TypeToAbbrevString(iUnitsType)
@@ -757,13 +757,13 @@ Partial Public Class TestIdeals
 
         If m_objPool.AcidType = PoolAcidType.DryAcid Then
             sngpHDoseWeeklyReturning = ((m_iVolume / 1000) * 20)
-            sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
+            sngpHDoseWeeklyReturning = CSng((CLng(sngpHDoseWeeklyReturning) \ 10) * 10)
             iUnitsType = 0
             UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iUnitsType, ChemicalLiquidOrDry.Dry, m_iUnitMeasureType, True)
             spHUnitsWeeklyReturning = ChemicalUnitConversion.TypeToAbbrevString(iUnitsType)
         Else
             sngpHDoseWeeklyReturning = ((m_iVolume / 1000) * 20) * 1.35
-            sngpHDoseWeeklyReturning = CLng(sngpHDoseWeeklyReturning) \ 10 * 10
+            sngpHDoseWeeklyReturning = CSng((CLng(sngpHDoseWeeklyReturning) \ 10) * 10)
             iUnitsType = 0
             UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iUnitsType, ChemicalLiquidOrDry.Liquid, m_iUnitMeasureType, True)
             spHUnitsWeeklyReturning = ChemicalUnitConversion.TypeToAbbrevString(iUnitsType)

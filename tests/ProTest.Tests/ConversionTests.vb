@@ -75,6 +75,11 @@ Public Class ConversionTests
         UnitMeasureTypeConversion.UnitConversion(sngAmt, iUnits, UnitMeasureType.Metric)
         Assert.AreEqual(283.5!, sngAmt)
         Assert.AreEqual(ChemicalUnit.Grams, iUnits)
+        iUnits = ChemicalUnit.Pounds
+        sngAmt = 10
+        UnitMeasureTypeConversion.UnitConversion(sngAmt, iUnits, UnitMeasureType.Metric)
+        Assert.AreEqual(4.5!, sngAmt)
+        Assert.AreEqual(ChemicalUnit.Kilograms, iUnits)
     End Sub
 
     <Test>

@@ -131,8 +131,12 @@ Public Class ReminderWindowTests
 
         objContainer.Close()
         Assert.AreEqual("No", RegistryFunctions.GetLocalMachineKeyValue("SOFTWARE\BrilaTroDirect\ProTESTReminder", "Remind Me", ""))
+        RegistryFunctions.SetLocalMachineKeyValue("SOFTWARE\BrilaTroDirect\ProTESTReminder", "Remind Me Every", 2)
         Using objAgain As New FControlContainer()
             Assert.AreEqual("Remind Me", CType(Member(objAgain, "niSystemTray"), NotifyIcon).ContextMenu.MenuItems(1).Text)
+            ' The first tick of a start keeps the chosen interval.
+            Handle(objAgain, "ReminderChecker_Tick")
+            Assert.AreEqual("2", RegistryFunctions.GetLocalMachineKeyValue("SOFTWARE\BrilaTroDirect\ProTESTReminder", "Remind Me Every", ""))
         End Using
     End Sub
 

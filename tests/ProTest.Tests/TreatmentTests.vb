@@ -37,6 +37,8 @@ Public Class TreatmentTests
         StringAssert.Contains("3 STEP 3: Add 5 L of ''Liquid Chlorine''", sReport)
         StringAssert.Contains("Add 5.2 kg of ''pH buffer''", sReport)
         StringAssert.Contains("1 DAILY FILTER: Filter for 4 hours in the morning and 4 hours at night.", sReport)
+        ' The weekly acid dose is (50000 / 1000) x 20 x 1.35 = 1350 mL, rounded to tens, shown in litres.
+        StringAssert.Contains("SUNDAY NIGHT (and after heavy rain, topping up or heavy bather loads): After all swimmers have finished for the day, add 1.4 L of ''liquid pool acid''", sReport)
         ' Readings at the ideals (a fibreglass pool's) need no treatment.
         StringAssert.Contains("STEP 0: Congratulations! Your Inground Pool is in perfect chemical balance", _
             Report(SavePool("Balanced", PoolSurface.FibreGlass), TestWaterAppearance.Clear, 7.0!, 90, 3.0!, 100, 50))
