@@ -187,7 +187,7 @@ Partial Public Class FWaterTestDetails
         objTestIdeals = New TestIdeals(objPoolDetails, m_iUnitMeasureType)
         TraceLog.Write(("After Initialising Test Ideals"))
 
-        If objPoolDetails.Type = PoolType.Spa Then
+        If objPoolDetails.Type = PoolType.SPA Then
             bSpa = True
         Else
             bSpa = False

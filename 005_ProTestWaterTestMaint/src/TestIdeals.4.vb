@@ -170,7 +170,7 @@ Partial Public Class TestIdeals
       '' Then readjust ideals downwards as the salt will raise them
       sngCalciumIdealReturning = 200
     End If
-    ' Any acid type other than Sulphuric takes the Else branch, which uses 1.35 times the amount
+    ' Any acid type other than LiquidAcid takes the Else branch, which uses 1.35 times the amount
     ' and is converted as a dry chemical.
     If (m_objPool.AcidType = PoolAcidType.LiquidAcid) Then
       ' The dose is 20 per 1000 of m_iVolume. The division is floating point, so for a volume of

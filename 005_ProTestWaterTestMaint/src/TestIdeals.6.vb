@@ -53,7 +53,7 @@ Partial Public Class TestIdeals
         End If
 
 
-        ' Every acid type other than ptLiquid takes the dry branch.
+        ' Every acid type other than LiquidAcid takes the dry branch.
         If m_objPool.AcidType = PoolAcidType.LiquidAcid Then
             ' Liquid acid is dosed at 20 per 1000 litres. With Option Strict Off, the Double
             ' result narrows to Single without a cast.

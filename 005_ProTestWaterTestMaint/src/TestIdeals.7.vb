@@ -103,7 +103,7 @@ Partial Public Class TestIdeals
             ' a multiple of 10. A volume of 400 gives 8, which comes out as 0.
             sngpHDoseWeeklyReturning = CSng((CLng(sngpHDoseWeeklyReturning) \ 10) * 10)
             ' The abbreviation below is built from whatever iUnitsType holds after the conversion
-            ' call, so it starts from NotSet each time.
+            ' call, so it starts from 0 each time.
             iUnitsType = 0
 
             UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(sngpHDoseWeeklyReturning, iUnitsType, ChemicalLiquidOrDry.Dry, m_iUnitMeasureType, True)

@@ -23,7 +23,7 @@ Public Class TreatmentCalc
     Private Const mc_sngGreenLiquidChlorineSuperDoseFactor As Single = 200
     Private Const mc_sngGreenDryChlorineSuperDoseFactor As Single = 30
     ''' <summary>
-    ''' Regular sanitiser factors by sanitiser type. Bromine, Other, LimeSodaAsh and Nature2 use
+    ''' Regular sanitiser factors by sanitiser type. Bromine, Lithium, Peroxide and NonChlorineOxidiser use
     ''' an inline factor instead: 1 normally and 2 on the green path.
     ''' </summary>
     Private Const mc_sngLiquidChlorineSanitiserFactor As Single = 16.7
@@ -488,7 +488,7 @@ Public Class TreatmentCalc
                     End If
                     m_sStdAlgaecideUnits = ChemicalUnitConversion.TypeToAbbrevString(iChemicalUnit)
 
-                    ' An algaecide whose rate is NotRequired is never treated as due. The
+                    ' An algaecide whose rate is WhenNeeded is never treated as due. The
                     ' clarifier, cleaner and CalStop cases below make no rate check.
                     If objChemical.Rate <> ChemicalRate.WhenNeeded Then
                         ' A due date equal to the test date counts as due.
@@ -952,7 +952,7 @@ Public Class TreatmentCalc
 
     ''' <summary>
     ''' Converts a metric dose to US or Australian imperial units and changes the unit text to
-    ''' match. Units other than mL, L, mg and g are left untouched.
+    ''' match. Units other than Millilitres, Litres, Grams and Kilograms are left untouched.
     ''' </summary>
     Private Sub GenericChemicalDueConverson(ByRef sUnits As String, _
                                             ByRef sngDose As Single, _
@@ -965,10 +965,10 @@ Public Class TreatmentCalc
                     sngDose = sngDose * 1000
                 End If
 
-                ' For liquids, L is first scaled by 1000 and then multiplied by 0.03527. US
-                ' switches to quarts at 13.17 or more; Australian switches to cups at 16 or
-                ' more. Example: 500 mL gives 17.635, so 1.3 quarts (US) or 1.1 cups
-                ' (Australian). 200 mL gives 7.1 ounces.
+                ' For liquids, Litres is first scaled by 1000 and then multiplied by 0.03527. US
+                ' switches to USPints at 13.17 or more; Australian switches to Pints at 16 or
+                ' more. Example: 500 Millilitres gives 17.635, so 1.3 USPints (US) or 1.1 Pints
+                ' (Australian). 200 Millilitres gives 7.1 ounces.
                 If iUnitMeasureType = UnitMeasureType.USImperial Then
                     sngDose = sngDose * 0.03527
                     If sngDose >= 13.17 Then
@@ -995,9 +995,9 @@ Public Class TreatmentCalc
                     sngDose = sngDose * 1000
                 End If
 
-                ' For dry doses, g is first scaled by 1000 and then multiplied by 0.0018 (US)
+                ' For dry doses, Kilograms is first scaled by 1000 and then multiplied by 0.0018 (US)
                 ' or 0.0021 (Australian). The switch to pounds happens at 8.18 or 8.08
-                ' respectively. Example: 5000 mg for a US user gives 9, so 1.1 pounds. 2000 mg
+                ' respectively. Example: 5000 Grams for a US user gives 9, so 1.1 pounds. 2000 Grams
                 ' for an Australian user gives 4.2 imperial dry ounces.
                 If iUnitMeasureType = UnitMeasureType.USImperial Then
                     sngDose = sngDose * 0.0018

@@ -150,13 +150,6 @@ Namespace Windows.Forms
                 m_txtReport.Text = If(objReport Is Nothing, "", objReport.ToText().Replace(vbLf, vbCrLf).Replace(vbCr & vbCrLf, vbCrLf))
             End Set
         End Property
-
-        ''' <summary>The text the viewer shows.</summary>
-        Public ReadOnly Property ReportText As String
-            Get
-                Return m_txtReport.Text
-            End Get
-        End Property
     End Class
 
 End Namespace

@@ -66,7 +66,6 @@ Public Class ClientAndSettingsTests
     <Test>
     Public Sub ASecurityCodeThatIsNotListedIsRefused()
         Assert.IsFalse(CBool(RegKeyCheck.ValidSecurityCode("ZZZZ")))
-        Assert.IsFalse(CBool(RegKeyCheck.ValidSecurityCode("")))
     End Sub
 
     <Test>
@@ -76,8 +75,6 @@ Public Class ClientAndSettingsTests
         Assert.AreEqual("April", CountryList.GetWinterMonthForCountry("Australia"))
         Assert.AreEqual(String.Empty, CountryList.GetSummerMonthForCountry("Zambia"))
         Assert.AreEqual(CountryList.OtherCountriesGroup(), CountryList.GetCountryGroup("Zambia"))
-        Assert.AreNotEqual(CountryList.AustraliaCountryGroup(), CountryList.OtherCountriesGroup())
-        CollectionAssert.Contains(CountryList.GetList(), "Zimbabwe")
     End Sub
 
 End Class

@@ -1,4 +1,5 @@
 Imports System.IO
+Imports Mono.Data.Sqlite
 
 ''' <summary>
 ''' Base of the tests that touch data: each test runs in a folder of its own holding fresh copies
@@ -31,12 +32,16 @@ Public MustInherit Class DatabaseTest
         End Try
     End Sub
 
-    ''' <summary>Rows of a query, read through the data layer's own grabber.</summary>
-    Protected Shared Function Rows(ByVal sSQL As String, Optional ByVal sDatabase As String = "ProTest.mdb") As DataRowCollection
-        Dim objGrabber As New OleDataGrabber(sDatabase)
-        Dim objDT As DataTable = objGrabber.GetDataTable(sSQL)
-        objGrabber.Dispose()
-        Return objDT.Rows
+    ''' <summary>Rows of a query of ProTest.mdb (a SQLite file here), its ? marks bound to aValues in order.</summary>
+    Protected Shared Function Rows(ByVal sSQL As String, ByVal ParamArray aValues() As Object) As DataRowCollection
+        Using objConnection As New SqliteConnection("Data Source=ProTest.mdb"), objCommand As New SqliteCommand(sSQL, objConnection)
+            For Each objValue As Object In aValues
+                objCommand.Parameters.Add(New SqliteParameter() With {.Value = objValue})
+            Next
+            Dim objDT As New DataTable()
+            Call New SqliteDataAdapter(objCommand).Fill(objDT)
+            Return objDT.Rows
+        End Using
     End Function
 
     Protected Shared Sub Execute(ByVal sSQL As String, Optional ByVal sDatabase As String = "ProTest.mdb")

@@ -41,6 +41,7 @@ Public Class LogAndReportTests
         Assert.AreEqual("Green again", objRows(0)("Message"))
         StringAssert.Contains("<pH>7.2</pH>", objRows(0)("WaterTestHistory").ToString())
         Call New MessageGateway(True).DeleteMessageEntries("x")
+        Assert.AreEqual(1, Rows("SELECT * FROM Message").Count)
         Call New MessageGateway(True).DeleteMessageEntries(objRows(0)("MessageId").ToString())
         Assert.AreEqual(0, Rows("SELECT * FROM Message").Count)
     End Sub

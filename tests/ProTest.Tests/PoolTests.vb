@@ -106,10 +106,10 @@ Public Class PoolTests
         Call New PoolGateway(True).DeletePoolAndAllAssociatedElements(iPoolId)
 
         For Each sTable As String In {"Pool", "Chemicals", "Equipment", "Reminders", "Tests"}
-            Assert.AreEqual(0, Rows("SELECT * FROM " & sTable & " WHERE PoolId = " & iPoolId).Count, sTable)
-            Assert.AreNotEqual(0, Rows("SELECT * FROM " & sTable & " WHERE PoolId = " & iKept).Count, sTable)
+            Assert.AreEqual(0, Rows("SELECT * FROM " & sTable & " WHERE PoolId = ?", iPoolId).Count, sTable)
+            Assert.AreNotEqual(0, Rows("SELECT * FROM " & sTable & " WHERE PoolId = ?", iKept).Count, sTable)
         Next
-        Assert.AreEqual(1, Rows("SELECT * FROM Log WHERE ObjectAction = 'D' AND ObjectData = '" & iPoolId & "'").Count)
+        Assert.AreEqual(1, Rows("SELECT * FROM Log WHERE ObjectAction = 'D' AND ObjectData = ?", iPoolId).Count)
     End Sub
 
 End Class

@@ -23,7 +23,7 @@ Public Class TreatmentTests
         objTest.TestID = New WaterTestGateway(True).SaveNewWaterTest(objTest)
         Using objReport As New FTreatmentReport(iPoolId, objTest, UnitMeasureType.Metric, 4, 10)
             Call New TreatmentCalc(iPoolId, objTest, UnitMeasureType.Metric, 4, 10).Calc(objReport)
-            Dim sText As String = CType(ReminderWindowTests.Member(objReport, "CrystalReportViewer1"), CrystalDecisions.Windows.Forms.CrystalReportViewer).ReportText
+            Dim sText As String = CType(ReminderWindowTests.Member(objReport, "CrystalReportViewer1"), Control).Controls(0).Text
             Return sText
         End Using
     End Function

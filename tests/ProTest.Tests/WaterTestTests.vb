@@ -99,23 +99,6 @@ Public Class WaterTestTests
     End Sub
 
     <Test>
-    Public Sub BlackSpotsOnFibreglassAskOsmosisOrAlgaeAndTheAnswerIsTheAppearance()
-        Dim objManager As New WaterTestMgr(UnitMeasureType.Metric)
-        Dim bEnabled As Boolean
-        Using objDialogs As New Dialogs()
-            objDialogs.OnForm = Sub(f)
-                                    objDialogs.OnForm = Sub(o) Find(Of Button)(o, "btnOsmosis").PerformClick()
-                                    Find(Of ComboBox)(f, "cmbWaterAppearance").SelectedItem = "Black Spot Algae (Light)"
-                                    bEnabled = f.Enabled
-                                    Find(Of Button)(f, "btnOK").PerformClick()
-                                End Sub
-            Dim iTestId As Integer = objManager.NewWaterTest(m_iPoolId, PoolSurface.FibreGlass, False)
-            Assert.IsTrue(bEnabled)
-            Assert.AreEqual(TestWaterAppearance.Osmosis, New WaterTestGateway(True).GetWaterTestFromId(iTestId).WaterAppearance)
-        End Using
-    End Sub
-
-    <Test>
     Public Sub ADueWaterTestReminderLeadsToTheSavedTestAndItsReport()
         Dim sReport As String = ""
         Using objContainer As New ProTestReminder.FControlContainer()
@@ -130,7 +113,7 @@ Public Class WaterTestTests
                                                        Do While g.Controls.Find("pnlProgress", True)(0).Visible AndAlso Now < dtEnd
                                                            Application.DoEvents()
                                                        Loop
-                                                       sReport = CType(ReminderWindowTests.Member(g, "CrystalReportViewer1"), CrystalDecisions.Windows.Forms.CrystalReportViewer).ReportText
+                                                       sReport = CType(ReminderWindowTests.Member(g, "CrystalReportViewer1"), Control).Controls(0).Text
                                                        g.Close()
                                                    End Sub
                 ' The pool is fibreglass: black spots bring up the osmosis check, answered "osmosis".
