@@ -101,7 +101,7 @@ Public Class FControlContainer
             m_bRemindMe = False
         End If
 
-        Me.niSystemTray = New System.Windows.Forms.NotifyIcon
+        Me.niSystemTray = New System.Windows.Forms.NotifyIcon(Me.components)
         Me.niSystemTray.Text = "ProTEST Reminder - Right Click For Menu"
         'Create the MenuItems
         Dim menuSystemTrayMenuItems(5) As MenuItem
@@ -202,9 +202,12 @@ Public Class FControlContainer
         sngRemindIntervalOriginal = RemindInterval
 
         RemindersDueGateway = New Protestbusinessdatalayer.ReminderGateway(False)
-        RemindersDue = RemindersDueGateway.GetListOfDueReminders()
-        RemindersAll = RemindersDueGateway.GetListOfReminders("")
-        RemindersDueGateway.Dispose()
+        Try
+            RemindersDue = RemindersDueGateway.GetListOfDueReminders()
+            RemindersAll = RemindersDueGateway.GetListOfReminders("")
+        Finally
+            RemindersDueGateway.Dispose()
+        End Try
         RemindersDueGateway = Nothing
         ' While "Don't Remind Me" is on, due reminders do not pop the window up.
         If (RemindersDue.Count > 0 And m_bRemindMe) Or bShowFormAnyway = True Then

@@ -293,6 +293,7 @@ Partial Public Class FRemindersNotification
         ' This blocks until the treatment report is closed.
         objFTreatmentReport.ShowDialog()
 
+        objFTreatmentReport.Dispose()
         objFTreatmentReport = Nothing
 
     End Sub
@@ -406,6 +407,7 @@ Partial Public Class FRemindersNotification
                 bUserSelectedPool = True
             End If
 
+            frmSelectPool.Dispose()
             frmSelectPool = Nothing
 
         End If

@@ -48,6 +48,7 @@ Public Class ReminderMgr
             iNewId = 0
         End If
 
+        frmReminder.Dispose()
         frmReminder = Nothing
 
         Return iNewId
@@ -109,6 +110,7 @@ Public Class ReminderMgr
                 bUpdated = True
             End If
 
+            frmReminder.Dispose()
             frmReminder = Nothing
         End If
         objReminder = Nothing

@@ -200,7 +200,7 @@ Public Class ChemicalList
     ''' <param name="dtDataTable">Datatable to be used to create list from</param>
     ''' <remarks></remarks>
     Public Overrides Sub Fill(ByVal dtDataTable As DataTable)
-        GetEnumerator.Reset()
+        m_objEnumerator.Reset()
         Dim chemicalX As Chemical
         Dim drDataRow As DataRow
 
@@ -241,7 +241,7 @@ Public Class ChemicalList
     ''' <remarks></remarks>
     Public ReadOnly Property Current() As Chemical
         Get
-            Return CType(GetEnumerator.Current, Chemical)
+            Return CType(m_objEnumerator.Current, Chemical)
         End Get
     End Property
 
@@ -266,7 +266,7 @@ Public Class ChemicalList
     ''' </returns>
     ''' <remarks></remarks>
     Public Overloads Function MoveNext() As Boolean
-        Return GetEnumerator.MoveNext()
+        Return m_objEnumerator.MoveNext()
     End Function
 #End Region
 

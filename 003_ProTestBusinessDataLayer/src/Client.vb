@@ -607,7 +607,7 @@ Public Class ClientList
     ''' <param name="dtDataTable">Datatable to be used to create list from</param>
     ''' <remarks></remarks>
     Public Overrides Sub Fill(ByVal dtDataTable As DataTable)
-        GetEnumerator.Reset()
+        m_objEnumerator.Reset()
         Dim clientX As Client
         Dim drDataRow As DataRow
 
@@ -653,7 +653,7 @@ Public Class ClientList
                     .HowRadio = DBTools.BoolNullCheck(drDataRow, "HowRadio")
                     .HowWeb = DBTools.BoolNullCheck(drDataRow, "HowWeb")
                     .HowDescription = DBTools.QuotesFromDB(DBTools.StrNullCheck(drDataRow, "HowDescription"))
-                    .HowOther = CBool(DBTools.QuotesFromDB(DBTools.StrNullCheck(drDataRow, "HowOther")))
+                    .HowOther = DBTools.BoolNullCheck(drDataRow, "HowOther")
                     .OurGood = DBTools.QuotesFromDB(DBTools.StrNullCheck(drDataRow, "OurGood"))
                     .OurBad = DBTools.QuotesFromDB(DBTools.StrNullCheck(drDataRow, "OurBad"))
                     .OurIdeal = DBTools.QuotesFromDB(DBTools.StrNullCheck(drDataRow, "OurIdeal"))
@@ -680,7 +680,7 @@ Public Class ClientList
     ''' <remarks></remarks>
     Public ReadOnly Property Current() As Client
         Get
-            Return CType(GetEnumerator.Current, Client)
+            Return CType(m_objEnumerator.Current, Client)
         End Get
     End Property
 
@@ -705,7 +705,7 @@ Public Class ClientList
     ''' </returns>
     ''' <remarks></remarks>
     Public Overloads Function MoveNext() As Boolean
-        Return GetEnumerator.MoveNext()
+        Return m_objEnumerator.MoveNext()
     End Function
 #End Region
 

@@ -101,10 +101,10 @@ Public Class ClientGateway
         End With
 
         With m_objOleDataGrabber
-            ' The delete runs before the insert and nothing shown ties them together, so if
-            ' the insert throws, the table is already empty.
-            .DeleteAllInTable("Client")
+            ' The new row goes in before the older rows are deleted, so an insert that fails
+            ' leaves the saved client in place.
             .InsertIntoTable(sColumns, sValues, "Client")
+            .DeleteInTableWhere("ClientId <> (SELECT Max(ClientId) FROM Client)", "Client")
         End With
 
         ' The snapshot is read after the write, so the log holds the saved row, not the old

@@ -38,13 +38,15 @@ Public Class DBGateway
 
   Public Function GetTableSchemaForAllTables() As DataTable
 
-    Return m_objOleDataGrabber.GetSchemaTable(OleDbSchemaGuid.Tables, String.Empty, "TABLE")
+    GetTableSchemaForAllTables = m_objOleDataGrabber.GetSchemaTable(OleDbSchemaGuid.Tables, String.Empty, "TABLE")
+    If m_bDisposeImmediatelyAfterCall Then Dispose()
 
   End Function
 
   Public Function GetTableSchemaForTable(ByVal sTableName As String) As DataTable
 
-    Return m_objOleDataGrabber.GetSchemaTable(OleDbSchemaGuid.Columns, sTableName, String.Empty)
+    GetTableSchemaForTable = m_objOleDataGrabber.GetSchemaTable(OleDbSchemaGuid.Columns, sTableName, String.Empty)
+    If m_bDisposeImmediatelyAfterCall Then Dispose()
 
   End Function
 

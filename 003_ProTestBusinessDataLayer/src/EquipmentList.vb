@@ -25,7 +25,7 @@ Public Class EquipmentList
 
         Dim drDataRow As DataRow
 
-        GetEnumerator().Reset()
+        m_objEnumerator.Reset()
 
         Try
             Dim thisEquipment As Equipment
@@ -55,7 +55,7 @@ Public Class EquipmentList
 
     Public ReadOnly Property Current() As Equipment
         Get
-            Return CType(GetEnumerator().Current, Equipment)
+            Return CType(m_objEnumerator.Current, Equipment)
         End Get
     End Property
 
@@ -66,7 +66,7 @@ Public Class EquipmentList
     End Property
 
     Public Function MoveNext() As Boolean
-        Return GetEnumerator().MoveNext()
+        Return m_objEnumerator.MoveNext()
     End Function
 
 End Class

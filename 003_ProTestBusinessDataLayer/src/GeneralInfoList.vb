@@ -23,7 +23,7 @@ Public Class GeneralInfoList
 
         Dim drDataRow As DataRow
 
-        GetEnumerator().Reset()
+        m_objEnumerator.Reset()
 
         Try
             Dim generalInfo As GeneralInfo
@@ -50,7 +50,7 @@ Public Class GeneralInfoList
 
     Public ReadOnly Property Current() As GeneralInfo
         Get
-            Return CType(GetEnumerator().Current, GeneralInfo)
+            Return CType(m_objEnumerator.Current, GeneralInfo)
         End Get
     End Property
 
@@ -61,7 +61,7 @@ Public Class GeneralInfoList
     End Property
 
     Public Function MoveNext() As Boolean
-        Return GetEnumerator().MoveNext()
+        Return m_objEnumerator.MoveNext()
     End Function
 
 End Class

@@ -33,7 +33,7 @@ Public MustInherit Class ItemsList
 
         Public ReadOnly Property Current() As Object Implements IEnumerator.Current
             Get
-                If Not (m_Location < 0 = m_Location >= m_ItemsListRef.m_alListOfItems.Count) Then
+                If m_Location < 0 Or m_Location >= m_ItemsListRef.m_alListOfItems.Count Then
                     Return Nothing
                 Else
                     Return m_ItemsListRef.m_alListOfItems.Item(m_Location)
@@ -44,6 +44,10 @@ Public MustInherit Class ItemsList
     End Class
 
     Private m_alListOfItems As New ArrayList()
+    ''' <summary>
+    ''' The one enumerator that a typed list's own Fill, MoveNext and Current reset, step and read.
+    ''' </summary>
+    Protected ReadOnly m_objEnumerator As IEnumerator = New ItemEnumerator(Me)
 
     Public Sub New()
     End Sub

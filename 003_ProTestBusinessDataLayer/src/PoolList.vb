@@ -40,7 +40,7 @@ Public Class PoolList
 
         Dim drDataRow As DataRow
 
-        GetEnumerator().Reset()
+        m_objEnumerator.Reset()
 
         Try
             Dim thisPool As Pool
@@ -79,7 +79,7 @@ Public Class PoolList
 
     Public ReadOnly Property Current() As Pool
         Get
-            Return CType(GetEnumerator().Current, Pool)
+            Return CType(m_objEnumerator.Current, Pool)
         End Get
     End Property
 
@@ -90,7 +90,7 @@ Public Class PoolList
     End Property
 
     Public Function MoveNext() As Boolean
-        Return GetEnumerator().MoveNext()
+        Return m_objEnumerator.MoveNext()
     End Function
 
 End Class

@@ -27,7 +27,7 @@ Public Class ReminderList
 
         Dim drDataRow As DataRow
 
-        GetEnumerator().Reset()
+        m_objEnumerator.Reset()
 
         Try
             Dim thisReminder As Reminder
@@ -58,7 +58,7 @@ Public Class ReminderList
 
     Public ReadOnly Property Current() As Reminder
         Get
-            Return CType(GetEnumerator().Current, Reminder)
+            Return CType(m_objEnumerator.Current, Reminder)
         End Get
     End Property
 
@@ -69,7 +69,7 @@ Public Class ReminderList
     End Property
 
     Public Function MoveNext() As Boolean
-        Return GetEnumerator().MoveNext()
+        Return m_objEnumerator.MoveNext()
     End Function
 
 End Class

@@ -72,7 +72,7 @@ Public Class SQLDataGrabber
             obSQLDa.Fill(objDT)
             Return objDT
         Catch Ex As Exception
-            MsgBox(Ex.Message)
+            Throw
         End Try
     End Function
 #End Region

@@ -701,7 +701,8 @@ Public Class RegistryFunctions
 
 		Try
 			localKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(sKeyPath)
-			Return CType(localKey.GetValue(sKey, sDefaultValue), String)
+			GetLocalMachineKeyValue = CType(localKey.GetValue(sKey, sDefaultValue), String)
+			localKey.Close()
 		Catch excep As Exception
 			Return (sDefaultValue)
 		End Try
@@ -720,9 +721,10 @@ Public Class RegistryFunctions
 
 		Try
 
-			localKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(sKeyPath)
+			Microsoft.Win32.Registry.LocalMachine.CreateSubKey(sKeyPath).Close()
 			localKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(sKeyPath, True)
 			localKey.SetValue(sKey, sValue)
+			localKey.Close()
 
 		Catch excep As Exception
 		End Try

@@ -146,13 +146,13 @@ Public Class UnitMeasureTypeConversion
 				End Select
 			Case ChemicalUnit.USGallons
 				Select Case (iUnitMeasureTypeToConvertTo)
-					Case UnitMeasureType.Metric, UnitMeasureType.USImperial
+					Case UnitMeasureType.Metric, UnitMeasureType.Imperial
 						'convert the gallons into millilitres
 						sngAmt = sngAmt * 3846.15
 
 						'convert into metric
 						DoseConversionFromSmallestMetricMeasure(sngAmt, iUnits, ChemicalLiquidOrDry.Liquid, iUnitMeasureTypeToConvertTo, False)
-					Case UnitMeasureType.Imperial
+					Case UnitMeasureType.USImperial
 						Exit Sub
 				End Select
 		End Select

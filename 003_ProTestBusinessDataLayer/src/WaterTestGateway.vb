@@ -125,8 +125,6 @@ Public Class WaterTestGateway
             objWaterTest.PoolId, objWaterTest.TestType, objWaterTest.TestDate)
         objReminderGateway = Nothing
 
-        MsgBox("## 3")
-
         If m_bDisposeImmediatelyAfterCall = True Then Dispose()
 
     End Sub

@@ -22,7 +22,7 @@ Public Class WaterTestList
 
         Dim drDataRow As DataRow
 
-        GetEnumerator().Reset()
+        m_objEnumerator.Reset()
 
         Try
             Dim thisWaterTest As WaterTest
@@ -60,7 +60,7 @@ Public Class WaterTestList
 
     Public ReadOnly Property Current() As WaterTest
         Get
-            Return CType(GetEnumerator().Current, WaterTest)
+            Return CType(m_objEnumerator.Current, WaterTest)
         End Get
     End Property
 
@@ -71,7 +71,7 @@ Public Class WaterTestList
     End Property
 
     Public Function MoveNext() As Boolean
-        Return GetEnumerator().MoveNext()
+        Return m_objEnumerator.MoveNext()
     End Function
 
 End Class

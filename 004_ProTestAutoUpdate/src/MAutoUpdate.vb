@@ -23,7 +23,9 @@ Module MAutoUpdate
 
             'If there is an old copy of the file it out', rename it to -<filename>
             If Dir$(AppPath + NewFileName) <> "" Then
-                ' Rename fails if the target exists, so the old copy is moved aside first.
+                ' Rename fails if the target exists, so the old copy is moved aside first, and an
+                ' older copy that an earlier update could not delete goes now.
+                If Dir$(AppPath + "-" + NewFileName) <> "" Then Kill(AppPath + "-" + NewFileName)
                 Rename(AppPath + NewFileName, AppPath + "-" + NewFileName)
             End If
 

@@ -165,7 +165,7 @@ Public Class FTreatmentReport
         ' Every name looked up below must exist as a formula field in TmtReport, or Item throws.
         Dim formulas As CrystalDecisions.CrystalReports.Engine.FormulaFieldDefinitions = rpt.DataDefinition.FormulaFields
 
-        formulas.Item("sReportTitle").Text = "ToText ('" + ReportTitle.ToString + "')"
+        formulas.Item("sReportTitle").Text = "ToText ('" + Replace(ReportTitle.ToString, "'", "''") + "')"
         ' The value becomes a Crystal string literal in single quotes, where a quote is written
         ' twice. For example, Owner's Pool becomes 'Owner''s Pool'; without this an apostrophe
         ' would end the literal and break the formula.

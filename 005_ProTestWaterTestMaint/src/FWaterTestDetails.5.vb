@@ -336,6 +336,7 @@ Partial Public Class FWaterTestDetails
                     cmbWaterAppearance.Text = ProTestBusinessDataLayer.TestWaterAppearanceConversion.TypeToString(dlg.SelectedTestWaterAppearance)
                     m_bCancelWaterAppearanceSelectedIndexChanged = False
                 End If
+                dlg.Dispose()
                 dlg = Nothing
             End If
         End If
@@ -586,8 +587,8 @@ Partial Public Class FWaterTestDetails
         HighlightUpTo(strSaltLevel)
         cmbSaltReading.Text = strSaltLevel
         ' The track bar value is the level times ten, so "1.6" sets 16 and "10" sets 100. Each
-        ' level string must stay numeric for CDbl to read it.
-        TrackSalt.Value = CType(CDbl(strSaltLevel) * 10, Integer)
+        ' level string must stay numeric for Val, which reads the point whatever the culture.
+        TrackSalt.Value = CType(Val(strSaltLevel) * 10, Integer)
     End Sub
 
     Private Sub txtStabiliser_Leave(ByVal sender As Object, ByVal e As System.EventArgs)

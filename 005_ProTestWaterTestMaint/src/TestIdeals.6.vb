@@ -142,8 +142,8 @@ Partial Public Class TestIdeals
         ' Change the Target Free Chlorine to 1mg/L
         ' Change the Target Total Alkalinity to 120mg/L
         ' Change the Target Calcium to 250mg/L
-        ' Change the Target Stabiliser to 50mg/L (indoor)
-        ' Change the Target Stabiliser to 0mg/L (outdoor)
+        ' Change the Target Stabiliser to 50mg/L (outdoor)
+        ' Change the Target Stabiliser to 0mg/L (indoor)
 
         sngpHIdealReturning = 7.4
         sngSanitiserIdealReturning = 1
@@ -154,9 +154,7 @@ Partial Public Class TestIdeals
             sngCalciumIdealReturning = 200
         End If
         sngStabiliserIdealReturning = 0
-        ' Unlike the other sandstone setters, this one sets stabiliser to 50 indoors and 0
-        ' outdoors.
-        If m_objPool.Indoor = True Then
+        If m_objPool.Indoor = False Then
             sngStabiliserIdealReturning = 50
         End If
         sngpHDoseWeeklyReturning = 0
@@ -498,7 +496,7 @@ Partial Public Class TestIdeals
     End Sub
 
     ''' <summary>
-    ''' Ionisation on tiled surfaces. There is no spa flag. Unlike sandstone ionisation, stabiliser
+    ''' Ionisation on tiled surfaces. There is no spa flag. As in sandstone ionisation, stabiliser
     ''' is 50 outdoors and 0 indoors.
     ''' </summary>
     Private Sub SetTiledIonisationIdeals(ByVal sngSaltIdeal As Single, ByRef sngpHIdealReturning As Single, ByRef sngSanitiserIdealReturning As Single, ByRef sngAlkalinityIdealReturning As Single, ByRef sngCalciumIdealReturning As Single, ByRef sngStabiliserIdealReturning As Single, ByRef sngpHDoseWeeklyReturning As Single)

@@ -588,7 +588,7 @@ Public Class TreatmentCalc
         ' and is then converted to the user's units. Example for alkalinity: volume 50000,
         ' ideal 100, reading 80 gives 50 × 1.72 × 20 = 1720.
         Dim iCount As Integer
-        Dim iDays As Integer
+        Dim iDays As Single
         Dim iChemicalUnit As ChemicalUnit
 
         sDaysString = ""
@@ -599,17 +599,16 @@ Public Class TreatmentCalc
                 sngDose = sngDose * iDoseTimes
                 If bSplitIntoDays Then
                     If iType = ChemicalLiquidOrDry.Liquid Then
-                        ' The number of days is dose ÷ daily maximum × (volume ÷ 50000), so a
-                        ' daily maximum applies per 50000 of volume. Storing the result in the
-                        ' Integer iDays rounds it to the nearest whole number, with halves
-                        ' going to even. Example: 3440 with a maximum of 2000 at volume 50000
+                        ' The number of days is dose ÷ daily maximum ÷ (volume ÷ 50000), so a
+                        ' daily maximum applies per 50000 of volume. A part day counts as a
+                        ' whole one. Example: 3440 with a maximum of 2000 at volume 50000
                         ' gives 1.72, which becomes 2 and produces " over 2 days". A count of
                         ' 1 or less produces no text. Callers that split must pass a nonzero
                         ' maximum for the chemical form they use; the other maximum is not
                         ' read and may be 0.
-                        iDays = sngDose / sngMaxLiquidDosePerDay * (m_iVolume / 50000)
+                        iDays = sngDose / sngMaxLiquidDosePerDay / (m_iVolume / 50000)
                     Else
-                        iDays = sngDose / sngMaxDryDosePerDay * (m_iVolume / 50000)
+                        iDays = sngDose / sngMaxDryDosePerDay / (m_iVolume / 50000)
                     End If
                     iCount = Convert.ToInt32(iDays)
                     If iDays > iCount Then iCount = iCount + 1
@@ -1659,7 +1658,7 @@ Public Class TreatmentCalc
                             objReportGateway.InsertIntoMaintenanceProgram(iStepCounter, "DAILY FILTER: Filter for " & m_iFilterTime & " hours in the morning and " & m_iFilterTime & " hours at night.")
                             If Not m_bChlorinatorsNotpHOrNature2OrOzonePresent And Not m_bpHChlorinatorsPresent Then
                                 iStepCounter = iStepCounter + 1
-                                objReportGateway.InsertIntoMaintenanceProgram(iStepCounter, "DAILY: After all swimmers have finished for the day, add " & Convert.ToString(m_sngSanitiserDose / 4) & " of ''" & LCase(PoolSanitiserTypeConversion.TypeToString(m_iSanitiserType)) & "'' into your " & PoolTypeConversion.TypeToString(m_objPool.Type) & " away from the walls.")
+                                objReportGateway.InsertIntoMaintenanceProgram(iStepCounter, "DAILY: After all swimmers have finished for the day, add " & Convert.ToString(m_sngSanitiserDose / 4) & " " & m_sSanitiserUnits & " of ''" & LCase(PoolSanitiserTypeConversion.TypeToString(m_iSanitiserType)) & "'' into your " & PoolTypeConversion.TypeToString(m_objPool.Type) & " away from the walls.")
                             End If
                             iStepCounter = iStepCounter + 1
                             objReportGateway.InsertIntoMaintenanceProgram(iStepCounter, "SUNDAY NIGHT (and after heavy rain, topping up or heavy bather loads): After all swimmers have finished for the day, add " & Convert.ToString(m_sngpHDoseWeekly) & " " & m_spHUnitsWeekly & " of ''" & LCase(PoolAcidTypeConversion.TypeToString(m_objPool.AcidType)) & "'' to a bucket of water and distribute around your " & PoolTypeConversion.TypeToString(m_objPool.Type) & " away from the walls and filter for 1 hour. Then add " & Convert.ToString(m_sngSanitiserDose) & " " & m_sSanitiserUnits & " of ''" & LCase(PoolSanitiserTypeConversion.TypeToString(m_iSanitiserType)) & "'' into your " & PoolTypeConversion.TypeToString(m_objPool.Type) & " away from the walls.")
@@ -1706,8 +1705,8 @@ Public Class TreatmentCalc
                             objReportGateway.InsertIntoMaintenanceProgram(iStepCounter, "DAILY FILTER: Filter for " & m_iFilterTime & " hours in the morning and " & m_iFilterTime & " hours at night.")
                             iStepCounter = iStepCounter + 1
                             objReportGateway.InsertIntoMaintenanceProgram(iStepCounter, "SUNDAY NIGHT: After all swimmers have finished for the day, add " & Convert.ToString(m_sngSanitiserDose) & " " & m_sSanitiserUnits & " of ''" & LCase(PoolSanitiserTypeConversion.TypeToString(m_iSanitiserType)) & "'' into your " & PoolTypeConversion.TypeToString(m_objPool.Type) & " away from the walls.")
-                            ' Double dose
-                            m_sngSanitiserDose = m_sngSanitiserDose * 2
+                            ' Double dose, from the volume again: the dose above is already converted.
+                            m_sngSanitiserDose = m_iVolume / 200 * 2
                             iChemicalUnit = 0
                             UnitMeasureTypeConversion.DoseConversionFromSmallestMetricMeasure(m_sngSanitiserDose, iChemicalUnit, ChemicalLiquidOrDry.Dry, m_iUnitMeasureType, True)
                             m_sSanitiserUnits = ChemicalUnitConversion.TypeToAbbrevString(iChemicalUnit)

@@ -27,7 +27,10 @@ Public Class WaterTestMgr
         FWaterTest.ShowDialog()
 
         ' Nothing is saved unless the form was closed with OK, as ReminderMgr.NewReminder does.
-        If FWaterTest.Response <> MsgBoxResult.Ok Then Return 0
+        If FWaterTest.Response <> MsgBoxResult.Ok Then
+            FWaterTest.Dispose()
+            Return 0
+        End If
 
         'create new test from test details form values
         Dim PoolManager As New PoolGateway(True)
@@ -61,6 +64,7 @@ Public Class WaterTestMgr
         WaterTestManager = Nothing
         objNewWaterTest = Nothing
 
+        FWaterTest.Dispose()
         FWaterTest = Nothing
         Return iNewWaterTestId
     End Function
@@ -129,10 +133,12 @@ Public Class WaterTestMgr
 
             NewManager = Nothing
             thisWaterTest = Nothing
+            FWaterTest.Dispose()
             FWaterTest = Nothing
             Return True
         Else
             thisWaterTest = Nothing
+            FWaterTest.Dispose()
             FWaterTest = Nothing
             Return False
         End If

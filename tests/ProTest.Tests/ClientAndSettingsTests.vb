@@ -13,6 +13,12 @@ Public Class ClientAndSettingsTests
         Assert.AreEqual(ClientMaritalStatus.Married, objClients(0).MaritalStatus)
         Assert.AreEqual(Today, objClients(0).RegoDate.Date)
         Assert.AreEqual(2, Rows("SELECT * FROM Log WHERE ObjectType = 'Client' AND ObjectAction = 'A'").Count)
+        ' An insert that is refused leaves the saved client in place.
+        Execute("CREATE TRIGGER Refuse BEFORE INSERT ON Client BEGIN SELECT RAISE(ABORT, 'refused'); END")
+        Using New Dialogs()
+            SaveClient("R-3")
+        End Using
+        Assert.AreEqual("R-2", New ClientGateway(True).GetClientRegoId())
     End Sub
 
     <Test>

@@ -156,8 +156,9 @@ Public Class PoolItemTests
 
         objTest.pH = 7.8!
         objTest.TotalAlkalinity = 80
-        Using New Dialogs()
+        Using objDialogs As New Dialogs()
             objGateway.UpdateWaterTest(objTest)
+            Assert.IsEmpty(objDialogs.Messages)
         End Using
         objTest = objGateway.GetWaterTestFromId(iId)
         Assert.AreEqual(7.8!, objTest.pH)

@@ -91,6 +91,22 @@ Public Class PoolTests
     End Sub
 
     <Test>
+    Public Sub AListIsWalkedByMoveNextAndCurrentOrByForEach()
+        SaveClient()
+        SavePool("Lagoon")
+        SavePool("Spa Pool")
+        Dim objPools As PoolList = New PoolGateway(True).GetListOfPools()
+        Dim aNames As New List(Of String)
+        Do While objPools.MoveNext() AndAlso aNames.Count < 3
+            aNames.Add(objPools.Current.Name)
+        Loop
+        For Each objPool As Pool In CType(objPools, IEnumerable)
+            aNames.Add(objPool.Name)
+        Next
+        CollectionAssert.AreEqual({"Lagoon", "Spa Pool", "Lagoon", "Spa Pool"}, aNames)
+    End Sub
+
+    <Test>
     Public Sub DeletingAPoolDeletesEverythingItHolds()
         SaveClient()
         Dim iPoolId As Integer = SavePool("Gone")

@@ -17,7 +17,7 @@ Public Class TreatmentTests
     ''' <summary>Runs the calculation for a test of the pool and returns the report's text.</summary>
     Private Shared Function Report(ByVal iPoolId As Integer, ByVal iAppearance As TestWaterAppearance, ByVal sngPH As Single, _
             ByVal iAlkalinity As Integer, ByVal sngChlorine As Single, Optional ByVal iCalcium As Integer = 250, Optional ByVal iStabiliser As Integer = 40) As String
-        Dim objTest As New WaterTest() With {.PoolId = iPoolId, .TestDate = Today, .WaterAppearance = iAppearance, .pH = sngPH, _
+        Dim objTest As New WaterTest() With {.PoolId = iPoolId, .TestDate = New Date(Today.Year, 1, 15), .WaterAppearance = iAppearance, .pH = sngPH, _
             .Sanitiser1 = sngChlorine, .Sanitiser2 = sngChlorine, .Stabiliser = iStabiliser, .TotalAlkalinity = iAlkalinity, .CalciumHardness = iCalcium, _
             .TestType = WaterTestType.SilverTest, .SanitiserType = PoolSanitiserType.LiquidChlorine}
         objTest.TestID = New WaterTestGateway(True).SaveNewWaterTest(objTest)
@@ -42,6 +42,20 @@ Public Class TreatmentTests
         ' Readings at the ideals (a fibreglass pool's) need no treatment.
         StringAssert.Contains("STEP 0: Congratulations! Your Inground Pool is in perfect chemical balance", _
             Report(SavePool("Balanced", PoolSurface.FibreGlass), TestWaterAppearance.Clear, 7.0!, 90, 3.0!, 100, 50))
+    End Sub
+
+    <Test>
+    Public Sub ALargePoolsDosesFollowItsVolume()
+        ' The daily maximum of buffer applies per 50000 L: 10.3 kg at 2 kg a day for each 50000 L takes 3 days.
+        Dim iPainted As Integer = SavePool("Painted", PoolSurface.Painted)
+        Call New PoolGateway(True).UpdateVolumeForPool(iPainted, "100000")
+        StringAssert.Contains(" over 3 days. Dissolve", Report(iPainted, TestWaterAppearance.Clear, 7.4!, 60, 2.0!))
+        ' Nature2's monthly dose is twice the weekly one, in the units it comes to.
+        Dim iNature2 As Integer = SavePool("Nature2", iSanitiser:=PoolSanitiserType.NonChlorineOxidiser)
+        Call New PoolGateway(True).UpdateVolumeForPool(iNature2, "500000")
+        Dim sReport As String = Report(iNature2, TestWaterAppearance.Clear, 7.4!, 100, 2.0!)
+        StringAssert.Contains("SUNDAY NIGHT: After all swimmers have finished for the day, add 2.5 kg", sReport)
+        StringAssert.Contains("MONTHLY: After all swimmers have finished for the day, add 5 kg", sReport)
     End Sub
 
     <Test>

@@ -43,6 +43,7 @@ Public Class UpdaterTests
         File.WriteAllText(Path.Combine(m_sFolder, "+Ideals.txt"), "new")
         File.WriteAllText(Path.Combine(m_sFolder, "+Readme"), "added")
         File.WriteAllText(Path.Combine(m_sFolder, "-Left.txt"), "left over")
+        File.WriteAllText(Path.Combine(m_sFolder, "-Ideals.txt"), "older, left by an earlier update")
         Update("")
         Assert.AreEqual("new", File.ReadAllText(Path.Combine(m_sFolder, "Ideals.txt")))
         Assert.AreEqual("added", File.ReadAllText(Path.Combine(m_sFolder, "Readme")))

@@ -96,6 +96,17 @@ Public Class WaterTestTests
             ReminderWindowTests.Handle(objForm, "TrackPH_Scroll")
             Assert.AreEqual("7.8", objForm.pH)
         End Using
+        ' Under a culture with a decimal comma the salt scale still reads the level's point.
+        Dim objCulture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            Using objForm As New FWaterTestDetails(m_iPoolId, PoolSurface.FibreGlass, True, WaterTestType.YellowTest, UnitMeasureType.Metric)
+                objForm.LoadWaterTestData(Nothing)
+                Assert.AreEqual(62, Find(Of TrackBar)(objForm, "TrackSalt").Value)
+            End Using
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = objCulture
+        End Try
     End Sub
 
     <Test>
