@@ -27,12 +27,15 @@ Public Class FOsmosisConfirmation
 
     Public ReadOnly Property GetOsmosisDesc() As String
         Get
+            ' Once Load has run, the label already begins with the name.
+            If Me.lblOsmosis.Text.StartsWith(m_sOsmosisName) Then Return Me.lblOsmosis.Text
             Return m_sOsmosisName + Me.lblOsmosis.Text
         End Get
     End Property
 
     Public ReadOnly Property GetBlackSpotAlgaeDesc() As String
         Get
+            If Me.lblBlackSpotAlgae.Text.StartsWith(m_sBlackSpotAlgaeName) Then Return Me.lblBlackSpotAlgae.Text
             Return m_sBlackSpotAlgaeName + Me.lblBlackSpotAlgae.Text
         End Get
     End Property

@@ -1501,7 +1501,7 @@ Public Class TreatmentCalc
 
                     InsertStep(objReportGateway, iStepCounter, DoTmtCommon(DoTmtCommonType.NextWaterTest))
 
-                    InsertStep(objReportGateway, iStepCounter, DoBlackSpot(DoBlackSpotType.Maintenance))
+                    If m_objWaterTest.WaterAppearance = TestWaterAppearance.BlackSpotAlgaeHeavy Then InsertStep(objReportGateway, iStepCounter, DoBlackSpot(DoBlackSpotType.Maintenance))
 
                 Case TestWaterAppearance.Osmosis
 
@@ -2915,9 +2915,9 @@ Public Class TreatmentCalc
         Dim iRange As Integer
         Dim sngDiff As Single
 
-        ' Readings below 40 clamp to the top row and readings above 400 to the bottom row, so
-        ' out-of-range tests still draw inside the chart.
-        If iValue < 40 Then Return GraphTop
+        ' Readings of 40 and below clamp to the top row and readings above 400 to the bottom row,
+        ' so out-of-range tests still draw inside the chart.
+        If iValue <= 40 Then Return GraphTop
         If iValue > 400 Then Return GraphTop + 162
 
         For iCount = 0 To 10

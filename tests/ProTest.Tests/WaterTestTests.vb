@@ -110,6 +110,15 @@ Public Class WaterTestTests
     End Sub
 
     <Test>
+    Public Sub TheOsmosisCheckGivesTheSameDescriptionsOnceShown()
+        Using objFresh As New FOsmosisConfirmation(), objShown As New FOsmosisConfirmation()
+            objShown.Show()
+            Assert.AreEqual(objFresh.GetOsmosisDesc, objShown.GetOsmosisDesc)
+            Assert.AreEqual(objFresh.GetBlackSpotAlgaeDesc, objShown.GetBlackSpotAlgaeDesc)
+        End Using
+    End Sub
+
+    <Test>
     Public Sub ADueWaterTestReminderLeadsToTheSavedTestAndItsReport()
         Dim sReport As String = ""
         Using objContainer As New ProTestReminder.FControlContainer()
