@@ -1,6 +1,8 @@
 ' STAND-IN for the ProTEST web service that PTR's WebComm calls through ProTESTWebService/References.vb,
-' which can't be had here. It listens on 127.0.0.1 (plain HTTP/1.1 over a TcpListener: the requests come
-' through a proxy setting and name the service's own host, which HttpListener would refuse) and answers
+' which can't be had here. It listens on 127.0.0.1 (HTTP/1.1 over a TcpListener: the requests come
+' through a proxy setting and name the service's own host, which HttpListener would refuse). The https
+' call opens a tunnel with CONNECT, and TLS runs inside it with ProTESTService.pfx beside this program,
+' a certificate for the service's host that the build makes and the run scripts trust. It answers
 ' SOAP 1.1 (document/literal, as the
 ' proxy sends it) for the three methods WebComm calls:
 '   InsertLogRecords, InsertMsgRecords: keep the posted DataSet, one XML file per call in received/;
@@ -10,7 +12,9 @@
 
 Imports System.IO
 Imports System.Net
+Imports System.Net.Security
 Imports System.Net.Sockets
+Imports System.Security.Cryptography.X509Certificates
 Imports System.Text
 Imports System.Threading
 
@@ -21,6 +25,7 @@ Public Class ProTESTService
 
     Private ReadOnly m_objListener As TcpListener
     Private ReadOnly m_sFolder As String
+    Private ReadOnly m_objCertificate As New X509Certificate2(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ProTESTService.pfx"), "")
     Private m_iCalls As Integer
 
     Public Sub New(ByVal iPort As Integer, ByVal sFolder As String)
@@ -55,10 +60,19 @@ Public Class ProTESTService
                 Exit Do
             End Try
             Using objClient
-                Dim objStream As NetworkStream = objClient.GetStream()
+                Dim objStream As Stream = objClient.GetStream()
                 Dim sStatus As String = "200 OK", abReply() As Byte
                 Try
-                    abReply = Answer(ReadBody(objStream))
+                    Dim aHeaders As List(Of String) = ReadHeaders(objStream)
+                    If aHeaders(0).StartsWith("connect ") Then
+                        Dim abTunnel() As Byte = Encoding.ASCII.GetBytes("HTTP/1.1 200 Connection established" & vbCrLf & vbCrLf)
+                        objStream.Write(abTunnel, 0, abTunnel.Length)
+                        Dim objTls As New SslStream(objStream)
+                        objTls.AuthenticateAsServer(m_objCertificate)
+                        objStream = objTls
+                        aHeaders = ReadHeaders(objStream)
+                    End If
+                    abReply = Answer(ReadBody(objStream, aHeaders))
                 Catch ex As Exception
                     Console.Error.WriteLine(ex)
                     sStatus = "500 Internal Server Error"
@@ -72,8 +86,8 @@ Public Class ProTESTService
         Loop
     End Sub
 
-    ''' <summary>The body of an HTTP request: the headers up to the blank line, then Content-Length bytes.</summary>
-    Private Shared Function ReadBody(ByVal objStream As NetworkStream) As Byte()
+    ''' <summary>The request line and headers of an HTTP request, up to the blank line, in lower case.</summary>
+    Private Shared Function ReadHeaders(ByVal objStream As Stream) As List(Of String)
         Dim aHeaders As New List(Of String)
         Do
             Dim objLine As New List(Of Byte)
@@ -86,6 +100,11 @@ Public Class ProTESTService
             If sLine = "" Then Exit Do
             aHeaders.Add(sLine.ToLowerInvariant())
         Loop
+        Return aHeaders
+    End Function
+
+    ''' <summary>The body of an HTTP request after its headers: Content-Length bytes.</summary>
+    Private Shared Function ReadBody(ByVal objStream As Stream, ByVal aHeaders As List(Of String)) As Byte()
         If aHeaders.Contains("expect: 100-continue") Then
             Dim abContinue() As Byte = Encoding.ASCII.GetBytes("HTTP/1.1 100 Continue" & vbCrLf & vbCrLf)
             objStream.Write(abContinue, 0, abContinue.Length)

@@ -17,7 +17,7 @@ Namespace ProTESTWebService
         
         Public Sub New()
             MyBase.New
-            Me.Url = "http://www.protest-service.example/protestwebservice/protesttransfer.asmx"
+            Me.Url = "https://www.protest-service.example/protestwebservice/protesttransfer.asmx"
         End Sub
         
         <System.Web.Services.Protocols.SoapHeaderAttribute("UserInfoValue"),  _
