@@ -49,6 +49,7 @@ Public Class ProTESTService
 
     Public Sub [Stop]()
         m_objListener.Stop()
+        m_objCertificate.Dispose()
     End Sub
 
     Private Sub Listen()
@@ -82,6 +83,7 @@ Public Class ProTESTService
                     "Content-Length: " & abReply.Length & vbCrLf & "Connection: close" & vbCrLf & vbCrLf)
                 objStream.Write(abHead, 0, abHead.Length)
                 objStream.Write(abReply, 0, abReply.Length)
+                objStream.Close()
             End Using
         Loop
     End Sub

@@ -128,20 +128,33 @@ Public Class WaterTestTests
             objList.Items.Cast(Of ListViewItem).First(Function(i) i.SubItems(1).Text = "System - Basic Water Test Due").Selected = True
             Assert.AreEqual("Do &Water Test...", Find(Of Button)(objWindow, "btnAction").Text)
             Using objDialogs As New Dialogs()
-                Dim objReport As Action(Of Form) = Sub(g)
-                                                       Dim dtEnd As Date = Now.AddSeconds(30)
-                                                       Do While g.Controls.Find("pnlProgress", True)(0).Visible AndAlso Now < dtEnd
-                                                           Application.DoEvents()
-                                                       Loop
-                                                       sReport = CType(ReminderWindowTests.Member(g, "CrystalReportViewer1"), Control).Controls(0).Text
-                                                       g.Close()
-                                                   End Sub
+                ' While the next dialog is still being shown, a tick may hand over the form before it:
+                ' each step waits for its own form.
+                Dim objReport As Action(Of Form) = Nothing
+                objReport = Sub(g)
+                                If TypeOf g IsNot FTreatmentReport Then
+                                    objDialogs.OnForm = objReport
+                                    Return
+                                End If
+                                Dim dtEnd As Date = Now.AddSeconds(30)
+                                Do While g.Controls.Find("pnlProgress", True)(0).Visible AndAlso Now < dtEnd
+                                    Application.DoEvents()
+                                Loop
+                                sReport = CType(ReminderWindowTests.Member(g, "CrystalReportViewer1"), Control).Controls(0).Text
+                                g.Close()
+                            End Sub
                 ' The pool is fibreglass: black spots bring up the osmosis check, answered "osmosis".
+                Dim objOsmosis As Action(Of Form) = Nothing
+                objOsmosis = Sub(o)
+                                 If TypeOf o IsNot FOsmosisConfirmation Then
+                                     objDialogs.OnForm = objOsmosis
+                                     Return
+                                 End If
+                                 objDialogs.OnForm = objReport
+                                 Find(Of Button)(o, "btnOsmosis").PerformClick()
+                             End Sub
                 objDialogs.OnForm = Sub(f)
-                                        objDialogs.OnForm = Sub(o)
-                                                                objDialogs.OnForm = objReport
-                                                                Find(Of Button)(o, "btnOsmosis").PerformClick()
-                                                            End Sub
+                                        objDialogs.OnForm = objOsmosis
                                         FillTest(f, "Black Spot Algae (Light)", 7.4D)
                                     End Sub
                 Find(Of Button)(objWindow, "btnAction").PerformClick()
