@@ -146,12 +146,13 @@ Public Class WaterTestTests
                 ' The pool is fibreglass: black spots bring up the osmosis check, answered "osmosis".
                 Dim objOsmosis As Action(Of Form) = Nothing
                 objOsmosis = Sub(o)
-                                 If TypeOf o IsNot FOsmosisConfirmation Then
+                                 If TypeOf o Is FOsmosisConfirmation Then Find(Of Button)(o, "btnOsmosis").PerformClick()
+                                 ' A click on a dialog still being shown does nothing: the next tick clicks again.
+                                 If TypeOf o Is FOsmosisConfirmation AndAlso CType(o, FOsmosisConfirmation).Response = MsgBoxResult.Ok Then
+                                     objDialogs.OnForm = objReport
+                                 Else
                                      objDialogs.OnForm = objOsmosis
-                                     Return
                                  End If
-                                 objDialogs.OnForm = objReport
-                                 Find(Of Button)(o, "btnOsmosis").PerformClick()
                              End Sub
                 objDialogs.OnForm = Sub(f)
                                         objDialogs.OnForm = objOsmosis
