@@ -584,7 +584,7 @@ Partial Public Class FWaterTestDetails
                     Exit For
             End Select
         Next index
-        HighlightUpTo(strSaltLevel)
+        HighlightUpTo(Val(strSaltLevel))
         cmbSaltReading.Text = strSaltLevel
         ' The track bar value is the level times ten, so "1.6" sets 16 and "10" sets 100. Each
         ' level string must stay numeric for Val, which reads the point whatever the culture.
