@@ -9,7 +9,7 @@ Module MAutoUpdate
         Dim NewFileName As String
         Dim DirResult As String
         Dim AppPath As String
-        Dim GotoClient As Boolean
+        Dim TraceMode As Boolean
         Dim GotoReminder As Boolean
         Dim n As Integer
 
@@ -21,7 +21,7 @@ Module MAutoUpdate
             'Strip away the +
             NewFileName = Right$(DirResult, Len(DirResult) - 1)
 
-            'If there is an old copy of the file it out', rename it to -<filename>
+            'If there is an old copy of the file, rename it to -<filename>
             If Dir$(AppPath + NewFileName) <> "" Then
                 ' Rename fails if the target exists, so the old copy is moved aside first, and an
                 ' older copy that an earlier update could not delete goes now.
@@ -50,26 +50,26 @@ Module MAutoUpdate
 
 
 
-        GotoClient = False
+        TraceMode = False
         GotoReminder = False
         For n = 0 To CmdArgs.Length - 1
             ' Switches match case-insensitively, with either slash.
             If LCase(CmdArgs(n)) = "\reminder" Or LCase(CmdArgs(n)) = "/reminder" Then
                 GotoReminder = True
             ElseIf LCase(CmdArgs(n)) = "\trace" Or LCase(CmdArgs(n)) = "/trace" Then
-                GotoClient = True
+                TraceMode = True
             End If
 
         Next
 
         If GotoReminder Then
-            If GotoClient Then
+            If TraceMode Then
                 System.Diagnostics.Process.Start("PTR.exe", "/trace")
             Else
                 System.Diagnostics.Process.Start("PTR.exe")
             End If
         Else
-            If GotoClient Then
+            If TraceMode Then
                 System.Diagnostics.Process.Start("PT.exe", "/trace")
             Else
                 System.Diagnostics.Process.Start("PT.exe")
