@@ -14,7 +14,7 @@ Public Class ReminderMgr
         Dim frmReminder As FReminderDetails
 
         Dim objReminder As Reminder
-        Dim objReminderMgr As ReminderGateway
+        Dim objReminderGateway As ReminderGateway
 
         Dim iNewId As Int32
 
@@ -40,9 +40,9 @@ Public Class ReminderMgr
                 .DueDate = CDate(frmReminder.DueDate)
             End With
 
-            objReminderMgr = New ReminderGateway(True)
-            iNewId = objReminderMgr.SaveNewReminder(objReminder)
-            objReminderMgr = Nothing
+            objReminderGateway = New ReminderGateway(True)
+            iNewId = objReminderGateway.SaveNewReminder(objReminder)
+            objReminderGateway = Nothing
 
         Else
             iNewId = 0
@@ -59,11 +59,11 @@ Public Class ReminderMgr
     ''' SystemRemind is not consulted here.
     ''' </summary>
     Public Sub AdvanceReminder(ByVal iReminderId As Int32)
-        Dim objReminderMgr As ReminderGateway
+        Dim objReminderGateway As ReminderGateway
 
-        objReminderMgr = New ReminderGateway(True)
-        objReminderMgr.UpdateReminderFromDate(iReminderId)
-        objReminderMgr = Nothing
+        objReminderGateway = New ReminderGateway(True)
+        objReminderGateway.UpdateReminderFromDate(iReminderId)
+        objReminderGateway = Nothing
 
     End Sub
 
@@ -73,13 +73,13 @@ Public Class ReminderMgr
     Public Function EditReminder(ByVal iReminderId As Int32) As Boolean
 
         Dim bUpdated As Boolean = False
-        Dim objReminderMgr As ReminderGateway
+        Dim objReminderGateway As ReminderGateway
         Dim objReminder As Reminder
         Dim frmReminder As FReminderDetails
 
-        objReminderMgr = New ReminderGateway(True)
-        objReminder = objReminderMgr.GetReminderFromId(iReminderId)
-        objReminderMgr = Nothing
+        objReminderGateway = New ReminderGateway(True)
+        objReminder = objReminderGateway.GetReminderFromId(iReminderId)
+        objReminderGateway = Nothing
 
         ' System reminders are turned away before the dialog opens.
         If objReminder.SystemRemind = True Then
@@ -104,9 +104,9 @@ Public Class ReminderMgr
 
                 End With
 
-                objReminderMgr = New ReminderGateway(True)
-                objReminderMgr.UpdateReminder(objReminder)
-                objReminderMgr = Nothing
+                objReminderGateway = New ReminderGateway(True)
+                objReminderGateway.UpdateReminder(objReminder)
+                objReminderGateway = Nothing
                 bUpdated = True
             End If
 

@@ -86,22 +86,22 @@ Partial Public Class FReminderDetails
     ''' </summary>
     Public Sub LoadReminderData(Optional ByVal objReminder As Reminder = Nothing)
 
-        Dim arrSource As New ArrayList
-        Dim retValue As Int32
+        Dim arrSource As ArrayList
+        Dim iIndex As Int32
 
         'populate the types
         cmbType.Items.Clear()
         ' The lists are cleared first, so a repeated call does not add items twice.
         arrSource = ReminderTypeConversion.GetList()
-        For retValue = 0 To arrSource.Count - 1
-            cmbType.Items.Add(arrSource(retValue))
+        For iIndex = 0 To arrSource.Count - 1
+            cmbType.Items.Add(arrSource(iIndex))
         Next
 
         'populate the actions
         cmbActionType.Items.Clear()
         arrSource = ProTestBusinessDataLayer.ReminderActionTypeConversion.GetList()
-        For retValue = 0 To arrSource.Count - 1
-            cmbActionType.Items.Add(arrSource(retValue))
+        For iIndex = 0 To arrSource.Count - 1
+            cmbActionType.Items.Add(arrSource(iIndex))
         Next
 
         'default to followup
