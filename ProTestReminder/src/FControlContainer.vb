@@ -23,8 +23,8 @@ Public Class FControlContainer
         AddHandler Application.ThreadException, AddressOf HandleException
         Visible = False
 
-        Dim objGeneralInfoGateway As New Protestbusinessdatalayer.GeneralInfoGateway(False)
-        Dim objGenInfoList As Protestbusinessdatalayer.GeneralInfoList
+        Dim objGeneralInfoGateway As New ProTestBusinessDataLayer.GeneralInfoGateway(False)
+        Dim objGenInfoList As ProTestBusinessDataLayer.GeneralInfoList
 
         objGenInfoList = objGeneralInfoGateway.GetListOfGeneralInfo()
         If objGenInfoList.Count = 0 Then
@@ -59,8 +59,8 @@ Public Class FControlContainer
         If Me.ReminderCheckTimer.Enabled = False Then
             Me.ReminderCheckTimer.Enabled = True
         End If
-        Call Protestbusinessdatalayer.RegistryFunctions.SetLocalMachineKeyValue( _
-                    "SOFTWARE\BrilaTroDirect\ProTESTReminder", "Remind Me Every", RemindInterval)
+        Call ProTestBusinessDataLayer.RegistryFunctions.SetLocalMachineKeyValue( _
+                    "SOFTWARE\BrilaTroDirect\ProTESTReminder", AppRegistryRemindMeEvery, RemindInterval)
     End Sub
 
     Private Function PrevInstance() As Boolean
@@ -94,8 +94,8 @@ Public Class FControlContainer
         ChangeCursor.PlsWait()
 
         'Get value for RemindMe from the last time the program was run.
-        If Protestbusinessdatalayer.RegistryFunctions.GetLocalMachineKeyValue( _
-                    "SOFTWARE\BrilaTroDirect\ProTESTReminder", "Remind Me", "Yes") = "Yes" Then
+        If ProTestBusinessDataLayer.RegistryFunctions.GetLocalMachineKeyValue( _
+                    "SOFTWARE\BrilaTroDirect\ProTESTReminder", AppRegistryRemindMeKey, AppRegistryRemindMeYes) = AppRegistryRemindMeYes Then
             m_bRemindMe = True
         Else
             m_bRemindMe = False
@@ -174,11 +174,11 @@ Public Class FControlContainer
 
     Private Sub FControlContainer_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         If m_bRemindMe Then
-            Call Protestbusinessdatalayer.RegistryFunctions.SetLocalMachineKeyValue( _
-                        "SOFTWARE\BrilaTroDirect\ProTESTReminder", "Remind Me", "Yes")
+            Call ProTestBusinessDataLayer.RegistryFunctions.SetLocalMachineKeyValue( _
+                        "SOFTWARE\BrilaTroDirect\ProTESTReminder", AppRegistryRemindMeKey, AppRegistryRemindMeYes)
         Else
-            Call Protestbusinessdatalayer.RegistryFunctions.SetLocalMachineKeyValue( _
-                        "SOFTWARE\BrilaTroDirect\ProTESTReminder", "Remind Me", "No")
+            Call ProTestBusinessDataLayer.RegistryFunctions.SetLocalMachineKeyValue( _
+                        "SOFTWARE\BrilaTroDirect\ProTESTReminder", AppRegistryRemindMeKey, AppRegistryRemindMeNo)
         End If
 
         If Not IsNothing(m_objWebComm) Then
@@ -189,26 +189,26 @@ Public Class FControlContainer
     End Sub
 
     Private Sub CheckReminders(ByVal bShowFormAnyway As Boolean)
-        Dim RemindersDueGateway As Protestbusinessdatalayer.ReminderGateway
-        Dim RemindersAll As Protestbusinessdatalayer.ReminderList
-        Dim RemindersDue As Protestbusinessdatalayer.ReminderList
+        Dim objReminderGateway As ProTestBusinessDataLayer.ReminderGateway
+        Dim RemindersAll As ProTestBusinessDataLayer.ReminderList
+        Dim RemindersDue As ProTestBusinessDataLayer.ReminderList
         Dim sngRemindIntervalOriginal As Single
 
         ChangeCursor.PlsWait()
 
         'Get value for RemindInterval from the registry in case it changed since the program was run.
-        RemindInterval = CSng(Protestbusinessdatalayer.RegistryFunctions.GetLocalMachineKeyValue( _
-                    "SOFTWARE\BrilaTroDirect\ProTESTReminder", "Remind Me Every", "0.5"))
+        RemindInterval = CSng(ProTestBusinessDataLayer.RegistryFunctions.GetLocalMachineKeyValue( _
+                    "SOFTWARE\BrilaTroDirect\ProTESTReminder", AppRegistryRemindMeEvery, "0.5"))
         sngRemindIntervalOriginal = RemindInterval
 
-        RemindersDueGateway = New Protestbusinessdatalayer.ReminderGateway(False)
+        objReminderGateway = New ProTestBusinessDataLayer.ReminderGateway(False)
         Try
-            RemindersDue = RemindersDueGateway.GetListOfDueReminders()
-            RemindersAll = RemindersDueGateway.GetListOfReminders("")
+            RemindersDue = objReminderGateway.GetListOfDueReminders()
+            RemindersAll = objReminderGateway.GetListOfReminders("")
         Finally
-            RemindersDueGateway.Dispose()
+            objReminderGateway.Dispose()
         End Try
-        RemindersDueGateway = Nothing
+        objReminderGateway = Nothing
         ' While "Don't Remind Me" is on, due reminders do not pop the window up.
         If (RemindersDue.Count > 0 And m_bRemindMe) Or bShowFormAnyway = True Then
             'then populate the form with ALL the reminders if there are any due

@@ -50,8 +50,6 @@ Partial Public Class FRemindersNotification
         objPoolList = objPoolGateway.GetListOfPools
         objPoolGateway = Nothing
 
-        objReminder = New Reminder
-
         lvwReminderList.Items.Clear()
 
         With objAllReminderList
@@ -71,7 +69,6 @@ Partial Public Class FRemindersNotification
                         objListItem.SubItems.Add(.Description)
                     End If
                     objListItem.SubItems.Add(ReminderTypeConversion.TypeToString(.Type))
-                    objPool = New Pool
                     objPool = objPoolList(objPoolList.FindIndexOfPoolWithId(.PoolId))
                     objListItem.SubItems.Add(objPool.Name)
                     objPool = Nothing
@@ -109,17 +106,17 @@ Partial Public Class FRemindersNotification
     Private Sub FRemindersNotification_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Dim objStream As System.IO.Stream
-        Dim SystemEdition As SystemEdition
-        Dim GlobalsGateway As GlobalsGateway
+        Dim iSystemEdition As SystemEdition
+        Dim objGlobalsGateway As GlobalsGateway
 
         ' Define the mimimum window size
         Me.MinimumSize = Me.Size
 
-        GlobalsGateway = New ProTestBusinessDataLayer.GlobalsGateway(True)
-        SystemEdition = GlobalsGateway.GetSystemEdition
-        GlobalsGateway = Nothing
+        objGlobalsGateway = New ProTestBusinessDataLayer.GlobalsGateway(True)
+        iSystemEdition = objGlobalsGateway.GetSystemEdition
+        objGlobalsGateway = Nothing
 
-        If SystemEdition = ProTestBusinessDataLayer.SystemEdition.Home Then
+        If iSystemEdition = ProTestBusinessDataLayer.SystemEdition.Home Then
             ' The Home Edition of the software
             Me.Text = "ProTEST Reminder - Home Edition"
             ' The resource name must match the embedded resource name exactly, including its
@@ -143,7 +140,7 @@ Partial Public Class FRemindersNotification
 
     Private Sub PopulateRemindMeEvery()
         Dim i As Integer
-        Dim oRemindIntervalList As ArrayList = New ArrayList()
+        Dim oRemindIntervalList As ArrayList
 
         oRemindIntervalList = RemindIntervals.GetRemindIntervalList()
 
@@ -311,8 +308,6 @@ Partial Public Class FRemindersNotification
             Return
         End If
 
-        bUserDidEditReminder = True
-
 
         iReminderId = CInt(Me.lvwReminderList.SelectedItems(0).Tag)
         objReminderMgr = New ReminderMgr
@@ -324,7 +319,6 @@ Partial Public Class FRemindersNotification
         ' current view untouched.
         If bUserDidEditReminder Then
             objReminderGateway = New ReminderGateway(True)
-            objReminderList = New ReminderList
             objReminderList = objReminderGateway.GetListOfReminders("")
             objReminderGateway = Nothing
 
@@ -359,7 +353,6 @@ Partial Public Class FRemindersNotification
 
         ' Update the list box to no longer display the selected reminder
         objReminderGateway = New ReminderGateway(True)
-        objReminderList = New ReminderList
         objReminderList = objReminderGateway.GetListOfReminders("")
         objReminderGateway = Nothing
 
@@ -399,11 +392,10 @@ Partial Public Class FRemindersNotification
             frmSelectPool.ShowDialog()
 
             If frmSelectPool.Response = MsgBoxResult.Ok Then
-                Dim objPoolGateway2 As PoolGateway
-                objPoolGateway2 = New PoolGateway(True)
+                objPoolGateway = New PoolGateway(True)
                 ' Get the name of the selected pool
-                iPoolId = objPoolGateway2.GetPoolFromName(frmSelectPool.GetSelectedPoolName).PoolId
-                objPoolGateway2 = Nothing
+                iPoolId = objPoolGateway.GetPoolFromName(frmSelectPool.GetSelectedPoolName).PoolId
+                objPoolGateway = Nothing
                 bUserSelectedPool = True
             End If
 
@@ -418,17 +410,16 @@ Partial Public Class FRemindersNotification
 
             ' NewReminder returns 0 when nothing was created, and then the list is left as it is.
             If iReminderId <> 0 Then
-                Dim objReminderGateway2 As ReminderGateway
-                Dim objReminderList2 As ReminderList
+                Dim objReminderGateway As ReminderGateway
+                Dim objReminderList As ReminderList
 
                 ' Get the current list of reminders, in case one was added
-                objReminderGateway2 = New ReminderGateway(True)
-                objReminderList2 = New ReminderList
-                objReminderList2 = objReminderGateway2.GetListOfReminders("")
-                objReminderGateway2 = Nothing
+                objReminderGateway = New ReminderGateway(True)
+                objReminderList = objReminderGateway.GetListOfReminders("")
+                objReminderGateway = Nothing
 
-                Call PopulateReminders(objReminderList2)
-                objReminderList2 = Nothing
+                Call PopulateReminders(objReminderList)
+                objReminderList = Nothing
 
             End If
         End If

@@ -84,7 +84,6 @@ Public Class WebComm
     End Function
 
     Private Sub PostDataAndGetUpdates()
-        Dim bSpaTOCUpdated As Boolean = False
         Dim dRowBeingProcessed As DataRow
         Dim dLastWebCheck As Date
         Dim iNumRecords As Integer
@@ -223,27 +222,26 @@ Public Class WebComm
     End Function
 
     Private Sub UnzipAll(ByVal ZipFile As String, ByVal UnzipToFolder As String)
-        Dim XStream As New ZipInputStream(System.IO.File.OpenRead(ZipFile))
-        Dim XData As Byte() = New Byte(2048) {}
-        XData(2048) = CType(0, Byte)
-        Dim XEntry As ZipEntry
-        Dim SR As FileStream
-        Dim SW As BinaryWriter
-        Dim Size As Integer
-        XEntry = XStream.GetNextEntry
+        Dim objZipStream As New ZipInputStream(System.IO.File.OpenRead(ZipFile))
+        Dim byBuffer As Byte() = New Byte(2048) {}
+        Dim objZipEntry As ZipEntry
+        Dim objUnzippedFile As FileStream
+        Dim objWriter As BinaryWriter
+        Dim iBytesRead As Integer
+        objZipEntry = objZipStream.GetNextEntry
         Do
-            SR = New FileStream(Path.Combine(UnzipToFolder, "+" & Path.GetFileName(XEntry.Name)), FileMode.Create)
-            SW = New BinaryWriter(SR, System.Text.Encoding.ASCII)
-            Size = XStream.Read(XData, 0, XData.GetLength(0))
-            Do While Size > 0
-                SW.Write(XData, 0, Size)
-                Size = XStream.Read(XData, 0, XData.GetLength(0))
+            objUnzippedFile = New FileStream(Path.Combine(UnzipToFolder, "+" & Path.GetFileName(objZipEntry.Name)), FileMode.Create)
+            objWriter = New BinaryWriter(objUnzippedFile, System.Text.Encoding.ASCII)
+            iBytesRead = objZipStream.Read(byBuffer, 0, byBuffer.GetLength(0))
+            Do While iBytesRead > 0
+                objWriter.Write(byBuffer, 0, iBytesRead)
+                iBytesRead = objZipStream.Read(byBuffer, 0, byBuffer.GetLength(0))
             Loop
-            SR.Close()
-            SW.Close()
-            XEntry = XStream.GetNextEntry
-        Loop Until XEntry Is Nothing
-        XStream.Close()
+            objUnzippedFile.Close()
+            objWriter.Close()
+            objZipEntry = objZipStream.GetNextEntry
+        Loop Until objZipEntry Is Nothing
+        objZipStream.Close()
 
     End Sub
 
