@@ -29,11 +29,11 @@ Public Class Pool
     ''' </summary>
     Public Function PersistAsNew() As Integer
 
-        Dim poolFunctionalities As PoolGateway
+        Dim objPoolGateway As PoolGateway
 
-        poolFunctionalities = New PoolGateway(True)
-        PersistAsNew = poolFunctionalities.SaveNewPool(Me)
-        poolFunctionalities = Nothing
+        objPoolGateway = New PoolGateway(True)
+        PersistAsNew = objPoolGateway.SaveNewPool(Me)
+        objPoolGateway = Nothing
 
     End Function
 

@@ -31,9 +31,9 @@ Public Class Chemical
     ''' </summary>
     ''' <remarks></remarks>
     Public Sub PersistAsNew()
-        Dim cglGateway As New ChemicalGateway(True)
-        cglGateway.SaveNewChemical(Me)
-        cglGateway = Nothing
+        Dim objChemicalGateway As New ChemicalGateway(True)
+        objChemicalGateway.SaveNewChemical(Me)
+        objChemicalGateway = Nothing
     End Sub
 #End Region
 

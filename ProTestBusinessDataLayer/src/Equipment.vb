@@ -36,11 +36,11 @@ Public Class Equipment
     ''' </summary>
     Public Function PersistAsNew(ByVal sPoolRegoId As String) As Integer
 
-        Dim equipmentFunctionalities As EquipmentGateway
+        Dim objEquipmentGateway As EquipmentGateway
 
-        equipmentFunctionalities = New EquipmentGateway(True)
-        PersistAsNew = equipmentFunctionalities.SaveNewEquipment(sPoolRegoId, Me)
-        equipmentFunctionalities = Nothing
+        objEquipmentGateway = New EquipmentGateway(True)
+        PersistAsNew = objEquipmentGateway.SaveNewEquipment(sPoolRegoId, Me)
+        objEquipmentGateway = Nothing
 
     End Function
 

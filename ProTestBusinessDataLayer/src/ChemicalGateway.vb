@@ -161,7 +161,7 @@ Public Class ChemicalGateway
     ''' </summary>
     Public Function SaveNewChemical(ByVal objChemical As Chemical) As Integer
         Dim sColumns As String = "PoolId, Type, Description, RateCoverage, Rate, Dosage, Units, DosageDueDate"
-        Dim dtbResults As New DataTable
+        Dim dtbResults As DataTable
         Dim sValues As String
         Dim iChemicalId As Integer
         Dim drwResult As DataRow

@@ -16,11 +16,11 @@ Public Class GeneralInfo
 
     Public Sub PersistAsNew()
 
-        Dim generalitiesFunctionalities As GeneralInfoGateway
+        Dim objGeneralInfoGateway As GeneralInfoGateway
 
-        generalitiesFunctionalities = New GeneralInfoGateway(True)
-        generalitiesFunctionalities.SaveGeneralInfo(Me)
-        generalitiesFunctionalities = Nothing
+        objGeneralInfoGateway = New GeneralInfoGateway(True)
+        objGeneralInfoGateway.SaveGeneralInfo(Me)
+        objGeneralInfoGateway = Nothing
 
     End Sub
 

@@ -20,7 +20,6 @@ Public Class ReminderGateway
 
         sFields = "PoolId, OriginalDate, ActionType, Type, Description, DueDate, SystemRemind"
 
-        dt = New DataTable
 
         With objReminder
             ' OriginalDate is always set to today, not to the reminder's OriginalDate. Dates go in
@@ -85,7 +84,7 @@ Public Class ReminderGateway
         Dim dtiReminderInterval As DateInterval
         Dim iReminderIntervalNumber As Integer
         Dim objCurrentReminder As Reminder
-        Dim lstReminders As New ReminderList
+        Dim lstReminders As ReminderList
         Dim bOldImmediatelyAfterCall As Boolean
         Dim sWhere As String
 
@@ -144,7 +143,7 @@ Public Class ReminderGateway
         Dim dtiReminderInterval As DateInterval
         Dim iReminderIntervalNumber As Integer
         Dim objCurrentReminder As Reminder
-        Dim lstReminders As New ReminderList
+        Dim lstReminders As ReminderList
         Dim bSavedImmediatelyAfterCall As Boolean
         Dim sSqlString As String
 

@@ -79,43 +79,17 @@ Public Class PoolGateway
         ' Text values are run through QuotesToDB and wrapped in single quotes. Dates are
         ' wrapped in # in month/day/year form, which is how Jet reads date literals whatever
         ' the machine's locale.
-        Dim strTempOut(6) As String
-
-        strTempOut(0) = "'" & DBTools.QuotesToDB(objPool.Name) & "', " & objPool.Volume.ToString
-        strTempOut(1) = ", '"
-        strTempOut(2) = PoolSurfaceConversion.TypeToString(objPool.Surface)
-        strTempOut(3) = "', "
-        strTempOut(4) = DBTools.BoolToStr(objPool.Indoor)
-        strTempOut(5) = ", '"
-        strTempOut(6) = PoolTypeConversion.TypeToString(objPool.Type)
-
-        Dim strTempOut2(4) As String
-
-        strTempOut2(0) = strTempOut(0) & strTempOut(1) & strTempOut(2) & strTempOut(3) & strTempOut(4) & _
-            strTempOut(5) & strTempOut(6) & "', '" & PoolWaterSourceConversion.TypeToString(objPool.WaterSource)
-
-        strTempOut2(1) = "', '"
-        strTempOut2(2) = DBTools.QuotesToDB(objPool.Builder)
-        strTempOut2(3) = "', #"
-        strTempOut2(4) = DBTools.ConvertDateToUS(objPool.BuiltDate.Month.ToString, objPool.BuiltDate.Day.ToString, objPool.BuiltDate.Year.ToString)
-
-        Dim strTempOut3(7) As String
-
-        strTempOut3(0) = strTempOut2(0) & strTempOut2(1) & strTempOut2(2) & strTempOut2(3) & strTempOut2(4) & "#, '" & _
+        Dim sValuesSQL As String = "'" & DBTools.QuotesToDB(objPool.Name) & "', " & objPool.Volume.ToString & ", '" & _
+            PoolSurfaceConversion.TypeToString(objPool.Surface) & "', " & DBTools.BoolToStr(objPool.Indoor) & ", '" & _
+            PoolTypeConversion.TypeToString(objPool.Type) & "', '" & PoolWaterSourceConversion.TypeToString(objPool.WaterSource) & "', '" & _
+            DBTools.QuotesToDB(objPool.Builder) & "', #" & _
+            DBTools.ConvertDateToUS(objPool.BuiltDate.Month.ToString, objPool.BuiltDate.Day.ToString, objPool.BuiltDate.Year.ToString) & "#, '" & _
             PoolSanitiserTypeConversion.TypeToString(objPool.SanitiserType) & "', '" & _
-            PoolAcidTypeConversion.TypeToString(objPool.AcidType)
+            PoolAcidTypeConversion.TypeToString(objPool.AcidType) & "', '" & DBTools.QuotesToDB(objPool.Notes) & "', '" & _
+            DBTools.QuotesToDB(objPool.RegoId) & "', #" & _
+            DBTools.ConvertDateToUS(objPool.RegoDueDate.Month.ToString, objPool.RegoDueDate.Day.ToString, objPool.RegoDueDate.Year.ToString) & "#"
 
-        strTempOut3(1) = "', '"
-        strTempOut3(2) = DBTools.QuotesToDB(objPool.Notes)
-        strTempOut3(3) = "', '"
-        strTempOut3(4) = DBTools.QuotesToDB(objPool.RegoId)
-        strTempOut3(5) = "', #"
-        strTempOut3(6) = DBTools.ConvertDateToUS(objPool.RegoDueDate.Month.ToString, objPool.RegoDueDate.Day.ToString, objPool.RegoDueDate.Year.ToString)
-        strTempOut3(7) = "#"
-
-        Dim sValuesSQL As String = strTempOut3(0) & strTempOut3(1) & strTempOut3(2) & strTempOut3(3) & strTempOut3(4) & strTempOut3(5) & strTempOut3(6) & strTempOut3(7)
-
-        Dim dtMax As New DataTable
+        Dim dtMax As DataTable
         Dim iPoolId As Integer
 
         ' The new PoolId is looked up by name rather than by key. Pool names must therefore be
@@ -132,8 +106,8 @@ Public Class PoolGateway
         objGlobalsGateway = Nothing
 
         ' Setting Up Basic Water Test Reminder
-        Dim objReminder1 As New Reminder
-        With objReminder1
+        Dim objBasicReminder As New Reminder
+        With objBasicReminder
             .PoolId = iPoolId
             .Description = "Basic Water Test Due"
             .OriginalDate = Now
@@ -149,11 +123,11 @@ Public Class PoolGateway
             End If
             .SystemRemind = True
         End With
-        objReminderGateway.SaveNewReminder(objReminder1)
+        objReminderGateway.SaveNewReminder(objBasicReminder)
 
         ' Setting Up Advanced Water Test Reminder
-        Dim objReminder2 As New Reminder
-        With objReminder2
+        Dim objAdvancedReminder As New Reminder
+        With objAdvancedReminder
             .PoolId = iPoolId
             .Description = "Advanced Water Test Due"
             .OriginalDate = Now
@@ -169,7 +143,7 @@ Public Class PoolGateway
             End If
             .SystemRemind = True
         End With
-        objReminderGateway.SaveNewReminder(objReminder2)
+        objReminderGateway.SaveNewReminder(objAdvancedReminder)
 
         objReminderGateway.Dispose()
         objReminderGateway = Nothing
@@ -405,11 +379,11 @@ Public Class PoolGateway
     Public Function GetListOfPoolsWithRegoAlmostDue() As PoolList
 
         ' Two months from now. The result also includes pools already past due.
-        Dim Date1 As DateTime = Now.AddMonths(2)
+        Dim dtRegoDueBy As DateTime = Now.AddMonths(2)
         Dim objPoolList As New PoolList
 
         objPoolList.Fill(m_objOleDataGrabber.GetDataTable("SELECT * FROM Pool WHERE " & _
-            "RegoDueDate <= #" & DBTools.ConvertDateToUS(Date1.Month.ToString, Date1.Day.ToString, Date1.Year.ToString) & "#"))
+            "RegoDueDate <= #" & DBTools.ConvertDateToUS(dtRegoDueBy.Month.ToString, dtRegoDueBy.Day.ToString, dtRegoDueBy.Year.ToString) & "#"))
 
         If m_bDisposeImmediatelyAfterCall = True Then Dispose()
 

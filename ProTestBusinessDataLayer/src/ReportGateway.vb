@@ -32,7 +32,7 @@ Public Class ReportGateway
   '''  
   Public Function GetTreatmentProgramDataTable() As DataTable
 
-    Dim dt As New DataTable
+    Dim dt As DataTable
 
     ' The returned table replaces the one just created. TableName is set to the constant so the
     ' table can be found by that name later.
@@ -56,7 +56,7 @@ Public Class ReportGateway
   ''' 
   Public Function GetMaintenanceProgramDataTable() As DataTable
 
-    Dim dt As New DataTable
+    Dim dt As DataTable
 
     dt = m_objOleDataGrabber.GetDataTable("SELECT * FROM MaintenanceProgram")
 
@@ -74,7 +74,7 @@ Public Class ReportGateway
 
   Public Function GetTmtRptSettingsDataTable() As DataTable
 
-    Dim dt As New DataTable
+    Dim dt As DataTable
 
     dt = m_objOleDataGrabber.GetDataTable("SELECT * FROM TmtRptSettings")
 

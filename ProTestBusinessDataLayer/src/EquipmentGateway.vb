@@ -95,7 +95,6 @@ Public Class EquipmentGateway
 
         sFields = "PoolId, Type, Brand, Model, Notes, SaltLevel, DateNew"
 
-        dt = New DataTable
 
         With objEquipment
             sValues = .PoolId.ToString & ", '" & EquipmentTypeConversion.TypeToString(.Type) _
@@ -135,7 +134,7 @@ Public Class EquipmentGateway
     ''' </summary>
     Public Sub DeleteEquipmentForPool(ByVal iPoolId As Integer)
         Dim iCounter, iEquipmentId As Integer
-        Dim lstEquipment As New EquipmentList
+        Dim lstEquipment As EquipmentList
 
         ' The list is read with the dispose flag held off, so the grabber stays open for the
         ' delete below.
@@ -171,7 +170,7 @@ Public Class EquipmentGateway
     ''' </summary>
     Public Function DoesPoolHaveANature2OrOzoneChlorinator(ByVal iPoolId As Integer) As Boolean
 
-        Dim dt As New DataTable
+        Dim dt As DataTable
         dt = m_objOleDataGrabber.GetDataTable("Select * FROM Equipment WHERE PoolId = " & iPoolId.ToString & " AND " & EquipmentTypeConversion.GetNature2OrOzoneChlorinatorTypeORString)
 
         If m_bDisposeImmediatelyAfterCall Then
@@ -189,7 +188,7 @@ Public Class EquipmentGateway
     ''' sngSaltIdeal gets SaltLevel from the first matching row, or 0 when the pool has none.
     ''' </summary>
     Public Function DoesPoolHaveASaltChlorinator(ByVal iPoolId As Integer, ByRef sngSaltIdeal As Single) As Boolean
-        Dim dt As New DataTable
+        Dim dt As DataTable
 
         TraceLog.Write("About To Run SQL Query To Find Out If Pool Has A Salt Chlorinator")
         dt = m_objOleDataGrabber.GetDataTable("Select * FROM Equipment WHERE PoolId = " & iPoolId.ToString & " AND " & EquipmentTypeConversion.GetSaltChlorinatorTypeORString)

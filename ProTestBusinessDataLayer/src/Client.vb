@@ -63,9 +63,9 @@ Public Class Client
     ''' </summary>
     ''' <remarks></remarks>
     Public Sub PersistAsNew()
-        Dim cgtGateway As New ClientGateway(True)
-        cgtGateway.SaveClient(Me)
-        cgtGateway = Nothing
+        Dim objClientGateway As New ClientGateway(True)
+        objClientGateway.SaveClient(Me)
+        objClientGateway = Nothing
     End Sub
 #End Region
 

@@ -76,9 +76,9 @@ Public Class OleDataGrabber
             objCommand.Transaction = objTrans
             objCommand.ExecuteNonQuery()
             objTrans.Commit()
-        Catch ocm As Exception
+        Catch Ex As Exception
             objTrans.Rollback()
-            MsgBox(ocm.Message)
+            MsgBox(Ex.Message)
         End Try
     End Sub
 
@@ -96,9 +96,9 @@ Public Class OleDataGrabber
                 " (" & sInsertNames & ") VALUES (" & sInsertValues & ")", m_objOleConn, objTrans)
             objCommand.ExecuteNonQuery()
             objTrans.Commit()
-        Catch ocm As Exception
+        Catch Ex As Exception
             objTrans.Rollback()
-            MsgBox(ocm.Message)
+            MsgBox(Ex.Message)
         End Try
     End Sub
 
@@ -108,7 +108,7 @@ Public Class OleDataGrabber
     ''' <param name="alTableNames"></param>
     ''' <remarks></remarks>
     Public Sub RemoveTableNamesFromListThatExist(ByRef alTableNames As ArrayList)
-        Dim objDT As New DataTable
+        Dim objDT As DataTable
         objDT = m_objOleConn.GetOleDbSchemaTable(OleDbSchemaGuid.Tables, Nothing)
         Dim i As Integer
         Dim sTableName As String
@@ -135,9 +135,9 @@ Public Class OleDataGrabber
                 "DELETE FROM " & sTableName & " WHERE " & sWhere, m_objOleConn, objTrans)
             objCommand.ExecuteNonQuery()
             objTrans.Commit()
-        Catch ocm As Exception
+        Catch Ex As Exception
             objTrans.Rollback()
-            MsgBox(ocm.Message)
+            MsgBox(Ex.Message)
         End Try
     End Function
 
@@ -154,9 +154,9 @@ Public Class OleDataGrabber
                 "DELETE FROM " & sTableName, m_objOleConn, objTrans)
             objCommand.ExecuteNonQuery()
             objTrans.Commit()
-        Catch ocm As Exception
+        Catch Ex As Exception
             objTrans.Rollback()
-            MsgBox(ocm.Message)
+            MsgBox(Ex.Message)
         End Try
     End Function
 
@@ -172,9 +172,9 @@ Public Class OleDataGrabber
                 sCommand, m_objOleConn, objTrans)
             objCommand.ExecuteNonQuery()
             objTrans.Commit()
-        Catch ocm As Exception
+        Catch Ex As Exception
             objTrans.Rollback()
-            MsgBox(ocm.Message)
+            MsgBox(Ex.Message)
         End Try
     End Sub
 #End Region
@@ -228,10 +228,10 @@ Public Class OleDataGrabber
     ''' <remarks></remarks>
     Public Function GetDataTable(ByVal sSelectStatement As String) As DataTable
         Try
-            Dim obOleDBDa As New OleDbDataAdapter(sSelectStatement, m_objOleConn)
+            Dim objDataAdapter As New OleDbDataAdapter(sSelectStatement, m_objOleConn)
             Dim objDT As New DataTable
-            obOleDBDa.Fill(objDT)
-            obOleDBDa.Dispose()
+            objDataAdapter.Fill(objDT)
+            objDataAdapter.Dispose()
             Return objDT
         Catch Ex As Exception
             MsgBox(Ex.Message)

@@ -67,9 +67,9 @@ Public Class SQLDataGrabber
     ''' </summary>
     Public Function GetList(ByVal sSelectStatement As String) As DataTable
         Try
-            Dim obSQLDa As New SqlDataAdapter(sSelectStatement, m_objSQLConn)
+            Dim objDataAdapter As New SqlDataAdapter(sSelectStatement, m_objSQLConn)
             Dim objDT As New DataTable
-            obSQLDa.Fill(objDT)
+            objDataAdapter.Fill(objDT)
             Return objDT
         Catch Ex As Exception
             Throw

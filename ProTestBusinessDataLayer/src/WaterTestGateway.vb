@@ -45,38 +45,21 @@ Public Class WaterTestGateway
         Dim sFieldsSQL As String = "PoolId, TestDate, WaterAppearance, pH, Sanitiser1, Sanitiser2, " & _
             "Stabiliser, TotalAlkalinity, CalciumHardness, SaltLevel, Notes, TestType, SanitiserType"
 
-        Dim strTempOut(16) As String
+        Dim sValuesSQL As String
 
         With objWaterTest
             ' The test date goes in as a #month/day/year# literal, which Jet reads the same
             ' way regardless of locale.
-            strTempOut(0) = .PoolId.ToString & ", #" & _
-                DBTools.ConvertDateToUS(.TestDate.Month.ToString, .TestDate.Day.ToString, .TestDate.Year.ToString)
-            strTempOut(1) = "#, '"
-            strTempOut(2) = ProTestBusinessDataLayer.TestWaterAppearanceConversion.TypeToString(.WaterAppearance)
-            strTempOut(3) = "', "
-            strTempOut(4) = .pH.ToString
-            strTempOut(5) = ", "
-            strTempOut(6) = .Sanitiser1.ToString
-            strTempOut(7) = ", "
-            strTempOut(8) = .Sanitiser2.ToString
-            strTempOut(9) = ", "
-            strTempOut(10) = .Stabiliser.ToString
-            strTempOut(11) = ", "
-            strTempOut(12) = .TotalAlkalinity.ToString
-            strTempOut(13) = ", "
-            strTempOut(14) = .CalciumHardness.ToString
-            strTempOut(15) = ", "
-            strTempOut(16) = .SaltLevel.ToString
+            sValuesSQL = .PoolId.ToString & ", #" & _
+                DBTools.ConvertDateToUS(.TestDate.Month.ToString, .TestDate.Day.ToString, .TestDate.Year.ToString) & "#, '" & _
+                ProTestBusinessDataLayer.TestWaterAppearanceConversion.TypeToString(.WaterAppearance) & "', " & _
+                .pH.ToString & ", " & .Sanitiser1.ToString & ", " & .Sanitiser2.ToString & ", " & .Stabiliser.ToString & ", " & _
+                .TotalAlkalinity.ToString & ", " & .CalciumHardness.ToString & ", " & .SaltLevel.ToString & ", '" & _
+                DBTools.QuotesToDB(.Notes) & "', '" & ProTestBusinessDataLayer.WaterTestTypeConversion.TypeToString(.TestType) & _
+                "', '" & PoolSanitiserTypeConversion.TypeToString(.SanitiserType) & "'"
         End With
 
-        Dim sValuesSQL As String = strTempOut(0) & strTempOut(1) & strTempOut(2) & strTempOut(3) & strTempOut(4) & _
-            strTempOut(5) & strTempOut(6) & strTempOut(7) & strTempOut(8) & strTempOut(9) & strTempOut(10) & strTempOut(11) & _
-            strTempOut(12) & strTempOut(13) & strTempOut(14) & strTempOut(15) & strTempOut(16) & ", '" & _
-            DBTools.QuotesToDB(objWaterTest.Notes) & "', '" & ProTestBusinessDataLayer.WaterTestTypeConversion.TypeToString(objWaterTest.TestType) & _
-            "', '" & PoolSanitiserTypeConversion.TypeToString(objWaterTest.SanitiserType) & "'"
-
-        Dim dtMax As New DataTable
+        Dim dtMax As DataTable
         Dim iTestId As Integer
 
         m_objOleDataGrabber.InsertIntoTable(sFieldsSQL, sValuesSQL, "Tests")
