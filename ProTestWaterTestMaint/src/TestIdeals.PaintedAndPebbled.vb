@@ -6,22 +6,6 @@ Imports ProTestBusinessDataLayer
 
 Partial Public Class TestIdeals
 
-#Region " Construction "
-
-#End Region
-
-#Region " Singleton "
-
-#End Region
-
-#Region " Class Member Declarations "
-
-#End Region
-
-#Region " Properties "
-
-#End Region
-
 #Region " Class Methods "
 
   ''' <summary>

@@ -453,7 +453,7 @@ Public Class TreatmentCalc
                                             ByRef sngCalStopStandardDose As Single)
 
         Dim objChemicalGateway As New ChemicalGateway(False)
-        Dim objChemicals As New ChemicalList
+        Dim objChemicals As ChemicalList
         Dim objChemical As Chemical
         Dim iCount As Integer
         Dim iChemicalUnit As ChemicalUnit
@@ -1032,13 +1032,12 @@ Public Class TreatmentCalc
     Private Sub ReportHeader(ByRef frmTmtRpt As FTreatmentReport, ByVal sSeason As String)
 
         Dim objClientGateway As New ClientGateway(True)
-        Dim objClients As New ClientList
+        Dim objClients As ClientList
         Dim objClient As Client
 
         objClients = objClientGateway.GetListOfClients()
         objClientGateway = Nothing
 
-        objClient = New Client
         objClient = objClients(0)
 
         With frmTmtRpt
@@ -2512,7 +2511,7 @@ Public Class TreatmentCalc
         Dim objPen As Pen
         Dim iHeight As Single
         Dim sngGraphHeight As Single
-        Dim sngsngValueHeight As Single
+        Dim sngValueHeight As Single
 
         objDrawing = System.Drawing.Graphics.FromImage(objBitMapImage)
 
@@ -2545,13 +2544,13 @@ Public Class TreatmentCalc
 
         objDrawing.DrawLine(objPen, sngIdeal1Rect + sngGraphWidth * 0.25F, iHeight, sngIdeal1Rect + sngGraphWidth * 0.25F, iHeight + sngGraphHeight)
         If sngSanitiserValue < sngSanitiserIdeal Then
-            sngsngValueHeight = ((sngSanitiserIdeal - sngSanitiserValue - 1) / sngSanitiserIdeal) * sngGraphHeight / 2
-            objDrawing.FillRectangle(objRedBrush, sngIdeal1Rect + sngGraphWidth * 0.25F - 7.5F, iHeight + sngGraphHeight / 2, 15, sngsngValueHeight)
-            objDrawing.DrawRectangle(Pens.Blue, sngIdeal1Rect + sngGraphWidth * 0.25F - 7.5F, iHeight + sngGraphHeight / 2, 15, sngsngValueHeight)
+            sngValueHeight = ((sngSanitiserIdeal - sngSanitiserValue - 1) / sngSanitiserIdeal) * sngGraphHeight / 2
+            objDrawing.FillRectangle(objRedBrush, sngIdeal1Rect + sngGraphWidth * 0.25F - 7.5F, iHeight + sngGraphHeight / 2, 15, sngValueHeight)
+            objDrawing.DrawRectangle(Pens.Blue, sngIdeal1Rect + sngGraphWidth * 0.25F - 7.5F, iHeight + sngGraphHeight / 2, 15, sngValueHeight)
         ElseIf sngSanitiserValue > sngSanitiserIdeal Then
-            sngsngValueHeight = ((sngSanitiserValue - sngSanitiserIdeal - 1) / sngSanitiserIdeal) * sngGraphHeight / 2
-            objDrawing.FillRectangle(objGreenBrush, sngIdeal1Rect + sngGraphWidth * 0.25F - 7.5F, iHeight + sngGraphHeight / 2 - sngsngValueHeight, 15, sngsngValueHeight)
-            objDrawing.DrawRectangle(Pens.Blue, sngIdeal1Rect + sngGraphWidth * 0.25F - 7.5F, iHeight + sngGraphHeight / 2 - sngsngValueHeight, 15, sngsngValueHeight)
+            sngValueHeight = ((sngSanitiserValue - sngSanitiserIdeal - 1) / sngSanitiserIdeal) * sngGraphHeight / 2
+            objDrawing.FillRectangle(objGreenBrush, sngIdeal1Rect + sngGraphWidth * 0.25F - 7.5F, iHeight + sngGraphHeight / 2 - sngValueHeight, 15, sngValueHeight)
+            objDrawing.DrawRectangle(Pens.Blue, sngIdeal1Rect + sngGraphWidth * 0.25F - 7.5F, iHeight + sngGraphHeight / 2 - sngValueHeight, 15, sngValueHeight)
         Else
             objDrawing.FillRectangle(objGreenBrush, sngIdeal1Rect + sngGraphWidth * 0.25F - 7.5F, iHeight + sngGraphHeight / 2 - 2.5F, 15, 6)
             objDrawing.DrawRectangle(Pens.Blue, sngIdeal1Rect + sngGraphWidth * 0.25F - 7.5F, iHeight + sngGraphHeight / 2 - 2.5F, 15, 6)
@@ -2562,13 +2561,13 @@ Public Class TreatmentCalc
         objDrawing.DrawLine(objPen, sngIdeal1Rect + sngGraphWidth * 0.5F, iHeight, sngIdeal1Rect + sngGraphWidth * 0.5F, iHeight + sngGraphHeight)
 
         If sngpHValue < sngpHIdeal Then
-            sngsngValueHeight = ((sngpHIdeal - sngpHValue - 0.1) / sngpHIdeal) * sngGraphHeight / 2
-            objDrawing.FillRectangle(objRedBrush, sngIdeal1Rect + sngGraphWidth * 0.5F - 7.5F, iHeight + sngGraphHeight / 2, 15, sngsngValueHeight)
-            objDrawing.DrawRectangle(Pens.Blue, sngIdeal1Rect + sngGraphWidth * 0.5F - 7.5F, iHeight + sngGraphHeight / 2, 15, sngsngValueHeight)
+            sngValueHeight = ((sngpHIdeal - sngpHValue - 0.1) / sngpHIdeal) * sngGraphHeight / 2
+            objDrawing.FillRectangle(objRedBrush, sngIdeal1Rect + sngGraphWidth * 0.5F - 7.5F, iHeight + sngGraphHeight / 2, 15, sngValueHeight)
+            objDrawing.DrawRectangle(Pens.Blue, sngIdeal1Rect + sngGraphWidth * 0.5F - 7.5F, iHeight + sngGraphHeight / 2, 15, sngValueHeight)
         ElseIf sngpHValue > sngpHIdeal Then
-            sngsngValueHeight = ((sngpHValue - sngpHIdeal - 0.1) / sngpHIdeal) * sngGraphHeight / 2
-            objDrawing.FillRectangle(objRedBrush, sngIdeal1Rect + sngGraphWidth * 0.5F - 7.5F, iHeight + sngGraphHeight / 2 - sngsngValueHeight, 15, sngsngValueHeight)
-            objDrawing.DrawRectangle(Pens.Blue, sngIdeal1Rect + sngGraphWidth * 0.5F - 7.5F, iHeight + sngGraphHeight / 2 - sngsngValueHeight, 15, sngsngValueHeight)
+            sngValueHeight = ((sngpHValue - sngpHIdeal - 0.1) / sngpHIdeal) * sngGraphHeight / 2
+            objDrawing.FillRectangle(objRedBrush, sngIdeal1Rect + sngGraphWidth * 0.5F - 7.5F, iHeight + sngGraphHeight / 2 - sngValueHeight, 15, sngValueHeight)
+            objDrawing.DrawRectangle(Pens.Blue, sngIdeal1Rect + sngGraphWidth * 0.5F - 7.5F, iHeight + sngGraphHeight / 2 - sngValueHeight, 15, sngValueHeight)
         Else
             objDrawing.FillRectangle(objGreenBrush, sngIdeal1Rect + sngGraphWidth * 0.5F - 7.5F, iHeight + sngGraphHeight / 2 - 2.5F, 15, 6)
             objDrawing.DrawRectangle(Pens.Blue, sngIdeal1Rect + sngGraphWidth * 0.5F - 7.5F, iHeight + sngGraphHeight / 2 - 2.5F, 15, 6)
@@ -2578,13 +2577,13 @@ Public Class TreatmentCalc
 
         objDrawing.DrawLine(objPen, sngIdeal1Rect + sngGraphWidth * 0.75F, iHeight, sngIdeal1Rect + sngGraphWidth * 0.75F, iHeight + sngGraphHeight)
         If sngAlkalinityValue < sngAlkalinityIdeal Then
-            sngsngValueHeight = ((sngAlkalinityIdeal - sngAlkalinityValue - 1) / sngAlkalinityIdeal) * sngGraphHeight / 2
-            objDrawing.FillRectangle(objRedBrush, sngIdeal1Rect + sngGraphWidth * 0.75F - 7.5F, iHeight + sngGraphHeight / 2, 15, sngsngValueHeight)
-            objDrawing.DrawRectangle(Pens.Blue, sngIdeal1Rect + sngGraphWidth * 0.75F - 7.5F, iHeight + sngGraphHeight / 2, 15, sngsngValueHeight)
+            sngValueHeight = ((sngAlkalinityIdeal - sngAlkalinityValue - 1) / sngAlkalinityIdeal) * sngGraphHeight / 2
+            objDrawing.FillRectangle(objRedBrush, sngIdeal1Rect + sngGraphWidth * 0.75F - 7.5F, iHeight + sngGraphHeight / 2, 15, sngValueHeight)
+            objDrawing.DrawRectangle(Pens.Blue, sngIdeal1Rect + sngGraphWidth * 0.75F - 7.5F, iHeight + sngGraphHeight / 2, 15, sngValueHeight)
         ElseIf sngAlkalinityValue > sngAlkalinityIdeal Then
-            sngsngValueHeight = ((sngAlkalinityValue - sngAlkalinityIdeal - 1) / sngAlkalinityIdeal) * sngGraphHeight / 2
-            objDrawing.FillRectangle(objGreenBrush, sngIdeal1Rect + sngGraphWidth * 0.75F - 7.5F, iHeight + sngGraphHeight / 2 - sngsngValueHeight, 15, sngsngValueHeight)
-            objDrawing.DrawRectangle(Pens.Blue, sngIdeal1Rect + sngGraphWidth * 0.75F - 7.5F, iHeight + sngGraphHeight / 2 - sngsngValueHeight, 15, sngsngValueHeight)
+            sngValueHeight = ((sngAlkalinityValue - sngAlkalinityIdeal - 1) / sngAlkalinityIdeal) * sngGraphHeight / 2
+            objDrawing.FillRectangle(objGreenBrush, sngIdeal1Rect + sngGraphWidth * 0.75F - 7.5F, iHeight + sngGraphHeight / 2 - sngValueHeight, 15, sngValueHeight)
+            objDrawing.DrawRectangle(Pens.Blue, sngIdeal1Rect + sngGraphWidth * 0.75F - 7.5F, iHeight + sngGraphHeight / 2 - sngValueHeight, 15, sngValueHeight)
         Else
             objDrawing.FillRectangle(objGreenBrush, sngIdeal1Rect + sngGraphWidth * 0.75F - 7.5F, iHeight + sngGraphHeight / 2 - 2.5F, 15, 6)
             objDrawing.DrawRectangle(Pens.Blue, sngIdeal1Rect + sngGraphWidth * 0.75F - 7.5F, iHeight + sngGraphHeight / 2 - 2.5F, 15, 6)

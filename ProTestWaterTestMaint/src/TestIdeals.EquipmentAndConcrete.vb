@@ -2,10 +2,6 @@ Option Explicit On
 
 Partial Public Class TestIdeals
 
-#Region "Class Variable Declarations"
-
-#End Region
-
 #Region "Get Filter And Chlorinator And Salt Ideals"
 
   ''' <summary>
@@ -23,8 +19,8 @@ Partial Public Class TestIdeals
                                                  ByRef sOzoneChlorinatorsPresent As String, ByRef bOzoneChlorinatorsPresent As Boolean, _
                                                  ByRef sOtherEquipmentPresent As String)
 
-    Dim objEquipmentList As New ProTestBusinessDataLayer.EquipmentList
-    Dim objEquipment As New ProTestBusinessDataLayer.Equipment
+    Dim objEquipmentList As ProTestBusinessDataLayer.EquipmentList
+    Dim objEquipment As ProTestBusinessDataLayer.Equipment
     Dim bGotFilter As Boolean = False
     Dim bGotSaltChlorinator As Boolean = False
     Dim iCount As Integer

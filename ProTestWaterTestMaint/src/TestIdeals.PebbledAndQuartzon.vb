@@ -3,36 +3,12 @@ Option Explicit On
 
 Partial Public Class TestIdeals
 
-	'======================================================================================================
-	'THIS IS THE LIST OF METHODS THAT WILL BE IN THIS PARTIAL CLASS FILE
-	'======================================================================================================
-	'
-	'   Private Sub SetPebbledNonChlorineOxidiserIdeals()
-	'Private Sub SetPebbledLithiumIdeals()
-	'Private Sub SetPebbledOzoneIdeals()
-	'Private Sub SetPebbledPeroxideIdeals()
-	'Private Sub SetPebbledNature2Ideals()
-	'
-	'Private Sub SetQuartzonBromineIdeals()
-	'Private Sub SetQuartzonDryChlorineIdeals()
-	'Private Sub SetQuartzonStabilisedDryChlorineIdeals()
-	'Private Sub SetQuartzonIonisationIdeals()
-	'Private Sub SetQuartzonLiquidChlorineIdeals()
-	'Private Sub SetQuartzonNonChlorineOxidiserIdeals()
-	'Private Sub SetQuartzonLithiumIdeals() 
-	'Private Sub SetQuartzonOzoneIdeals()
-	'Private Sub SetQuartzonPeroxideIdeals()
-	'Private Sub SetQuartzonNature2Ideals()
-	'
-	'Private Sub SetSandstoneBromineIdeals()
-	
 	'code written 3.0.1 except where indicated
 	'======================================================================================================
 	'START OF (SAND)PEBBLED METHODS TO SET THE INDIVIDUAL TEST IDEALS
 
 	Private Sub SetPebbledNonChlorineOxidiserIdeals(ByVal sngSaltIdeal As Single, ByRef sngpHIdealReturning As Single, ByRef sngSanitiserIdealReturning As Single, ByRef sngAlkalinityIdealReturning As Single, ByRef sngCalciumIdealReturning As Single, ByRef sngStabiliserIdealReturning As Single, ByRef sngpHDoseWeeklyReturning As Single, ByRef spHUnitsWeeklyReturning As String, ByVal bSpa As Boolean)
 		'code written 3.0.1 except sngStabiliserIdealReturning = 0 where not indoor
-		'OK
 		If bSpa Then
 			' Spas get lower alkalinity and calcium targets than pools (100 and 100 against 120
 			' and 250) and never a stabiliser target. pH is 7.4 either way.
@@ -103,7 +79,6 @@ Partial Public Class TestIdeals
 	''' </summary>
 	Private Sub SetPebbledLithiumIdeals(ByVal sngSaltIdeal As Single, ByRef sngpHIdealReturning As Single, ByRef sngSanitiserIdealReturning As Single, ByRef sngAlkalinityIdealReturning As Single, ByRef sngCalciumIdealReturning As Single, ByRef sngStabiliserIdealReturning As Single, ByRef sngpHDoseWeeklyReturning As Single)
 		'code written 3.0.1 except sngStabiliserIdealReturning = 0 where not indoor
-		'OK
 		sngpHIdealReturning = 7.4
 		sngSanitiserIdealReturning = 2
 		sngAlkalinityIdealReturning = 120
@@ -125,7 +100,6 @@ Partial Public Class TestIdeals
 	''' </summary>
 	Private Sub SetPebbledOzoneIdeals(ByVal sngSaltIdeal As Single, ByRef sngpHIdealReturning As Single, ByRef sngSanitiserIdealReturning As Single, ByRef sngAlkalinityIdealReturning As Single, ByRef sngCalciumIdealReturning As Single, ByRef sngStabiliserIdealReturning As Single, ByRef sngpHDoseWeeklyReturning As Single, ByRef spHUnitsWeeklyReturning As String, ByVal bSpa As Boolean)
 		'code written 3.0.1 except sngStabiliserIdealReturning = 0 where not indoor
-		'OK
 		If bSpa Then
 			sngpHIdealReturning = 7.4
 			sngAlkalinityIdealReturning = 100
@@ -168,7 +142,6 @@ Partial Public Class TestIdeals
 	''' </summary>
 	Private Sub SetPebbledPeroxideIdeals(ByVal sngSaltIdeal As Single, ByRef sngpHIdealReturning As Single, ByRef sngSanitiserIdealReturning As Single, ByRef sngAlkalinityIdealReturning As Single, ByRef sngCalciumIdealReturning As Single, ByRef sngStabiliserIdealReturning As Single, ByRef sngpHDoseWeeklyReturning As Single)
 		'code written 3.0.1 except sngStabiliserIdealReturning = 0 where not indoor
-		'OK
 		sngpHIdealReturning = 7.4
 		sngSanitiserIdealReturning = 1
 		sngAlkalinityIdealReturning = 120
@@ -190,7 +163,6 @@ Partial Public Class TestIdeals
 	''' </summary>
 	Private Sub SetPebbledNature2Ideals(ByVal sngSaltIdeal As Single, ByRef sngpHIdealReturning As Single, ByRef sngSanitiserIdealReturning As Single, ByRef sngAlkalinityIdealReturning As Single, ByRef sngCalciumIdealReturning As Single, ByRef sngStabiliserIdealReturning As Single, ByRef sngpHDoseWeeklyReturning As Single, ByRef spHUnitsWeeklyReturning As String, ByVal bSpa As Boolean)
 		'code written 3.0.1 except sngStabiliserIdealReturning = 0 where not indoor
-		'OK
 		If bSpa Then
 			sngpHIdealReturning = 7.4
 			sngAlkalinityIdealReturning = 100
@@ -233,7 +205,6 @@ Partial Public Class TestIdeals
 	Private Sub SetQuartzonBromineIdeals(ByVal sngSaltIdeal As Single, ByRef sngpHIdealReturning As Single, ByRef sngSanitiserIdealReturning As Single, ByRef sngAlkalinityIdealReturning As Single, ByRef sngCalciumIdealReturning As Single, ByRef sngStabiliserIdealReturning As Single, ByRef sngpHDoseWeeklyReturning As Single, ByVal bSpa As Boolean)
 		'code written 3.0.1 except sngStabiliserIdealReturning = 0 where not indoor
 		'Note this method does not include acid dose considerations
-		'OK
 		If bSpa Then
 			' Quartzon targets are pH 7.7 with alkalinity and calcium of 200 for both spa and
 			' pool. Only the stabiliser ideal differs between the branches.
@@ -268,7 +239,6 @@ Partial Public Class TestIdeals
 	''' </summary>
 	Private Sub SetQuartzonDryChlorineIdeals(ByVal iCountryGroup As Integer, ByVal sngSaltIdeal As Single, ByRef sngpHIdealReturning As Single, ByRef sngSanitiserIdealReturning As Single, ByRef sngAlkalinityIdealReturning As Single, ByRef sngCalciumIdealReturning As Single, ByRef sngStabiliserIdealReturning As Single, ByRef sngpHDoseWeeklyReturning As Single, ByRef spHUnitsWeeklyReturning As String, ByVal bSpa As Boolean)
 		'code written 3.0.1 except sngStabiliserIdealReturning = 0 where not indoor
-		'OK
 		If bSpa Then
 			sngpHIdealReturning = 7.7
 			sngAlkalinityIdealReturning = 200
@@ -318,7 +288,6 @@ Partial Public Class TestIdeals
 	''' </summary>
 	Private Sub SetQuartzonStabilisedDryChlorineIdeals(ByVal iCountryGroup As Integer, ByVal sngSaltIdeal As Single, ByRef sngpHIdealReturning As Single, ByRef sngSanitiserIdealReturning As Single, ByRef sngAlkalinityIdealReturning As Single, ByRef sngCalciumIdealReturning As Single, ByRef sngStabiliserIdealReturning As Single, ByRef sngpHDoseWeeklyReturning As Single, ByRef spHUnitsWeeklyReturning As String, ByVal bSpa As Boolean)
 		'code written 3.0.1 except sngStabiliserIdealReturning = 0 where not indoor
-		'OK
 		If bSpa Then
 			sngpHIdealReturning = 7.7
 			sngAlkalinityIdealReturning = 200
@@ -368,7 +337,6 @@ Partial Public Class TestIdeals
 	''' </summary>
 	Private Sub SetQuartzonIonisationIdeals(ByVal sngSaltIdeal As Single, ByRef sngpHIdealReturning As Single, ByRef sngSanitiserIdealReturning As Single, ByRef sngAlkalinityIdealReturning As Single, ByRef sngCalciumIdealReturning As Single, ByRef sngStabiliserIdealReturning As Single, ByRef sngpHDoseWeeklyReturning As Single)
 		'code written 3.0.1 except sngStabiliserIdealReturning = 0 where not indoor
-		'OK
 		sngpHIdealReturning = 7.7
 		sngSanitiserIdealReturning = 1
 		sngAlkalinityIdealReturning = 200
@@ -391,7 +359,6 @@ Partial Public Class TestIdeals
 	''' </summary>
 	Private Sub SetQuartzonLiquidChlorineIdeals(ByVal iCountryGroup As Integer, ByVal sngSaltIdeal As Single, ByRef sngpHIdealReturning As Single, ByRef sngSanitiserIdealReturning As Single, ByRef sngAlkalinityIdealReturning As Single, ByRef sngCalciumIdealReturning As Single, ByRef sngStabiliserIdealReturning As Single, ByRef sngpHDoseWeeklyReturning As Single, ByRef spHUnitsWeeklyReturning As String, ByVal bSpa As Boolean)
 		'code written 3.0.1 except sngStabiliserIdealReturning = 0 where not indoor
-		'OK
 		If bSpa Then
 			sngpHIdealReturning = 7.7
 			sngAlkalinityIdealReturning = 200
@@ -445,7 +412,6 @@ Partial Public Class TestIdeals
 		'   this was initialised to 7.4 FALSE in ProTEST 2
 		'   sngpHIdealReturning =7.7 FALSE is much more
 		'   sensible according to the ProTEST code section
-		'OK
 		If bSpa Then
 			sngpHIdealReturning = 7.7
 			sngAlkalinityIdealReturning = 200
@@ -488,7 +454,6 @@ Partial Public Class TestIdeals
 	''' </summary>
 	Private Sub SetQuartzonLithiumIdeals(ByVal sngSaltIdeal As Single, ByRef sngpHIdealReturning As Single, ByRef sngSanitiserIdealReturning As Single, ByRef sngAlkalinityIdealReturning As Single, ByRef sngCalciumIdealReturning As Single, ByRef sngStabiliserIdealReturning As Single, ByRef sngpHDoseWeeklyReturning As Single)
 		'code written 3.0.1 except sngStabiliserIdealReturning = 0 where not indoor
-		'OK
 		sngpHIdealReturning = 7.7
 		sngSanitiserIdealReturning = 2
 		sngAlkalinityIdealReturning = 200
@@ -510,7 +475,6 @@ Partial Public Class TestIdeals
 	''' </summary>
 	Private Sub SetQuartzonOzoneIdeals(ByVal sngSaltIdeal As Single, ByRef sngpHIdealReturning As Single, ByRef sngSanitiserIdealReturning As Single, ByRef sngAlkalinityIdealReturning As Single, ByRef sngCalciumIdealReturning As Single, ByRef sngStabiliserIdealReturning As Single, ByRef sngpHDoseWeeklyReturning As Single, ByRef spHUnitsWeeklyReturning As String, ByVal bSpa As Boolean)
 		'code written 3.0.1 except sngStabiliserIdealReturning = 0 where not indoor
-		'OK
 		If bSpa Then
 			sngpHIdealReturning = 7.7
 			sngAlkalinityIdealReturning = 200
@@ -553,7 +517,6 @@ Partial Public Class TestIdeals
 	''' </summary>
 	Private Sub SetQuartzonPeroxideIdeals(ByVal sngSaltIdeal As Single, ByRef sngpHIdealReturning As Single, ByRef sngSanitiserIdealReturning As Single, ByRef sngAlkalinityIdealReturning As Single, ByRef sngCalciumIdealReturning As Single, ByRef sngStabiliserIdealReturning As Single, ByRef sngpHDoseWeeklyReturning As Single)
 		'code written 3.0.1 except sngStabiliserIdealReturning = 0 where not indoor
-		'OK
 		sngpHIdealReturning = 7.7
 		sngSanitiserIdealReturning = 1
 		sngAlkalinityIdealReturning = 200
@@ -575,7 +538,6 @@ Partial Public Class TestIdeals
 	''' </summary>
 	Private Sub SetQuartzonNature2Ideals(ByVal sngSaltIdeal As Single, ByRef sngpHIdealReturning As Single, ByRef sngSanitiserIdealReturning As Single, ByRef sngAlkalinityIdealReturning As Single, ByRef sngCalciumIdealReturning As Single, ByRef sngStabiliserIdealReturning As Single, ByRef sngpHDoseWeeklyReturning As Single, ByRef spHUnitsWeeklyReturning As String, ByVal bSpa As Boolean)
 		'code written 3.0.1 except sngStabiliserIdealReturning = 0 where not indoor
-		'OK
 		If bSpa Then
 			sngpHIdealReturning = 7.7
 			sngAlkalinityIdealReturning = 200
@@ -620,7 +582,6 @@ Partial Public Class TestIdeals
 	Private Sub SetSandstoneBromineIdeals(ByVal sngSaltIdeal As Single, ByRef sngpHIdealReturning As Single, ByRef sngSanitiserIdealReturning As Single, ByRef sngAlkalinityIdealReturning As Single, ByRef sngCalciumIdealReturning As Single, ByRef sngStabiliserIdealReturning As Single, ByRef sngpHDoseWeeklyReturning As Single, ByVal bSpa As Boolean)
 		'code written 3.0.1 except sngStabiliserIdealReturning = 0 where not indoor
 		'Note this method does not include acid dose considerations
-		'OK
 		If bSpa Then
 			' Sandstone bromine uses pH 7.8 and alkalinity 150 for spa and pool. A spa gets
 			' calcium 100 against 200 for a pool.

@@ -17,27 +17,27 @@ Public Class WaterTestMgr
         TraceLog.Write("  UnitMeasureType=" + m_iUnitMeasureType.ToString)
 
         'initialising test details form- new water test
-        Dim FWaterTest As New FWaterTestDetails(iPoolId, iPoolSurface, bPoolHaveSaltChlorinator, iWaterTestType, m_iUnitMeasureType)
+        Dim frmWaterTest As New FWaterTestDetails(iPoolId, iPoolSurface, bPoolHaveSaltChlorinator, iWaterTestType, m_iUnitMeasureType)
         'load the relevant select lists
         TraceLog.Write("About To Load Water Test Data Into Water Test Details Screen")
         ' Passing Nothing loads the form with no existing test for a new entry.
-        FWaterTest.LoadWaterTestData(Nothing)
+        frmWaterTest.LoadWaterTestData(Nothing)
         'display water test screen
         TraceLog.Write("About To ShowDialog")
-        FWaterTest.ShowDialog()
+        frmWaterTest.ShowDialog()
 
         ' Nothing is saved unless the form was closed with OK, as ReminderMgr.NewReminder does.
-        If FWaterTest.Response <> MsgBoxResult.Ok Then
-            FWaterTest.Dispose()
+        If frmWaterTest.Response <> MsgBoxResult.Ok Then
+            frmWaterTest.Dispose()
             Return 0
         End If
 
         'create new test from test details form values
-        Dim PoolManager As New PoolGateway(True)
+        Dim objPoolGateway As New PoolGateway(True)
         ' The sanitiser type is read from the pool at save time, in the same way as in
         ' EditWaterTest.
-        Dim thisPool As Pool = PoolManager.GetPoolFromId(iPoolId)
-        PoolManager = Nothing
+        Dim thisPool As Pool = objPoolGateway.GetPoolFromId(iPoolId)
+        objPoolGateway = Nothing
         Dim thisPoolSanitiserType As PoolSanitiserType = thisPool.SanitiserType
         thisPool = Nothing
 
@@ -45,27 +45,27 @@ Public Class WaterTestMgr
 
         With objNewWaterTest
             .PoolId = iPoolId
-            .TestDate = CDate(FWaterTest.TestDate)
-            .WaterAppearance = FWaterTest.WaterAppearance
-            .TestType = FWaterTest.TestType
-            .pH = CSng(FWaterTest.pH)
-            .Sanitiser1 = CSng(FWaterTest.Sanitiser1)
-            .Sanitiser2 = CSng(FWaterTest.Sanitiser2)
+            .TestDate = CDate(frmWaterTest.TestDate)
+            .WaterAppearance = frmWaterTest.WaterAppearance
+            .TestType = frmWaterTest.TestType
+            .pH = CSng(frmWaterTest.pH)
+            .Sanitiser1 = CSng(frmWaterTest.Sanitiser1)
+            .Sanitiser2 = CSng(frmWaterTest.Sanitiser2)
             ' CInt rounds to the nearest even integer on a tie, so 2.5 is stored as 2.
-            .Stabiliser = CInt(FWaterTest.Stabiliser)
-            .TotalAlkalinity = CInt(FWaterTest.TotalAlkalinity)
-            .CalciumHardness = CInt(FWaterTest.CalciumHardness)
-            .SaltLevel = CSng(FWaterTest.SaltLevel)
-            .Notes = FWaterTest.Notes
+            .Stabiliser = CInt(frmWaterTest.Stabiliser)
+            .TotalAlkalinity = CInt(frmWaterTest.TotalAlkalinity)
+            .CalciumHardness = CInt(frmWaterTest.CalciumHardness)
+            .SaltLevel = CSng(frmWaterTest.SaltLevel)
+            .Notes = frmWaterTest.Notes
             .SanitiserType = thisPoolSanitiserType
         End With
-        Dim WaterTestManager As WaterTestGateway = New WaterTestGateway(True)
-        iNewWaterTestId = WaterTestManager.SaveNewWaterTest(objNewWaterTest)
-        WaterTestManager = Nothing
+        Dim objWaterTestGateway As WaterTestGateway = New WaterTestGateway(True)
+        iNewWaterTestId = objWaterTestGateway.SaveNewWaterTest(objNewWaterTest)
+        objWaterTestGateway = Nothing
         objNewWaterTest = Nothing
 
-        FWaterTest.Dispose()
-        FWaterTest = Nothing
+        frmWaterTest.Dispose()
+        frmWaterTest = Nothing
         Return iNewWaterTestId
     End Function
 
@@ -76,34 +76,34 @@ Public Class WaterTestMgr
         EditWaterTest = False
 
         TraceLog.Write("Initialising WaterTestGateway")
-        Dim Manager As WaterTestGateway = New WaterTestGateway(True)
+        Dim objWaterTestGateway As WaterTestGateway = New WaterTestGateway(True)
 
         TraceLog.Write("Getting Water Test = " + iWaterTestId.ToString)
-        Dim thisWaterTest As WaterTest = Manager.GetWaterTestFromId(iWaterTestId)
+        Dim thisWaterTest As WaterTest = objWaterTestGateway.GetWaterTestFromId(iWaterTestId)
         TraceLog.Write("About To Clean Up WaterTestGateway")
-        Manager = Nothing
+        objWaterTestGateway = Nothing
         TraceLog.Write("Cleaned Up WaterTestGateway")
 
 
         'initialising test details form- existing water test
-        Dim FWaterTest As New FWaterTestDetails(thisWaterTest.PoolId, iPoolSurface, bPoolHaveSaltChlorinator, WaterTestType.YellowTest, m_iUnitMeasureType)
+        Dim frmWaterTest As New FWaterTestDetails(thisWaterTest.PoolId, iPoolSurface, bPoolHaveSaltChlorinator, WaterTestType.YellowTest, m_iUnitMeasureType)
         TraceLog.Write("About to Load Water Test Data")
-        FWaterTest.LoadWaterTestData(thisWaterTest)
+        frmWaterTest.LoadWaterTestData(thisWaterTest)
         TraceLog.Write("About To ShowDialog")
 
-        FWaterTest.ShowDialog()
+        frmWaterTest.ShowDialog()
 
         ' Only an OK result writes the edited values back. Any other result returns False and
         ' leaves the stored test unchanged.
-        If FWaterTest.Response = MsgBoxResult.Ok Then
+        If frmWaterTest.Response = MsgBoxResult.Ok Then
 
             'update test from test details form values
-            Dim PoolManager As New PoolGateway(True)
+            Dim objPoolGateway As New PoolGateway(True)
             ' The sanitiser type comes from the pool record as it stands when the dialog
             ' closes, not from the form. A saved test therefore carries the pool's current
             ' sanitiser type.
-            Dim thisPool As Pool = PoolManager.GetPoolFromId(thisWaterTest.PoolId)
-            PoolManager = Nothing
+            Dim thisPool As Pool = objPoolGateway.GetPoolFromId(thisWaterTest.PoolId)
+            objPoolGateway = Nothing
             Dim thisPoolSanitiserType As PoolSanitiserType = thisPool.SanitiserType
             thisPool = Nothing
 
@@ -112,34 +112,34 @@ Public Class WaterTestMgr
                 ' TestID is set again to the requested id, so UpdateWaterTest targets the
                 ' record that was loaded.
                 .TestID = iWaterTestId
-                .TestDate = CDate(FWaterTest.TestDate)
-                .WaterAppearance = FWaterTest.WaterAppearance
-                .TestType = FWaterTest.TestType
-                .pH = CSng(FWaterTest.pH)
-                .Sanitiser1 = CSng(FWaterTest.Sanitiser1)
-                .Sanitiser2 = CSng(FWaterTest.Sanitiser2)
+                .TestDate = CDate(frmWaterTest.TestDate)
+                .WaterAppearance = frmWaterTest.WaterAppearance
+                .TestType = frmWaterTest.TestType
+                .pH = CSng(frmWaterTest.pH)
+                .Sanitiser1 = CSng(frmWaterTest.Sanitiser1)
+                .Sanitiser2 = CSng(frmWaterTest.Sanitiser2)
                 ' CInt rounds to the nearest even integer on a tie. For example, 80.5 becomes
                 ' 80 and 81.5 becomes 82.
-                .Stabiliser = CInt(FWaterTest.Stabiliser)
-                .TotalAlkalinity = CInt(FWaterTest.TotalAlkalinity)
-                .CalciumHardness = CInt(FWaterTest.CalciumHardness)
-                .SaltLevel = CSng(FWaterTest.SaltLevel)
-                .Notes = FWaterTest.Notes
+                .Stabiliser = CInt(frmWaterTest.Stabiliser)
+                .TotalAlkalinity = CInt(frmWaterTest.TotalAlkalinity)
+                .CalciumHardness = CInt(frmWaterTest.CalciumHardness)
+                .SaltLevel = CSng(frmWaterTest.SaltLevel)
+                .Notes = frmWaterTest.Notes
                 .SanitiserType = thisPoolSanitiserType
             End With
 
-            Dim NewManager As New WaterTestGateway(True)
-            NewManager.UpdateWaterTest(thisWaterTest)
+            objWaterTestGateway = New WaterTestGateway(True)
+            objWaterTestGateway.UpdateWaterTest(thisWaterTest)
 
-            NewManager = Nothing
+            objWaterTestGateway = Nothing
             thisWaterTest = Nothing
-            FWaterTest.Dispose()
-            FWaterTest = Nothing
+            frmWaterTest.Dispose()
+            frmWaterTest = Nothing
             Return True
         Else
             thisWaterTest = Nothing
-            FWaterTest.Dispose()
-            FWaterTest = Nothing
+            frmWaterTest.Dispose()
+            frmWaterTest = Nothing
             Return False
         End If
 

@@ -120,36 +120,36 @@ Partial Public Class FWaterTestDetails
     ''' </summary>
     Public Sub LoadWaterTestData(Optional ByVal objWaterTest As WaterTest = Nothing)
 
-        Dim lstWaterAppearance As New ArrayList()
-        Dim intWA As Integer
-        Dim bSalt As Boolean
-        Dim bHighCYA As Boolean
-        Dim bHighCalcium As Boolean
-        Dim bHighTA As Boolean
-        Dim bFilter As Boolean
+        Dim lstWaterAppearance As ArrayList
+        Dim iIndex As Integer
+        Dim bChlorinatorsNotpHOrNature2OrOzonePresent As Boolean
+        Dim bpHChlorinatorsPresent As Boolean
+        Dim bPoolCleanersPresent As Boolean
+        Dim bNature2OrIoniserChlorinatorsPresent As Boolean
+        Dim bOzoneChlorinatorsPresent As Boolean
+        Dim eSaltChlorinatorType As EquipmentType
+        Dim bSaltChlorinatorPresent As Boolean
         Dim eFilterType As EquipmentType
-        Dim bChlor As Boolean
-        Dim eChlorType As EquipmentType
-        Dim sSanLevels As String
-        Dim sFilterLevels As String
-        Dim bSaltWater As Boolean
+        Dim spHChlorinatorsPresent As String
+        Dim sChlorinatorsNotpHOrNature2OrOzonePresent As String
+        Dim bFilterPresent As Boolean
         Dim objClientGateway As ClientGateway
         Dim objClientDetails As ClientList
         Dim objPoolDetails As Pool
         Dim objPoolGateway As PoolGateway
         Dim objTestIdeals As TestIdeals
-        Dim strUnitMeasureType As String
-        Dim tiTA As String
-        Dim sngTA As Single
-        Dim sngCH As Single
-        Dim sngSL As Single
-        Dim tiSLType As String
-        Dim sngST As Single
-        Dim sngCY As Single
-        Dim tiCYType As String
-        Dim tiFilterType As String
-        Dim sngFT As Single
-        Dim sngTC As Single
+        Dim sPoolCleanersPresent As String
+        Dim sNature2OrIoniserChlorinatorsPresent As String
+        Dim sngAlkalinityIdeal As Single
+        Dim sngCalciumIdeal As Single
+        Dim sngpHDoseWeekly As Single
+        Dim spHUnitsWeekly As String
+        Dim sngpHIdeal As Single
+        Dim sngSaltIdeal As Single
+        Dim sOzoneChlorinatorsPresent As String
+        Dim sOtherEquipmentPresent As String
+        Dim sngSanitiserIdeal As Single
+        Dim sngStabiliserIdeal As Single
         Dim strCountry As String
         Dim bSpa As Boolean
 
@@ -159,53 +159,53 @@ Partial Public Class FWaterTestDetails
         m_bCancelWaterAppearanceSelectedIndexChanged = True
 
         'Setup the Water Appearance combo list
-        TraceLog.Write(("About To Get Water Appearance List"))
+        TraceLog.Write("About To Get Water Appearance List")
         lstWaterAppearance = TestWaterAppearanceConversion.GetList()
-        TraceLog.Write(("About To Populate Water Appearance Combo"))
-        For intWA = 0 To lstWaterAppearance.Count - 1
-            Me.cmbWaterAppearance.Items.Add(lstWaterAppearance(intWA))
+        TraceLog.Write("About To Populate Water Appearance Combo")
+        For iIndex = 0 To lstWaterAppearance.Count - 1
+            Me.cmbWaterAppearance.Items.Add(lstWaterAppearance(iIndex))
         Next
 
         'Getting the country the client is in so we can tell the water test details conrol
         'whether to convert unit measure type from what ever it is (stored in DB as SI) to imperial
         'if the user has a country code of USA
-        TraceLog.Write(("About To Get Client Details From Client Gateway"))
+        TraceLog.Write("About To Get Client Details From Client Gateway")
         objClientGateway = New ClientGateway(True)
         objClientDetails = objClientGateway.GetListOfClients()
         objClientGateway = Nothing
-        TraceLog.Write(("Got List Of Clients From ClientGateway"))
+        TraceLog.Write("Got List Of Clients From ClientGateway")
         ' The country is taken from the first client returned, so at least one client must exist.
         strCountry = objClientDetails.Item(0).Country
         objClientDetails = Nothing
-        TraceLog.Write(("Client Country=" & strCountry))
+        TraceLog.Write("Client Country=" & strCountry)
 
         objPoolGateway = New PoolGateway(True)
         objPoolDetails = objPoolGateway.GetPoolFromId(m_iPoolId)
         objPoolGateway = Nothing
-        TraceLog.Write(("Got Pool Info From PoolGateway"))
+        TraceLog.Write("Got Pool Info From PoolGateway")
 
         objTestIdeals = New TestIdeals(objPoolDetails, m_iUnitMeasureType)
-        TraceLog.Write(("After Initialising Test Ideals"))
+        TraceLog.Write("After Initialising Test Ideals")
 
         If objPoolDetails.Type = PoolType.SPA Then
             bSpa = True
         Else
             bSpa = False
         End If
-        TraceLog.Write(("Is It a Spa? " & bSpa.ToString))
+        TraceLog.Write("Is It a Spa? " & bSpa.ToString)
 
         ' Bromine, lithium and peroxide reuse the free chlorine field under the sanitiser's own
         ' name. A non-chlorine oxidiser hides both sanitiser fields. Chlorine types keep both
         ' fields.
         Select Case objPoolDetails.SanitiserType
             Case PoolSanitiserType.Bromine, PoolSanitiserType.Lithium, PoolSanitiserType.Peroxide
-                TraceLog.Write(("Setup For PoolSanitiserType of Bromine, Lithium or Peroxide"))
+                TraceLog.Write("Setup For PoolSanitiserType of Bromine, Lithium or Peroxide")
                 Me.lblFreeChlorine.Text = PoolSanitiserTypeConversion.TypeToString(objPoolDetails.SanitiserType)
                 Me.lblTotalChlorine.Visible = False
                 Me.txtSanitiser2.Visible = False
                 Me.lblTotalChlorineIdeal.Visible = False
             Case PoolSanitiserType.NonChlorineOxidiser
-                TraceLog.Write(("Setup For PoolSanitiserType of NonChlorineOxidiser"))
+                TraceLog.Write("Setup For PoolSanitiserType of NonChlorineOxidiser")
                 Me.lblFreeChlorine.Visible = False
                 Me.txtSanitiser1.Visible = False
                 Me.lblFreeChlorineIdeal.Visible = False
@@ -213,118 +213,118 @@ Partial Public Class FWaterTestDetails
                 Me.txtSanitiser2.Visible = False
                 Me.lblTotalChlorineIdeal.Visible = False
             Case PoolSanitiserType.DryChlorine, PoolSanitiserType.StabilisedDryChlorine, PoolSanitiserType.LiquidChlorine
-                TraceLog.Write(("Setup For PoolSanitiserType of DryChlorine, StabilisedDryChlorine or LiquidChlorine"))
+                TraceLog.Write("Setup For PoolSanitiserType of DryChlorine, StabilisedDryChlorine or LiquidChlorine")
         End Select
-        TraceLog.Write(("Finished Setup For PoolSanitiserType"))
+        TraceLog.Write("Finished Setup For PoolSanitiserType")
 
         'Get the Test Ideals (Sanitiser Levels)
-        objTestIdeals.GetFilterAndChlorinatorAndSaltIdeal(bSaltWater, _
-                                                          eChlorType, _
-                                                          bChlor, _
+        objTestIdeals.GetFilterAndChlorinatorAndSaltIdeal(bFilterPresent, _
                                                           eFilterType, _
-                                                          sngCY, _
-                                                          sFilterLevels, _
-                                                          bSalt, _
-                                                          sSanLevels, _
-                                                          bHighCYA, _
-                                                          strUnitMeasureType, _
-                                                          bHighCalcium, _
-                                                          tiTA, _
-                                                          bHighTA, _
-                                                          tiCYType, _
-                                                          bFilter, _
-                                                          tiFilterType)
+                                                          bSaltChlorinatorPresent, _
+                                                          eSaltChlorinatorType, _
+                                                          sngSaltIdeal, _
+                                                          sChlorinatorsNotpHOrNature2OrOzonePresent, _
+                                                          bChlorinatorsNotpHOrNature2OrOzonePresent, _
+                                                          spHChlorinatorsPresent, _
+                                                          bpHChlorinatorsPresent, _
+                                                          sPoolCleanersPresent, _
+                                                          bPoolCleanersPresent, _
+                                                          sNature2OrIoniserChlorinatorsPresent, _
+                                                          bNature2OrIoniserChlorinatorsPresent, _
+                                                          sOzoneChlorinatorsPresent, _
+                                                          bOzoneChlorinatorsPresent, _
+                                                          sOtherEquipmentPresent)
 
         'Get all current Enterprise values
-        TraceLog.Write(("Getting Test Ideals"))
-        ' This runs after GetFilterAndChlorinatorAndSaltIdeal, and sngCY is passed to both calls.
+        TraceLog.Write("Getting Test Ideals")
+        ' This runs after GetFilterAndChlorinatorAndSaltIdeal, and sngSaltIdeal is passed to both calls.
         ' Keep the order.
-        objTestIdeals.GetIdeals(strCountry, sngCY, sngST, sngFT, sngTA, sngCH, sngTC, sngSL, tiSLType, bSpa)
+        objTestIdeals.GetIdeals(strCountry, sngSaltIdeal, sngpHIdeal, sngSanitiserIdeal, sngAlkalinityIdeal, sngCalciumIdeal, sngStabiliserIdeal, sngpHDoseWeekly, spHUnitsWeekly, bSpa)
 
         'Shut down TestIdeals object as we're now done with it
         objTestIdeals = Nothing
 
         'Write Ideal Enterprise data to the screen
-        TraceLog.Write(("Got Ideals - Writing Them To Window"))
-        lblTotalAlkalinityIdeal.Text = sngTA.ToString & " ppm"
-        txtTotalAlkalinity.Value = CDec(sngTA)
+        TraceLog.Write("Got Ideals - Writing Them To Window")
+        lblTotalAlkalinityIdeal.Text = sngAlkalinityIdeal.ToString & " ppm"
+        txtTotalAlkalinity.Value = CDec(sngAlkalinityIdeal)
         ' Track position is ppm / 24, rounded by CInt with banker's rounding. For example, 100 ppm
         ' gives 4.1667, which becomes 4.
-        Me.TrackAlkalinity.Value = CInt(sngTA / 24) 'Set track bar valve to 0-240 range
-        lblCalciumHardnessIdeal.Text = sngCH.ToString & " ppm"
-        txtCalciumHardness.Value = CDec(sngCH)
+        Me.TrackAlkalinity.Value = CInt(sngAlkalinityIdeal / 24) 'Set track bar valve to 0-240 range
+        lblCalciumHardnessIdeal.Text = sngCalciumIdeal.ToString & " ppm"
+        txtCalciumHardness.Value = CDec(sngCalciumIdeal)
         ' For example, 250 ppm / 50 = 5.
-        Me.TrackCalcium.Value = CInt(sngCH / 50) 'Set track bar valve to 0-48 range
-        lblpHIdeal.Text = sngST.ToString
-        txtpH.Value = CDec(sngST)
+        Me.TrackCalcium.Value = CInt(sngCalciumIdeal / 50) 'Set track bar valve to 0-48 range
+        lblpHIdeal.Text = sngpHIdeal.ToString
+        txtpH.Value = CDec(sngpHIdeal)
         ' For example, pH 7.4 / 1.85 = 4.
-        Me.TrackPH.Value = CInt(sngST / 1.85) 'Set Track Bar Value To 0-11 Range
-        lblFreeChlorineIdeal.Text = sngFT.ToString & " ppm"
-        txtSanitiser1.Value = CDec(sngFT)
+        Me.TrackPH.Value = CInt(sngpHIdeal / 1.85) 'Set Track Bar Value To 0-11 Range
+        lblFreeChlorineIdeal.Text = sngSanitiserIdeal.ToString & " ppm"
+        txtSanitiser1.Value = CDec(sngSanitiserIdeal)
         ' For example, 1.5 ppm * 2 = 3.
-        Me.TrackFreeChlorine.Value = CInt(sngFT * 2) 'Set track bar valve to 0-24 range
+        Me.TrackFreeChlorine.Value = CInt(sngSanitiserIdeal * 2) 'Set track bar valve to 0-24 range
         ' Total chlorine shows the free chlorine ideal, because no separate total chlorine ideal
         ' is read.
-        lblTotalChlorineIdeal.Text = sngFT.ToString & " ppm"
-        txtSanitiser2.Value = CDec(sngFT)
-        Me.TrackTotalChlorine.Value = CInt(sngFT * 2) 'Set track bar valve to 0-24 range
-        lblStabiliserIdeal.Text = sngTC.ToString & " ppm"
-        txtStabiliser.Value = CDec(sngTC)
+        lblTotalChlorineIdeal.Text = sngSanitiserIdeal.ToString & " ppm"
+        txtSanitiser2.Value = CDec(sngSanitiserIdeal)
+        Me.TrackTotalChlorine.Value = CInt(sngSanitiserIdeal * 2) 'Set track bar valve to 0-24 range
+        lblStabiliserIdeal.Text = sngStabiliserIdeal.ToString & " ppm"
+        txtStabiliser.Value = CDec(sngStabiliserIdeal)
         ' For example, 40 ppm / 10 = 4.
-        Me.TrackStabiliser.Value = CInt(sngTC / 10) 'Set track bar valve to 0-22 range
-        ' The salt ideal comes from sngCY and is shown as a percentage.
-        lblSaltIdeal.Text = sngCY.ToString & " %"
-        txtSaltLevel.Value = CDec(sngCY)
+        Me.TrackStabiliser.Value = CInt(sngStabiliserIdeal / 10) 'Set track bar valve to 0-22 range
+        ' The salt ideal is shown as a percentage.
+        lblSaltIdeal.Text = sngSaltIdeal.ToString & " %"
+        txtSaltLevel.Value = CDec(sngSaltIdeal)
         Call UpdateSaltGraph()
 
         'Shutdown all objects
-        TraceLog.Write(("Cleaning Up TestIdeal and Pool Objects"))
+        TraceLog.Write("Cleaning Up TestIdeal and Pool Objects")
         objTestIdeals = Nothing
         objPoolDetails = Nothing
 
         'If an object was passed in we want to load all the water info
         'for the edited object so they can view their changes on the screne
-        TraceLog.Write(("Was A Water Test Object Passed In?"))
+        TraceLog.Write("Was A Water Test Object Passed In?")
         ' When editing, the stored readings overwrite the ideals just written to the inputs. The
         ' ideals then remain only in the labels.
         If Not objWaterTest Is Nothing Then
             'Adding an edit to a water test
-            TraceLog.Write(("A Water Test Object Was Passed In"))
+            TraceLog.Write("A Water Test Object Was Passed In")
             Me.Text = "Edit Water Test"
 
             'Write out water test data to the screen
-            TraceLog.Write(("Write Out Details From Existing Water To Window"))
+            TraceLog.Write("Write Out Details From Existing Water To Window")
             With objWaterTest
-                TraceLog.Write(("  Test Date"))
+                TraceLog.Write("  Test Date")
                 Me.dtTestDate.Value = .TestDate
 
-                TraceLog.Write(("  Water Appearance"))
+                TraceLog.Write("  Water Appearance")
                 ' btnOK rejects SelectedIndex -1, so this text must match an entry from
                 ' TestWaterAppearanceConversion.GetList.
                 Me.cmbWaterAppearance.Text = TestWaterAppearanceConversion.TypeToString(.WaterAppearance)
 
-                TraceLog.Write(("  pH"))
+                TraceLog.Write("  pH")
                 Me.txtpH.Value = CDec(.pH)
 
-                TraceLog.Write(("  Sanitiser1"))
+                TraceLog.Write("  Sanitiser1")
                 Me.txtSanitiser1.Value = CDec(.Sanitiser1)
 
-                TraceLog.Write(("  Sanitiser2"))
+                TraceLog.Write("  Sanitiser2")
                 Me.txtSanitiser2.Value = CDec(.Sanitiser2)
 
-                TraceLog.Write(("  Stabiliser"))
+                TraceLog.Write("  Stabiliser")
                 Me.txtStabiliser.Value = CDec(.Stabiliser)
 
-                TraceLog.Write(("  Total Alkalinity"))
+                TraceLog.Write("  Total Alkalinity")
                 Me.txtTotalAlkalinity.Value = CDec(.TotalAlkalinity)
 
-                TraceLog.Write(("  Calcium Hardness"))
+                TraceLog.Write("  Calcium Hardness")
                 Me.txtCalciumHardness.Value = CDec(.CalciumHardness)
 
-                TraceLog.Write(("  Salt Level"))
+                TraceLog.Write("  Salt Level")
                 Me.txtSaltLevel.Value = CDec(.SaltLevel)
 
-                TraceLog.Write(("  Notes"))
+                TraceLog.Write("  Notes")
                 Me.txtNotes.Text = .Notes
 
                 'This triggers an update of the US imperial alkalinity value on the screen
@@ -348,26 +348,26 @@ Partial Public Class FWaterTestDetails
             End With
 
             'Redraw tracking
-            TraceLog.Write(("Do txtSanitiser2_ValueChanged"))
+            TraceLog.Write("Do txtSanitiser2_ValueChanged")
             ' The handlers are called directly so the tracking shows the loaded readings, not the
             ' ideals set above.
             Call txtSanitiser2_ValueChanged(Me, New System.EventArgs)
-            TraceLog.Write(("Do txtStabiliser_ValueChanged"))
+            TraceLog.Write("Do txtStabiliser_ValueChanged")
             Call txtStabiliser_ValueChanged(Me, New System.EventArgs)
-            TraceLog.Write(("Do txtCalciumHardness_ValueChanged"))
+            TraceLog.Write("Do txtCalciumHardness_ValueChanged")
             Call txtCalciumHardness_ValueChanged(Me, New System.EventArgs)
-            TraceLog.Write(("Do txtSaltLevel_ValueChanged"))
+            TraceLog.Write("Do txtSaltLevel_ValueChanged")
             Call txtSaltLevel_ValueChanged(Me, New System.EventArgs)
-            TraceLog.Write(("Do txtSanitiser1_ValueChanged"))
+            TraceLog.Write("Do txtSanitiser1_ValueChanged")
             Call txtSanitiser1_ValueChanged(Me, New System.EventArgs)
-            TraceLog.Write(("Do txtpH_ValueChanged"))
+            TraceLog.Write("Do txtpH_ValueChanged")
             Call txtpH_ValueChanged(Me, New System.EventArgs)
-            TraceLog.Write(("Do txtTotalAlkalinity_ValueChanged"))
+            TraceLog.Write("Do txtTotalAlkalinity_ValueChanged")
             Call txtTotalAlkalinity_ValueChanged(Me, New System.EventArgs)
 
         Else
             'Doing a new water test
-            TraceLog.Write(("No Water Test Object Passed In - New Water Test"))
+            TraceLog.Write("No Water Test Object Passed In - New Water Test")
             Me.dtTestDate.Value = Now()
             ' Index 2 with this text is the same pair used for AquaChek1 when editing.
             Me.cmbTestType.SelectedIndex = 2
@@ -381,7 +381,7 @@ Partial Public Class FWaterTestDetails
         'Indicate that we've finished water test control changes in order to allow
         'cmbWaterAppearance_SelectedIndexChanged processing to proceed.
         m_bCancelWaterAppearanceSelectedIndexChanged = False
-        TraceLog.Write(("Finished Load Water Test Data"))
+        TraceLog.Write("Finished Load Water Test Data")
 
     End Sub
     ''' <summary>
@@ -468,7 +468,7 @@ Partial Public Class FWaterTestDetails
         Me.txtSaltLevel.Enabled = False
         Me.lblSaltIdeal.Enabled = False
 
-        TraceLog.Write(("Do SaltPics"))
+        TraceLog.Write("Do SaltPics")
         Call SaltPics(False)
 
         ' All three AquaChek pictures are shown and the liquid kit picture is hidden.
@@ -478,7 +478,7 @@ Partial Public Class FWaterTestDetails
         Me.pbLiqTest.Visible = False
 
         'Show Salt Level Ideal By Default
-        TraceLog.Write(("Show Salt Ideal"))
+        TraceLog.Write("Show Salt Ideal")
         If m_bSaltPool Then
             lblSaltIdeal.Text = m_sngSaltLevel & " %"
         Else
@@ -487,18 +487,18 @@ Partial Public Class FWaterTestDetails
 
 
         'Redraw tracking
-        TraceLog.Write(("Do txtStabiliser_ValueChanged"))
+        TraceLog.Write("Do txtStabiliser_ValueChanged")
         ' Salt is not redrawn here. Only the six readings below are.
         Call txtStabiliser_ValueChanged(New Object, New System.EventArgs)
-        TraceLog.Write(("Do txtTotalAlkalinity_ValueChanged"))
+        TraceLog.Write("Do txtTotalAlkalinity_ValueChanged")
         Call txtTotalAlkalinity_ValueChanged(New Object, New System.EventArgs)
-        TraceLog.Write(("Do txtpH_ValueChanged"))
+        TraceLog.Write("Do txtpH_ValueChanged")
         Call txtpH_ValueChanged(New Object, New System.EventArgs)
-        TraceLog.Write(("Do txtSanitiser1_ValueChanged"))
+        TraceLog.Write("Do txtSanitiser1_ValueChanged")
         Call txtSanitiser1_ValueChanged(New Object, New System.EventArgs)
-        TraceLog.Write(("Do txtSanitiser2_ValueChanged"))
+        TraceLog.Write("Do txtSanitiser2_ValueChanged")
         Call txtSanitiser2_ValueChanged(New Object, New System.EventArgs)
-        TraceLog.Write(("Do txtCalciumHardness_ValueChanged"))
+        TraceLog.Write("Do txtCalciumHardness_ValueChanged")
         Call txtCalciumHardness_ValueChanged(New Object, New System.EventArgs)
 
     End Sub

@@ -63,11 +63,11 @@ Partial Public Class FWaterTestDetails
             End If
 
             Dim pic As PictureBox
-            Dim pic2 As PictureBox
+            Dim picWhite As PictureBox
             pic = GetPictureBox("pic" & sSuffix)
-            pic2 = GetPictureBox("pic" & sSuffix & "White")
+            picWhite = GetPictureBox("pic" & sSuffix & "White")
 
-            TestSaltSpot(sngSaltHotSpotIndex, iTargetReading / 10, pic, pic2)
+            TestSaltSpot(sngSaltHotSpotIndex, iTargetReading / 10, pic, picWhite)
         Next
     End Sub
     Private Sub picSalt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)

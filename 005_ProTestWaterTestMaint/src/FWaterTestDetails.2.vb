@@ -1,4 +1,0 @@
-Partial Public Class FWaterTestDetails
-    Inherits System.Windows.Forms.Form
-
-End Class
