@@ -1,6 +1,6 @@
 Imports ProTestWaterTestMaint
 
-''' <summary>The water test jobs of 005: new and edited tests through WaterTestMgr and FWaterTestDetails, and the osmosis check.</summary>
+''' <summary>The water test jobs of ProTestWaterTestMaint: new and edited tests through WaterTestMgr and FWaterTestDetails, and the osmosis check.</summary>
 <TestFixture>
 Public Class WaterTestTests
     Inherits DatabaseTest
