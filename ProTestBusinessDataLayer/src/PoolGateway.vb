@@ -47,16 +47,16 @@ Public Class PoolGateway
     ''' </summary>
     Private Function XMLForLog(ByVal iPoolId As Integer) As String
 
-        Dim dtEquipment As DataTable
+        Dim dtPool As DataTable
 
-        dtEquipment = m_objOleDataGrabber.GetDataTable("Select * FROM Pool WHERE PoolId = " & iPoolId.ToString)
+        dtPool = m_objOleDataGrabber.GetDataTable("Select * FROM Pool WHERE PoolId = " & iPoolId.ToString)
 
         ' Dispose runs before the table is wrapped, which works because the rows are already
-        ' in dtEquipment.
+        ' in dtPool.
         If m_bDisposeImmediatelyAfterCall = True Then Dispose()
 
         Dim dsThis As New DataSet
-        dsThis.Tables.Add(dtEquipment)
+        dsThis.Tables.Add(dtPool)
         dsThis.Tables(0).TableName = "PoolInfo"
         dsThis.DataSetName = "ProTestInfo"
         Return dsThis.GetXml
